@@ -212,7 +212,7 @@ Partial Public Class Dessin
 
             Case 2 'Dimension lineaire
                 'Calcul des trois vecteurs de la cote 
-                DA0.Pt0 = Cte.DroiteA.Coor((Cte.DroiteA.Upoint(Cte.PointA.Coor)))
+                DA0.Pt0 = Cte.DroiteA.PointU((Cte.DroiteA.Upoint(Cte.PointA.Coor)))
                 DA0.Pt1 = Cte.PointA.Coor
                 VAB = New Vecteur(DA0.Pt0, DA0.Pt1)
                 VCD = New Vecteur(DA0.Pt0, Cte.PointTexte.Coor)
@@ -240,8 +240,8 @@ Partial Public Class Dessin
                 Alpha = Cte.DroiteA.Upoint(Cte.PointTexte.Coor)
                 ' DB0.Pt0 is set only when the label is outside the range, and it is used only in
                 ' that same case.
-                If Alpha > Cte.DroiteA.u1 Then DB0.Pt0 = Cte.DroiteA.Coor(Cte.DroiteA.u1)
-                If Alpha < Cte.DroiteA.u0 Then DB0.Pt0 = Cte.DroiteA.Coor(Cte.DroiteA.u0)
+                If Alpha > Cte.DroiteA.u1 Then DB0.Pt0 = Cte.DroiteA.PointU(Cte.DroiteA.u1)
+                If Alpha < Cte.DroiteA.u0 Then DB0.Pt0 = Cte.DroiteA.PointU(Cte.DroiteA.u0)
                 If Alpha > Cte.DroiteA.u1 Or Alpha < Cte.DroiteA.u0 Then
                     VAB = New Vecteur(DB0.Pt0, DA0.Pt0)
                     ' The overshoot here is a fixed 2 drawing units, not scaled by TailleDesPoints
@@ -280,8 +280,8 @@ Partial Public Class Dessin
             Case 31 'Entre deux droites quelconques
                 ' Both ends are projections of PointTexte onto each line, so the dimension line
                 ' passes through the label's projections.
-                DA0.Pt0 = Cte.DroiteA.Coor(Cte.DroiteA.Upoint(Cte.PointTexte.Coor))
-                DA0.Pt1 = Cte.DroiteB.Coor(Cte.DroiteB.Upoint(Cte.PointTexte.Coor))
+                DA0.Pt0 = Cte.DroiteA.PointU(Cte.DroiteA.Upoint(Cte.PointTexte.Coor))
+                DA0.Pt1 = Cte.DroiteB.PointU(Cte.DroiteB.Upoint(Cte.PointTexte.Coor))
                 DA0.u0 = 0 : DA0.u1 = 1
 
                 'On complete la droite pour inclure PointTexte
@@ -293,8 +293,8 @@ Partial Public Class Dessin
 
                 'Premier cavalier
                 Alpha = Cte.DroiteA.Upoint(Cte.PointTexte.Coor)
-                If Alpha > Cte.DroiteA.u1 Then DB0.Pt0 = Cte.DroiteA.Coor(Cte.DroiteA.u1)
-                If Alpha < Cte.DroiteA.u0 Then DB0.Pt0 = Cte.DroiteA.Coor(Cte.DroiteA.u0)
+                If Alpha > Cte.DroiteA.u1 Then DB0.Pt0 = Cte.DroiteA.PointU(Cte.DroiteA.u1)
+                If Alpha < Cte.DroiteA.u0 Then DB0.Pt0 = Cte.DroiteA.PointU(Cte.DroiteA.u0)
                 If Alpha > Cte.DroiteA.u1 Or Alpha < Cte.DroiteA.u0 Then
                     VAB = New Vecteur(DB0.Pt0, DA0.Pt0)
                     VAB.Longueur = VAB.Longueur + 2
@@ -307,8 +307,8 @@ Partial Public Class Dessin
 
                 'Second cavalier
                 Alpha = Cte.DroiteB.Upoint(Cte.PointTexte.Coor)
-                If Alpha > Cte.DroiteB.u1 Then DA1.Pt0 = Cte.DroiteB.Coor(Cte.DroiteB.u1)
-                If Alpha < Cte.DroiteB.u0 Then DA1.Pt0 = Cte.DroiteB.Coor(Cte.DroiteB.u0)
+                If Alpha > Cte.DroiteB.u1 Then DA1.Pt0 = Cte.DroiteB.PointU(Cte.DroiteB.u1)
+                If Alpha < Cte.DroiteB.u0 Then DA1.Pt0 = Cte.DroiteB.PointU(Cte.DroiteB.u0)
                 If Alpha > Cte.DroiteB.u1 Or Alpha < Cte.DroiteB.u0 Then
                     VAB = New Vecteur(DA1.Pt0, DA0.Pt1)
                     VAB.Longueur = VAB.Longueur + 2
@@ -351,8 +351,8 @@ Partial Public Class Dessin
                 PointCote = IntersectionDroites2D(DA1, Cte.DroiteA)
 
                 'Verifie que l'angle à tracer n'est pas plus grand que 180° 
-                DDim.Alpha0 = DDim.Alpha(PointTexte)
-                DDim.Alpha1 = DDim.Alpha(PointCote)
+                DDim.Alpha0 = DDim.AlphaPoint(PointTexte)
+                DDim.Alpha1 = DDim.AlphaPoint(PointCote)
                 ' Adding 2π to the smaller angle keeps the sweep at or under π. For example, 0.2
                 ' and 6.0 become 6.48 and 6.0, which gives a 0.48 rad arc across zero once
                 ' swapped.
@@ -416,7 +416,7 @@ Partial Public Class Dessin
                 ' If the label lies outside the arc, the arc is widened to reach it. Adding 2π
                 ' handles a label angle on the far side of zero, e.g. Alpha0 6.0 with a label at
                 ' 0.1 tests 6.38.
-                Alpha = DDim.Alpha(Cte.PointTexte.Coor)
+                Alpha = DDim.AlphaPoint(Cte.PointTexte.Coor)
                 If DDim.Alpha0 - Alpha > Math.PI Then Alpha = Alpha + 2 * Math.PI
                 If Alpha < DDim.Alpha0 Then DDim.Alpha0 = Alpha
                 If Alpha > DDim.Alpha1 Then DDim.Alpha1 = Alpha
@@ -452,8 +452,8 @@ Partial Public Class Dessin
                 PointCote = IntersectionDroites2D(DA1, Cte.DroiteA)
 
                 'Verifie que l'angle entre DDim.PointAlpha(DDim.Alpha0 et DDim.PointAlpha(DDim.Alpha1 à tracer, n'est pas plus grand que 180° 
-                DDim.Alpha0 = DDim.Alpha(PointTexte)
-                DDim.Alpha1 = DDim.Alpha(PointCote)
+                DDim.Alpha0 = DDim.AlphaPoint(PointTexte)
+                DDim.Alpha1 = DDim.AlphaPoint(PointCote)
                 If DDim.Alpha1 - DDim.Alpha0 > Math.PI Then DDim.Alpha0 = DDim.Alpha0 + 2 * Math.PI
                 If DDim.Alpha0 - DDim.Alpha1 > Math.PI Then DDim.Alpha1 = DDim.Alpha1 + 2 * Math.PI
                 'Dans tous les cas DDim.Alpha0 doit etre inférieur à DDim.Alpha1
@@ -516,7 +516,7 @@ Partial Public Class Dessin
                     End If
                 End If
 
-                Alpha = DDim.Alpha(Cte.PointTexte.Coor)
+                Alpha = DDim.AlphaPoint(Cte.PointTexte.Coor)
                 ' The label angle is tested both as is and plus 2π, because the arc may run past
                 ' 2π.
                 If (Alpha > DDim.Alpha0 And Alpha < DDim.Alpha1) Or _
@@ -546,7 +546,7 @@ Partial Public Class Dessin
                 ' Pt1 is the point of the circle in the label's direction. Pt0 is set below to the
                 ' point diametrically opposite. With centre (0,0), radius 5 and label (8,0), these
                 ' are (5,0) and (-5,0).
-                DA0.Pt1 = Cte.Cercle.PointAlpha(Cte.Cercle.Alpha(Cte.PointTexte.Coor))
+                DA0.Pt1 = Cte.Cercle.PointAlpha(Cte.Cercle.AlphaPoint(Cte.PointTexte.Coor))
                 DA0.u0 = 0
                 DA0.u1 = 1
                 VAB = New Vecteur(DA0.Pt1, Cte.Cercle.Centre.Coor)
@@ -575,7 +575,7 @@ Partial Public Class Dessin
 
             Case 42 'RAYON
                 VAB = New Vecteur(Cte.Cercle.Centre, Cte.PointTexte)
-                Alpha = Cte.Cercle.Alpha(Cte.PointTexte.Coor)
+                Alpha = Cte.Cercle.AlphaPoint(Cte.PointTexte.Coor)
                 ' The test accepts Alpha0 and Alpha1 in either order.
                 If (Alpha >= Cte.Cercle.Alpha0 And Alpha <= Cte.Cercle.Alpha1) _
                 Or (Alpha >= Cte.Cercle.Alpha1 And Alpha <= Cte.Cercle.Alpha0) Then

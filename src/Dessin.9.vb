@@ -8,7 +8,6 @@ Imports System.Drawing.Printing
 Imports System.Windows.Forms
 Imports Microsoft.Win32
 Imports Microsoft.VisualBasic
-Imports Microsoft.VisualBasic.Compatibility.VB6
 Imports Microsoft.VisualBasic.ControlChars
 Imports Microsoft.VisualBasic.FileIO
 

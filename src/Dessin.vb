@@ -84,6 +84,7 @@ Partial Public Class Dessin
     Public EchDessin As Double = 1
     Public EchEcran As Double = 1
     Public FacteurEcran As Double = 1
+    Private PtDeVue As Vecteur
     Public Zoom As Double = 1
     Public LargeurPapier As Double = 297
     Public HauteurPapier As Double = 210

@@ -1,4 +1,3 @@
-Imports Microsoft.VisualBasic.Compatibility
 
 Public Class EditeurNorme
     Inherits System.Windows.Forms.Form

@@ -131,12 +131,12 @@ Partial Module ModuleGéométrie
         Dim Dist_u As New Droite(0.0#, 1.0#)
         ' Each pair of consecutive points in Bzr.Points is tested as a straight segment.
         For i As Integer = 1 To Bzr.NbPoints - 1
-            Dist_u.Pt0 = Bzr.Points.Item(i)
-            Dist_u.Pt1 = Bzr.Points.Item(i + 1)
+            Dist_u.Pt0 = Bzr.Points(i)
+            Dist_u.Pt1 = Bzr.Points(i + 1)
             u = Dist_u.Uplan(Plan)
             ' The range leaves out the segment start, so a crossing on a point shared by two
             ' segments is added once.
-            If u > Dist_u.u0 And u <= Dist_u.u1 Then CW.Add(Dist_u.Point(u))
+            If u > Dist_u.u0 And u <= Dist_u.u1 Then CW.Add(Dist_u.PointU(u))
         Next
         If CW.Count > 0 Then
             For Each Coor1 As Coordonnées In CW
@@ -277,7 +277,7 @@ Partial Module ModuleGéométrie
         Else
             ' Otherwise the shift is perpendicular to Drt, taken from the foot Pt_U of Pt towards
             ' Pt and rescaled to Distance.
-            Dim Pt_U As New Point3D(Drt.Point(Drt.Upoint(Pt.Coor)))
+            Dim Pt_U As New Point3D(Drt.PointU(Drt.Upoint(Pt.Coor)))
             Dim Vect As New Vecteur(Pt_U, Pt)
             Dim coor As Coordonnées
             Vect.Longueur = Distance
@@ -297,7 +297,7 @@ Partial Module ModuleGéométrie
 #End Region
     Public Function EditerPositionNumériqueSurCercle(ByVal Crcl As Cercle, ByRef Coor As Coordonnées, ByVal Feuille As Object) As System.Windows.Forms.DialogResult
         EditerPositionNumériqueSurCercle = Windows.Forms.DialogResult.Cancel
-        Dim a0 As Double = Crcl.Angle(Coor)
+        Dim a0 As Double = Crcl.AlphaPoint(Coor)
         Dim cc As New Cercle(Crcl.Alpha0, a0)
         cc.Matrice = Crcl.Matrice
         cc.Vecteur = Crcl.Vecteur
@@ -320,7 +320,7 @@ Partial Module ModuleGéométrie
             .BoutonAnnuler.Text = "Inverser"
             Dim sgn As Integer = Sign(a0 - Crcl.Alpha0)
             If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                Coor = Crcl.Point(sgn * .Nombre + Crcl.Alpha0)
+                Coor = Crcl.PointAlpha(sgn * .Nombre + Crcl.Alpha0)
             Else
                 cc = New Cercle(Crcl.Alpha1, a0)
                 cc.Matrice = Crcl.Matrice
@@ -334,7 +334,7 @@ Partial Module ModuleGéométrie
                 .Nombre = Abs(a0 - Crcl.Alpha1)
                 sgn = Sign(a0 - Crcl.Alpha1)
                 If .ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Coor = Crcl.Point(sgn * .Nombre + Crcl.Alpha1)
+                    Coor = Crcl.PointAlpha(sgn * .Nombre + Crcl.Alpha1)
                 Else
                     ' Both dialogs were cancelled: the selection is cleared, Coor keeps its value
                     ' and Cancel is returned.

@@ -474,7 +474,7 @@ Partial Module ModuleGéométrie
             End Get
         End Property
         Public Sub limiter(ByVal Limite As Coordonnées, _
-            ByVal Où As Coordonnées, ByVal Reste As Boolean)
+            ByVal Où As Coordonnées, Optional ByVal Reste As Boolean = False)
             Dim U, V As Double
             Dim PtA, PtB As Coordonnées
             U = Me.Upoint(Limite) : V = Me.Upoint(Où)

@@ -5,7 +5,6 @@ Imports System.Drawing.Imaging
 
 Partial Module ModuleGéométrie
 
-    Private Const Pi As Double = 3.1415926535897931
 
 
     Public Function ProjectPtDrt(ByVal Pt As Coordonnées, ByVal Drt As Droite) As Coordonnées
@@ -21,7 +20,7 @@ Partial Module ModuleGéométrie
         ' t is the fraction along Pt0 to Pt1, so Pt0 and Pt1 must differ. Example: line
         ' (0,0,0)-(2,0,0) and point (1,3,0) give t = 0.5.
         t = ProdScal(VDr, VR) / VDr.Longueur ^ 2
-        Return Drt.Point(t)
+        Return Drt.PointU(t)
     End Function
 
     Public Function ProjectPtPln(ByVal Pt As Coordonnées, ByVal pln As Plan) As Coordonnées
@@ -142,7 +141,7 @@ Partial Module ModuleGéométrie
                     ' UD is the parameter on the contour segment, so only crossings between u0 and
                     ' u1 count.
                     If UD >= Drt2.u0 And UD <= Drt2.u1 Then
-                        ADr = Drt.Upoint(Drt2.Point(UD))
+                        ADr = Drt.Upoint(Drt2.PointU(UD))
                         ' IndicesT holds the parameters along Drt in ascending order. A value
                         ' equal to the current last entry is not added again.
                         If IndicesT.Count = 0 Then
@@ -175,7 +174,7 @@ Partial Module ModuleGéométrie
                 Dis = b ^ 2 - 4 * a * c
                 If Dis < 0 Then Continue For
                 M.X = (-b + Sqrt(Dis)) / (2 * a) : M.Y = aK * M.X + bK : M.Z = Dess1.Profondeur
-                Uk = Crcl.Param(M)
+                Uk = Crcl.AlphaPoint(M)
                 ' The angle test accepts the arc whichever way Alpha0 and Alpha1 are ordered.
                 If Uk >= Crcl.Alpha0 And Uk <= Crcl.Alpha1 Or Uk >= Crcl.Alpha1 And Uk <= Crcl.Alpha0 Then
                     UC = Drt.Upoint(M)
@@ -194,7 +193,7 @@ Partial Module ModuleGéométrie
                     End If
                 End If
                 N.X = (-b - Sqrt(Dis)) / (2 * a) : N.Y = aK * N.X + bK : N.Z = Dess1.Profondeur
-                Uk = Crcl.Param(N)
+                Uk = Crcl.AlphaPoint(N)
                 If Uk >= Crcl.Alpha0 And Uk <= Crcl.Alpha1 Or Uk >= Crcl.Alpha1 And Uk <= Crcl.Alpha0 Then
                     UC = Drt.Upoint(N)
                     If IndicesT.Count = 0 Then
@@ -230,7 +229,7 @@ Partial Module ModuleGéométrie
                         ' Ub must lie in (0, 1]. A vertex shared by two segments is counted only
                         ' once, as the end of the first.
                         If Ub <= 1 And Ub > 0 Then
-                            AD = Drt.Upoint(DroiteTravail.Point(Ub))
+                            AD = Drt.Upoint(DroiteTravail.PointU(Ub))
                             'tester la position de AD par rapport à DRT
                             If IndicesT.Count = 0 Then
                                 'Ajouter AD dans le tableau
@@ -272,7 +271,7 @@ Partial Module ModuleGéométrie
                     ' 1] rule as for polylines applies.
                     Ub = BEZ2.Uplan(Pln)
                     If Ub <= 1 And Ub > 0 Then
-                        AD = Drt.Upoint(BEZ2.Point(Ub))
+                        AD = Drt.Upoint(BEZ2.PointU(Ub))
                         If IndicesT.Count = 0 Then
                             'Ajouter AD dans le tableau
                             IndicesT.Add(AD)
@@ -299,8 +298,8 @@ Partial Module ModuleGéométrie
             ' Par groupe de 2
             If NI + 1 > IndicesT.Count Then Exit For
             DroiteTravail = New Droite(0, 1)
-            DroiteTravail.Pt0 = Drt.Point(IndicesT(NI))
-            DroiteTravail.Pt1 = Drt.Point(IndicesT(NI + 1))
+            DroiteTravail.Pt0 = Drt.PointU(IndicesT(NI))
+            DroiteTravail.Pt1 = Drt.PointU(IndicesT(NI + 1))
             DroiteTravail.Visible = True
             ' The span is built in the plane coordinates of Dess1 and is brought back with
             ' Démonter before it is stored.

@@ -65,7 +65,7 @@ Partial Module ModuleGéométrie
             où = P1
             'Intersection de Drt2 avec sa normale déterminée par les deux points d'intersection
             Dim U2 As Double = Drt2.Upoint(P1)
-            P2 = Drt2.PExp(U2)
+            P2 = Drt2.PointU(U2)
             Dist = DistPP(P1, P2)
             ' For bounded segments, a closest point outside the parameter range u0..u1 of either
             ' line is rejected with 1e6. This keeps a click off the extension of a segment from
@@ -187,7 +187,7 @@ Partial Module ModuleGéométrie
                         Dim Crc As Cercle = CType(Géométrie.Item(Dans.Item(k)), Cercle)
                         If InStr(Quoi, "Cercle") > 0 Then
                             Dist = DistDC(DClick, Crc, Pt)
-                            Dim Al As Double = Crc.Upoint(Pt)
+                            Dim Al As Double = Crc.AlphaPoint(Pt)
                             ' The ±2π copies accept arcs whose angle range runs past 2π or is
                             ' stored reversed. Example: Alpha0 = 5.5, Alpha1 = 7.0 and Al = 0.3
                             ' gives Al + 2π ≈ 6.58, which is inside the range.
@@ -237,19 +237,19 @@ Partial Module ModuleGéométrie
                             End If
                         End If
                         If InStr(Quoi, "Origine") > 0 Then
-                            Dist = DistPD(Bzr.Pôle(1), DClick)
+                            Dist = DistPD(Bzr.Points(1), DClick)
                             If Dist < DistMini Or Dist <= Près Then
                                 DistMini = Dist
                                 Idx = Dans.Item(k) : Cible = "Origine"
-                                Où = Bzr.Pôle(1)
+                                Où = Bzr.Points(1)
                             End If
                         End If
                         If InStr(Quoi, "Extrémité") > 0 Then
-                            Dist = DistPD(Bzr.Pôle(Bzr.NbPoints), DClick)
+                            Dist = DistPD(Bzr.Points(Bzr.NbPoints), DClick)
                             If Dist < DistMini Or Dist <= Près Then
                                 DistMini = Dist
                                 Idx = Dans.Item(k) : Cible = "Extrémité"
-                                Où = Bzr.Pôle(Bzr.NbPoints)
+                                Où = Bzr.Points(Bzr.NbPoints)
                             End If
                         End If
                     Case "Vallevo.ModuleGéométrie+CourbeLT"

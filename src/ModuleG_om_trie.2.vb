@@ -204,7 +204,7 @@ Partial Module ModuleGéométrie
         Dim CltCol As New Collection
         Dim UPlan As Collection = Crb.Uplan(Pln)
         For Each U In UPlan
-            CltCol.Add(Crb.Item(U))
+            CltCol.Add(Crb.PointU(U))
         Next
         Return CltCol
     End Function
@@ -237,11 +237,11 @@ Partial Module ModuleGéométrie
                         ' Crossings on the first or last row go to the front of the lists, so the
                         ' chaining below starts at a surface border and an open section is traced
                         ' from one end.
-                        PtCol.Add(DNul.Item(UPln), Before:=1)
+                        PtCol.Add(DNul.PointU(UPln), Before:=1)
                         CrbCol.Add(J, Before:=1)
                         CltCol.Add(I + UPln, Before:=1)
                     Else
-                        PtCol.Add(DNul.Item(UPln))
+                        PtCol.Add(DNul.PointU(UPln))
                         CrbCol.Add(J)
                         CltCol.Add(I + UPln)
                     End If
@@ -258,11 +258,11 @@ Partial Module ModuleGéométrie
 
                 If UPln >= 0 And UPln <= 1 Then
                     If I = 0 Or I = UBound(Surf.Trame, 2) Then
-                        PtCol.Add(DNul.Item(UPln), Before:=1)
+                        PtCol.Add(DNul.PointU(UPln), Before:=1)
                         CrbCol.Add(J + UPln, Before:=1)
                         CltCol.Add(I, Before:=1)
                     Else
-                        PtCol.Add(DNul.Item(UPln))
+                        PtCol.Add(DNul.PointU(UPln))
                         CrbCol.Add(J + UPln)
                         CltCol.Add(I)
                     End If
@@ -342,7 +342,7 @@ Partial Module ModuleGéométrie
             ' counted by both edges that meet there. Only the control polygon is cut, not the
             ' curve.
             If UBuf > Drt.u0 And UBuf <= Drt.u1 Then
-                ColBuf.Add(Drt.Item(UBuf))
+                ColBuf.Add(Drt.PointU(UBuf))
             End If
         Next
         Return (ColBuf)
@@ -463,7 +463,7 @@ Partial Module ModuleGéométrie
         With DrtPerp
             .Pt0 = IntDrtPln(Drt1, Plan1)
             A = Drt2.Upoint(.Pt0)
-            .Pt1 = Drt2.Item(A)
+            .Pt1 = Drt2.PointU(A)
         End With
         Return (DrtPerp)
     End Function

@@ -2,7 +2,7 @@ Partial Module ModuleGéométrie
 
     Partial Structure CourbeLT
 
-        Public ReadOnly Property PointU(ByVal U As Double) As Coordonnées
+        Public Default ReadOnly Property PointU(ByVal U As Double) As Coordonnées
             Get
                 Dim ax, bx, cx, dx, ex, fx, x0, y0, z0, x1, y1, z1 As Double
                 If U < 0 Then U = 0

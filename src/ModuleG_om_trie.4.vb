@@ -307,7 +307,7 @@ Confondus:  MsgBox("Il faut 3 points distincts ", MsgBoxStyle.OkOnly + MsgBoxSty
                 Parallèle.Valider()
             End Get
         End Property
-        Public ReadOnly Property MontageRapide(ByVal Mat(,) As Double, ByVal Vect As Vecteur) As Cercle
+        Public ReadOnly Property MontageRapide(ByVal Mat(,) As Double, Optional ByVal Vect As Vecteur = Nothing) As Cercle
             Get
                 ' En entrée, on donne la matrice de passage et le vecteur de décalage
                 Dim Pt As Coordonnées
@@ -339,7 +339,7 @@ Confondus:  MsgBox("Il faut 3 points distincts ", MsgBoxStyle.OkOnly + MsgBoxSty
                 MontageRapide.Points.Add(MontageRapide.PointAlpha(Alpha0 + Pi / 2))
             End Get
         End Property
-        Public Sub limiter(ByVal Limite As Coordonnées, ByVal Où As Coordonnées, ByVal Reste As Boolean)
+        Public Sub limiter(ByVal Limite As Coordonnées, ByVal Où As Coordonnées, Optional ByVal Reste As Boolean = False)
             ' Cette fonction limite le Cercle C passant par le point Où
             ' A partir du point P. Le Reste est coupé si vrai. 
             Dim Alpha, Beta As Double

@@ -7,7 +7,6 @@ Partial Module ModuleGéométrie
     ''' </summary>
     Public Picto As Collection
 
-    Const Pi As Double = 3.141592653589793
 
 #End Region
 
@@ -17,7 +16,7 @@ Partial Module ModuleGéométrie
     ''' Row-vector convention: the result is Position × Matrice, then Vecteur is added. A Nothing
     ''' matrix returns Position unchanged, without the offset either.
     ''' </summary>
-    Public Function Déplace(ByVal Position As Coordonnées, ByVal Matrice(,) As Double, ByVal Vecteur As Vecteur) As Coordonnées
+    Public Function Déplace(ByVal Position As Coordonnées, ByVal Matrice(,) As Double, Optional ByVal Vecteur As Vecteur = Nothing) As Coordonnées
         If Matrice Is Nothing Then Return Position
         Déplace = New Coordonnées : With Déplace
             .X = Position.X * Matrice(0, 0) + Position.Y * Matrice(1, 0) + Position.Z * Matrice(2, 0)
@@ -33,7 +32,7 @@ Partial Module ModuleGéométrie
     ''' Undoes Déplace when Matrice is orthonormal: the offset is removed first, then the point is
     ''' multiplied by the transpose. Unlike Déplace, Matrice must not be Nothing here.
     ''' </summary>
-    Public Function Replace(ByVal Position As Coordonnées, ByVal Matrice(,) As Double, ByVal Vecteur As Vecteur) As Coordonnées
+    Public Function Replace(ByVal Position As Coordonnées, ByVal Matrice(,) As Double, Optional ByVal Vecteur As Vecteur = Nothing) As Coordonnées
         Dim PositionTempo As New Coordonnées
 
         With PositionTempo
@@ -48,7 +47,7 @@ Partial Module ModuleGéométrie
         End With
     End Function
 
-    Public Function Monter(ByVal Entité, ByVal Matrice, ByVal Vecteur) As Object
+    Public Function Monter(ByVal Entité, ByVal Matrice, Optional ByVal Vecteur = Nothing) As Object
         Monter = Entité
         Dim VecteurNul As New Vecteur(0, 0, 0)
         ' Dispatch is on the full name of the nested type, so renaming a type, the module or the
@@ -157,7 +156,7 @@ Partial Module ModuleGéométrie
         End Select
     End Function
 
-    Public Function Démonter(ByVal Entité, ByVal Matrice, ByVal Vecteur) As Object
+    Public Function Démonter(ByVal Entité, ByVal Matrice, Optional ByVal Vecteur = Nothing) As Object
         Dim VecteurNul As New Vecteur(0, 0, 0)
         ' Unlike Monter, any type not listed below returns Nothing, Surface, SurfaceBézier and
         ' Plan included.

@@ -89,9 +89,9 @@ Partial Module ModuleGéométrie
                 ' The step is rounded so that 1/X is an even whole number: 50 points give 2/50 =
                 ' 0.04, then 1/(2·12) = 1/24.
                 X = 1 / (2 * Int(1 / (2 * X)))
-                P0 = Uproj(0)
+                P0 = PointU(0)
                 ' At U = 0 only a forward difference is possible, so the tangent uses 0 to Ecart.
-                P1 = Uproj(Ecart)
+                P1 = PointU(Ecart)
                 D0 = New Vecteur(P0, P1)
                 V = ProdVect(D0, Nrm)
                 V.Longueur = Distance
@@ -104,9 +104,9 @@ Partial Module ModuleGéométrie
                 ' The upper bound stops before U = 1 despite rounding drift; the end point is
                 ' handled after the loop with a backward difference.
                 For U = X To 1 + Ecart - X Step X
-                    P0 = Uproj(U - Ecart)
-                    P1 = Uproj(U)
-                    P2 = Uproj(U + Ecart)
+                    P0 = PointU(U - Ecart)
+                    P1 = PointU(U)
+                    P2 = PointU(U + Ecart)
                     D0 = New Vecteur(P0, P1)
                     D1 = New Vecteur(P1, P2)
                     V1 = ProdVect(D0, Nrm)
@@ -118,8 +118,8 @@ Partial Module ModuleGéométrie
                     P0 = New Coordonnées(P1.X - V.X, P1.Y - V.Y, P1.Z - V.Z)
                     CrbC.Lieu.Add(P0)
                 Next
-                P0 = Uproj(1 - Ecart)
-                P1 = Uproj(1)
+                P0 = PointU(1 - Ecart)
+                P1 = PointU(1)
                 D0 = New Vecteur(P0, P1)
                 V = ProdVect(D0, Nrm)
                 V.Longueur = Distance
@@ -164,7 +164,7 @@ Partial Module ModuleGéométrie
         End Property
 
 
-        Public Sub limiter(ByVal Limite As Coordonnées, ByVal Où As Coordonnées, ByVal Reste As Boolean)
+        Public Sub limiter(ByVal Limite As Coordonnées, ByVal Où As Coordonnées, Optional ByVal Reste As Boolean = False)
             Dim Compte As Integer
             Dim Ux As New Collection
             Dim U_Lim As Double = uPoint(Limite)
@@ -181,31 +181,31 @@ Partial Module ModuleGéométrie
                         ' The bound minus X/2 avoids a sample lying on the end point added just
                         ' after.
                         For U = U_Lim To 1 - X / 2 Step X
-                            Ux.Add(Me.Uproj(U))
+                            Ux.Add(Me.PointU(U))
                         Next
-                        Ux.Add(Me.Uproj(1))
+                        Ux.Add(Me.PointU(1))
                     Else
                         Dim U As Double
                         For U = 0 To U_Lim - X / 2 Step X
-                            Ux.Add(Me.Uproj(U))
+                            Ux.Add(Me.PointU(U))
                         Next
-                        Ux.Add(Me.Uproj(U_Lim))
+                        Ux.Add(Me.PointU(U_Lim))
                     End If
                 Else
                     Dim U As Double
                     If U_Où < U_Lim Then
 
                         For U = 0 To U_Lim - X / 2 Step X
-                            Ux.Add(Me.Uproj(U))
+                            Ux.Add(Me.PointU(U))
                         Next
-                        Ux.Add(Me.Uproj(U_Lim))
+                        Ux.Add(Me.PointU(U_Lim))
 
                     Else
 
                         For U = U_Lim To 1 - X / 2 Step X
-                            Ux.Add(Me.Uproj(U))
+                            Ux.Add(Me.PointU(U))
                         Next
-                        Ux.Add(Me.Uproj(1))
+                        Ux.Add(Me.PointU(1))
                     End If
                 End If
                 Me.Lieu = Ux

@@ -1,5 +1,4 @@
 Imports Microsoft.VisualBasic
-Imports Microsoft.VisualBasic.Compatibility
 
 Partial Public Class Planche
     Inherits System.Windows.Forms.Form

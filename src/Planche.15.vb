@@ -1,4 +1,4 @@
-Imports ModuleGéométrie
+Imports Vallevo.ModuleGéométrie
 
 Partial Public Class Planche
     Inherits System.Windows.Forms.Form
@@ -352,7 +352,7 @@ Partial Public Class Planche
                 Refresh()
             End If
             If Cercle1.Visible Then
-                A = Cercle1.Upoint(Point1.Coor)
+                A = Cercle1.AlphaPoint(Point1.Coor)
                 ' The arc is cut at angle A into [Alpha0, A] and [A, Alpha1], which keeps style,
                 ' colour, width, centre and radius.
                 If A > Cercle1.Alpha0 And A < Cercle1.Alpha1 Then
@@ -389,7 +389,7 @@ Partial Public Class Planche
             ' A Bézier is first turned into a JaltaRio curve and cleared, so the next block splits
             ' it. These two blocks must stay in this order.
             If Bézier1.Visible Then
-                CourbeLT1 = Bézier1.JaltaRio
+                CourbeLT1 = Bézier1.MiCô
                 CourbeLT1.Visible = True
                 Bézier1 = New Bézier
             End If

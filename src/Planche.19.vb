@@ -1,6 +1,4 @@
-Imports Outils.Interface_Graphique
 Imports System.Math
-Imports Microsoft.VisualBasic.Compatibility
 Imports Microsoft.VisualBasic.DateAndTime
 Imports Microsoft.win32
 
@@ -176,7 +174,7 @@ Partial Public Class Planche
                         Case "Vallevo.ModuleGéométrie+Cercle"
                             Dim C3 As Cercle = Symbole1.LienRéférent(3)
                             Dim C3H As Coordonnées = New Coordonnées(H, V, Dessin1.Profondeur)
-                            Dim Alph As Double = C3.Alpha(C3H)
+                            Dim Alph As Double = C3.AlphaPoint(C3H)
                             ' The point snaps only when the cursor's angle lies strictly between
                             ' Alpha0 and Alpha1, in either order. Outside the arc, or exactly on
                             ' an end, the link keeps its previous point but is still redrawn.
@@ -204,7 +202,7 @@ Partial Public Class Planche
                         Case "Vallevo.ModuleGéométrie+Cercle"
                             Dim C3 As Cercle = Symbole1.LienPrincipal(3)
                             Dim C3H As Coordonnées = New Coordonnées(H, V, Dessin1.Profondeur)
-                            Dim Alph As Double = C3.Alpha(C3H)
+                            Dim Alph As Double = C3.AlphaPoint(C3H)
                             If (Alph > C3.Alpha0 And Alph < C3.Alpha1) Or (Alph > C3.Alpha1 And Alph < C3.Alpha0) Then
                                 C3H = C3.PointAlpha(Alph)
                                 Symbole1.LienPrincipal.Remove(4)

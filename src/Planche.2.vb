@@ -1,4 +1,3 @@
-Imports Microsoft.VisualBasic.Compatibility
 
 Partial Public Class Planche
     Inherits System.Windows.Forms.Form

@@ -168,7 +168,7 @@ Sortie:
         If Defpoint(X, Y, Z, H, V) Then
             ' The picked point is reduced to an angle with Cercle1.Alpha. Only the start angle
             ' changes, while the centre and radius stay the same.
-            Cercle1.Alpha0 = Cercle1.Alpha(New Coordonnées(X, Y, Z))
+            Cercle1.Alpha0 = Cercle1.AlphaPoint(New Coordonnées(X, Y, Z))
             Cercle1.Valider(36)
             'Oublier toutes les sélections
             EntitésSélectionnées = New Collection
@@ -191,7 +191,7 @@ Sortie:
     Private Sub EditerExtrémitéCercle(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
         If Defpoint(X, Y, Z, H, V) Then
             ' Only the end angle changes, in the same way as for the origin.
-            Cercle1.Alpha1 = Cercle1.Alpha(New Coordonnées(X, Y, Z))
+            Cercle1.Alpha1 = Cercle1.AlphaPoint(New Coordonnées(X, Y, Z))
             Cercle1.Valider(36)
             'Oublier toutes les sélections
             EntitésSélectionnées = New Collection

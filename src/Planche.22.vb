@@ -1,7 +1,5 @@
 Imports Vallevo.ModuleGéométrie
 Imports Vallevo.ModuleGlobal
-Imports Vallevo.ModuleTrigo
-Imports Vallevo.ModuleDialogue
 Imports System.Math
 Imports System.Runtime.InteropServices
 Imports System.IO.File

@@ -1,7 +1,5 @@
-Imports MConversion
 Imports System.Math
 Imports System.Convert
-Imports MTGEO
 
 Partial Public Class Planche
     Inherits System.Windows.Forms.Form
@@ -351,6 +349,7 @@ Partial Public Class Planche
         Dim C, D As ModuleGéométrie.Droite
         Dim Longueur, CG_X, CG_Y As Double
         Dim Q, Secteur As Double
+        Dim L As Integer
         Dim PG As ModuleGéométrie.Coordonnées
         Dim Tab() As ModuleGéométrie.Coordonnées
         PG = New ModuleGéométrie.Coordonnées

@@ -152,7 +152,7 @@ Partial Public Class Planche
         Me.MnuModifCercleFermé = New System.Windows.Forms.MenuItem
         Me.MnuModifCercleComplément = New System.Windows.Forms.MenuItem
         Me.MnuModifCercleCouleur = New System.Windows.Forms.MenuItem
-        Me.MenuModifCourbeJaltaRio = New System.Windows.Forms.ContextMenu
+        Me.MenuModifCourbeMiCô = New System.Windows.Forms.ContextMenu
         Me.MnuModifMiCôChanger = New System.Windows.Forms.MenuItem
         Me.MnuModifMiCôInverser = New System.Windows.Forms.MenuItem
         Me.MnuModifMicoCouleur = New System.Windows.Forms.MenuItem
@@ -909,9 +909,9 @@ Partial Public Class Planche
         Me.MnuModifCercleCouleur.Index = 7
         Me.MnuModifCercleCouleur.Text = "Couleur"
         '
-        'MenuModifCourbeJaltaRio
+        'MenuModifCourbeMiCô
         '
-        Me.MenuModifCourbeJaltaRio.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MnuModifMiCôChanger, Me.MnuModifMiCôInverser, Me.MnuModifMicoCouleur})
+        Me.MenuModifCourbeMiCô.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {Me.MnuModifMiCôChanger, Me.MnuModifMiCôInverser, Me.MnuModifMicoCouleur})
         '
         'MnuModifMiCôChanger
         '

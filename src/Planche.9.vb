@@ -2,7 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports System
 Imports VB = Microsoft.VisualBasic
-Imports Microsoft.VisualBasic.Compatibility
 Imports System.Drawing
 Imports System.Drawing.Printing
 Partial Public Class Planche

@@ -36,7 +36,7 @@ Partial Public Class QuatreVues
         If M = "Point" Or M = "Origine" Or M = "Extrémité" Or M = "Centre" Then
             ' Only the start angle changes. The other end keeps its angle, so only this end of the
             ' arc moves.
-            Cercle1.Alpha1 = Cercle1.Alpha(Point1.Coor)
+            Cercle1.Alpha1 = Cercle1.AlphaPoint(Point1.Coor)
             Cercle1.Valider(36)
             EntitésSélectionnées = New Collection
             Voir(Cercle1)

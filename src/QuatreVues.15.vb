@@ -87,7 +87,7 @@ Partial Public Class QuatreVues
                     Case "Editer centre"
                         EditerCentre(Nothing, 0, 0, 0)
                     Case "Remplacer Point Courbe MiCôSurf"
-                        RemplacerPointCourbeMiCo(Nothing, 0, 0, 0)
+                        RemplacerPointCourbeTalroVel(Nothing, 0, 0, 0)
                     Case "Remplacer Point Courbe Bézier"
                         RemplacerPointCourbeBézier(Nothing, 0, 0, 0)
                     Case "Courbe hélice"
@@ -153,7 +153,7 @@ Partial Public Class QuatreVues
                                 MsgBox("Le lieu des points de passage n'est pas valide", MsgBoxStyle.Information, "ATTENTION")
                             End If
                         Else
-                            CourbeCôme(Nothing, 0, 0, 0)
+                            CourbeDalrator(Nothing, 0, 0, 0)
                         End If
 
                     Case "Editer Courbe MiCô"

@@ -327,7 +327,7 @@ Partial Public Class QuatreVues
                                 ConsBz = Géométrie.Item(i)
                                 EnPlan = True
                                 For k = 1 To ConsBz.Taille
-                                    PtBz = Déplace(ConsBz.Item(k), Planche.Dessin1.Matrice, _
+                                    PtBz = Déplace(ConsBz.Points(k), Planche.Dessin1.Matrice, _
                                          Nothing)
                                     ' A single control point off the sheet plane by more than 1e-6
                                     ' makes the whole curve count as unused here.

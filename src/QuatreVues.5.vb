@@ -1,6 +1,5 @@
 Option Strict Off
 Option Explicit On
-Imports Microsoft.VisualBasic.Compatibility
 Partial Public Class QuatreVues
     Inherits System.Windows.Forms.Form
     '==========================================================================================

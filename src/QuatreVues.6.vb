@@ -37,7 +37,7 @@ Partial Public Class QuatreVues
             Case "Courbe de Bézier"
                 Bézier1 = Géométrie.Item(Rep) : ii = 0 : DrTang = New Droite
                 Do
-                    ii += 1 : DrTang.Pt0 = Bézier1.Item(ii) : DrTang.Pt1 = Bézier1.Item(ii + 1)
+                    ii += 1 : DrTang.Pt0 = Bézier1.Points(ii) : DrTang.Pt1 = Bézier1.Points(ii + 1)
                     u = DrTang.Upoint(Où)
                 Loop Until ii = Bézier1.NbPoints - 1 Or (u >= 0 And u <= 1)
                 ObjEntrant = New Vecteur(DrTang.Pt0, DrTang.Pt1) : Tangente = ObjEntrant : With Droite1

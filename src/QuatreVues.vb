@@ -1,5 +1,4 @@
 Imports System.Math
-Imports Microsoft.VisualBasic.Compatibility
 Partial Public Class QuatreVues
     Inherits System.Windows.Forms.Form
 
@@ -66,6 +65,9 @@ Partial Public Class QuatreVues
     ''' </summary>
     Private Iédit As Integer '# d'objet de la collection édité par sa boîte de dialogue à l'arrivée en mode Mise à jour
     Private Construction As New Collection 'Objets mis en construction
+    Private ObjMoul As Object 'Chemin de la moulure en attente du profil
+    Private ObjCréé As Object
+    Private TypeMoul As String
     ''' <summary>
     ''' Public, so code outside the form can read and set it directly.
     ''' </summary>

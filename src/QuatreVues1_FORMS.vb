@@ -66,7 +66,7 @@ Partial Public Class QuatreVues
                 Point1 = Nothing : Point2 = Nothing : Droite1 = Nothing
             End If
             If Cercle1.Visible Then
-                Point2 = New Point3D(Cercle1.PointAlpha(Cercle1.ProjAngle(Point1.Coor)))
+                Point2 = New Point3D(Cercle1.PointAlpha(Cercle1.AlphaPoint(Point1.Coor)))
                 Géométrie.Add(Point2)
                 PetitPoucet()
                 Me.Refresh()

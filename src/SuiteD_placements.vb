@@ -48,7 +48,7 @@ Public Class SuiteDéplacements
         ByVal sender As System.Object, _
         ByVal e As System.EventArgs) _
     Handles Button2.Click
-        Dim Repë As Repère
+        Dim Repë As Coordonnées
         Dim Oë As New Coordonnées(0, 0, 0)
         Dim Déplt As Déplacement
         Dim MatDepTemp(2, 2) As Double

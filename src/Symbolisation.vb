@@ -89,7 +89,7 @@ Public Class Symbolisation
         If Stylo.Width >= Largeur Then Exit Sub
         ' Radians become degrees, and both angles are negated so the sweep keeps its direction on
         ' the flipped Y axis: Alpha0 = 0 and Alpha1 = π/2 give start 0 and sweep -90.
-        Graphique.DrawArc(Stylo, Xa, Ya, Largeur, Hauteur, -Arc.Alpha0 * 180 / Math.PI, -(Arc.Alpha1 - Arc.Alpha0) * 180 / Math.PI)
+        Graphique.DrawArc(Stylo, Xa, Ya, Largeur, Hauteur, CSng(-Arc.Alpha0 * 180 / Math.PI), CSng(-(Arc.Alpha1 - Arc.Alpha0) * 180 / Math.PI))
     End Sub
 
     'Procédure de Dessin de Courbe LT en 2D

@@ -317,7 +317,7 @@ Public Class Vue
         For I = 0 To UBound(Pos) 'extraction des coordonnées X et Y du 3è vecteur Coordonnées
             ' Courbe and Réseau are read from index 1, so Pos(I) holds item I + 1. DrawLines needs
             ' at least two points, so Taille must be 2 or more.
-            Pa = Déplace(Bzr.Courbe(I + 1), Matrice, Nothing)
+            Pa = Déplace(Bzr.Points(I + 1), Matrice, Nothing)
             X = H0 + Pa.X * Echelle
             Y = PictureBox1.Height - (V0 + Pa.Y * Echelle)
             Pos(I) = New PointF(X, Y)
