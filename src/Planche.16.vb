@@ -47,7 +47,7 @@ Partial Public Class Planche
 		HelpProvider1.SetHelpKeyword(Me,"Limiter")
 		AfficheInfoBulle("LIMITER: Sélectionner une" & Chr(13) & "droite, un cercle ou une courbe," & Chr(13) & " et un point limite")
 		Me.ContextMenu = MenuSélectionner
-		Entités = "Droite Cercle Courbe de Bézier Courbe MiCô"
+		Entités = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
 	End Sub
 	
 	Private Sub Limiter(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
@@ -83,7 +83,7 @@ Partial Public Class Planche
             Case "Courbe de Bézier"
                 Bézier1 = CType(Géométrie.Item(Rep), Bézier) : Voir(Bézier1)
                 RepLim = Rep : PtLim = Où
-            Case "Courbe MiCô"
+            Case "Courbe JaltaRio"
                 CourbeLT1 = CType(Géométrie.Item(Rep), CourbeLT) : Voir(CourbeLT1)
                 RepLim = Rep : PtLim = Où
         End Select
@@ -140,7 +140,7 @@ Partial Public Class Planche
 		HelpProvider1.SetHelpKeyword(Me,"Raccorder")
 		AfficheInfoBulle("RACCORDER: Sélectionner des" & Chr(13) & "droites, cercles ou courbes," & Chr(13) & " à raccorder par un rayon")
 		Me.ContextMenu = MenuSélectionner
-		Entités = "Droite Cercle Courbe de Bézier Courbe MiCô"
+		Entités = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
 	End Sub
 	
 	Private Sub Raccorder(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)

@@ -318,7 +318,7 @@ Partial Public Class Planche
         HelpProvider1.SetHelpKeyword(Me, "Editer un élément graphique en 2D")
         AfficheInfoBulle("EDITER: Sélectionner" & Chr(13) & "Une roite, un cercle, une courbe," & Chr(13) & "une cote, un texte, une zone ou" & Chr(13) & "un symbole")
         Me.ContextMenu = MenuSélectionner
-        Entités = "Point Droite Courbe de Bézier Courbe MiCô Cercle Cote Texte Zone Symbole"
+        Entités = "Point Droite Courbe de Bézier Courbe JaltaRio Cercle Cote Texte Zone Symbole"
     End Sub
 
 #End Region

@@ -28,11 +28,11 @@ Partial Public Class Planche
         End If
         ' Any other entity name matches no case and leaves the editor state unchanged.
         Select Case Entité
-            Case "Courbe MiCô"
+            Case "Courbe JaltaRio"
                 Voir(Géométrie(Iédit))
                 CourbeLT1 = New CourbeLT(Géométrie(Iédit))
                 CourbeLT1.Couleur = Géométrie(Iédit).Couleur
-                Mode = "Editer Courbe MiCô"
+                Mode = "Editer Courbe JaltaRio"
                 Me.ContextMenu = MenuModifCourbeMiCô
                 AfficheInfoBulle("Sélectionner un élément de la courbe à modifier" & vbCr & _
                     "Shift = valeurs numériques" & vbCr & "Click droit = menu")

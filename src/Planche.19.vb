@@ -278,7 +278,7 @@ Partial Public Class Planche
         Select Case Mode
             Case "Editer Droite Down" : Mode = "Editer Droite"
             Case "Editer Cercle Down" : Mode = "Editer Cercle"
-            Case "Editer Courbe LT Down" : Mode = "Editer Courbe MiCô"
+            Case "Editer Courbe LT Down" : Mode = "Editer Courbe JaltaRio"
             Case "Editer Bézier Down" : Mode = "Editer Courbe Bézier"
 
             Case "Edit lien référent" : Mode = "Symbole"

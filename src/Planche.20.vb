@@ -405,7 +405,7 @@ Sortie:
     Private Sub MnuModifMiCôChanger_Click(ByVal sender As Object, ByVal e As System.EventArgs) _
     Handles MnuModifMiCôChanger.Click
         'Nom du mode de dessin
-        Mode = "Remplacer Point Courbe MiCô"
+        Mode = "Remplacer Point Courbe JaltaRio"
         'Afficher le mode de dessin dans la barre de status
         AfficheInfoBulle("Sélectionner un point" & vbCr & "Pour remplacer le point N°" & IdEdit)
         Me.HelpProvider1.SetHelpKeyword(Me, "Modifier un point du lieu sur une courbe en 2D")
@@ -426,7 +426,7 @@ Sortie:
         'Oublier toutes les sélections
         EntitésSélectionnées = New Collection
         Voir(CourbeLT1)
-        Mode = "Editer Courbe MiCô"
+        Mode = "Editer Courbe JaltaRio"
         AfficheInfoBulle("Sélectionner un élément de la courbe à modifier" & vbCr & "Shift = valeurs numériques")
         Me.HelpProvider1.SetHelpKeyword(Me, "Modifier un point du lieu sur une courbe en 2D")
 Sortie:

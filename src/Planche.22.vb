@@ -302,7 +302,7 @@ Partial Public Class Planche
     Private Sub MnuCopier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCopier.Click
         'initialisation
         MenuInitialise()
-        Entités = "Point Droite Courbe de Bézier Courbe MiCô Surface Bézier Surface MiCô Cercle Plan Zone Symbole"
+        Entités = "Point Droite Courbe de Bézier Courbe JaltaRio Surface Bézier Surface JaltaRio Cercle Plan Zone Symbole"
         Mode = "Copier"
         AfficheInfoBulle("Sélectionner un élément géométrique " + vbCr + "à copier dans un autre projet")
         HelpProvider1.SetHelpKeyword(Me, Mode)
@@ -403,7 +403,7 @@ Partial Public Class Planche
     ''' </summary>
     Private Sub Contourer()
         'sélectionner une entité  géométrique:
-        Dim Entité As String = "Droite Cercle Courbe de Bézier Courbe MiCô"
+        Dim Entité As String = "Droite Cercle Courbe de Bézier Courbe JaltaRio"
         Rep = Repère(Entité, Où, Près, Sauf, Dans)
         If Entité = "Rien" Then Exit Sub
         Voir(Géométrie(Rep))

@@ -52,7 +52,7 @@ Partial Public Class Planche
             Case "Cercle tangent 3 Droites" : Cercle3droites(D1, D2, D3)
             Case "Cercle tangent" : CercleTangent2(X, Y, Z, H, V)
             Case "Courbe de Bézier" : CourbeBézierRéseau(X, Y, Z, H, V)
-            Case "Courbe MiCô" : CourbeMiCôLieu(X, Y, Z, H, V)
+            Case "Courbe JaltaRio" : CourbeMiCôLieu(X, Y, Z, H, V)
             Case "Courbe parallèle" : CourbeParallèle(X, Y, Z, H, V)
             Case "Cote" : Cotation(X, Y, Z, H, V)
             Case "Texte" : Ecriture(X, Y, Z, H, V)
@@ -82,8 +82,8 @@ Partial Public Class Planche
             Case "Editer centre" : EditerCentre(X, Y, Z, H, V)
             Case "Editer Origine Cercle" : EditerOrigineCercle(X, Y, Z, H, V)
             Case "Editer Extrémité Cercle" : EditerExtrémitéCercle(X, Y, Z, H, V)
-            Case "Editer Courbe MiCô" : EditerCourbeMiCô()
-            Case "Remplacer Point Courbe MiCô" : RemplacerPointCourbeMiCo(X, Y, Z, H, V)
+            Case "Editer Courbe JaltaRio" : EditerCourbeMiCô()
+            Case "Remplacer Point Courbe JaltaRio" : RemplacerPointCourbeMiCo(X, Y, Z, H, V)
             Case "Editer Courbe Bézier" : EditerCourbeBézier()
             Case "Remplacer Point Courbe Bézier" : RemplacerPointCourbeBézier(X, Y, Z, H, V)
             Case "Editer texte"
@@ -149,8 +149,8 @@ Partial Public Class Planche
         'Cette fonction est rappelée pour chaque entité point
         Dim Poidet As New Coordonnées
         Defpoint = False
-        Dim AutorisationGraphique As String = "Point Origine Extrémité Centre Droite Courbe de Bézier Courbe MiCô Cercle"
-        Dim Question As String = " Origine Extrémité Centre Droite Courbe de Bézier Courbe MiCô Cercle"
+        Dim AutorisationGraphique As String = "Point Origine Extrémité Centre Droite Courbe de Bézier Courbe JaltaRio Cercle"
+        Dim Question As String = " Origine Extrémité Centre Droite Courbe de Bézier Courbe JaltaRio Cercle"
         Dim Msg As String = "Position "
         'Légère simplification  du code par comparaison avec les anciennes versions.
         'Recherche d'un rattachement à une entité géométrique de type 'AutorisationGraphique'
@@ -176,7 +176,7 @@ Partial Public Class Planche
             If AutorisationGraphique = "Droite" Then Msg = "Position du point sur la droite"
             If AutorisationGraphique = "Cercle" Then Msg = "Position sur le cercle"
             If AutorisationGraphique = "Courbe de Bézier" Then Msg = "Position du point"
-            If AutorisationGraphique = "Courbe MiCô" Then Msg = "Position du point"
+            If AutorisationGraphique = "Courbe JaltaRio" Then Msg = "Position du point"
             Pt = New Point3D(Où)
             Dim Rep2 As Integer
             'Calcul du point et recherche d'un rattachement
@@ -319,8 +319,8 @@ NumériquementIci:
         AfficheInfoBulle("Courbe de Bézier : Lieu des points du réseau")
         Me.HelpProvider1.SetHelpKeyword(Me, "Courbe de Bézier (2D)")
     End Sub
-    Private Sub MnuCourbeMiCô_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCourbeMiCô.Click
-        Mode = "Courbe MiCô"
+    Private Sub MnuCourbeMiCô_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuCourbeJaltaRio.Click
+        Mode = "Courbe JaltaRio"
         AfficheInfoBulle("Courbe : Lieu des points de passage")
         Me.HelpProvider1.SetHelpKeyword(Me, "Courbe SyveVik (2D)")
     End Sub

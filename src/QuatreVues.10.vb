@@ -19,7 +19,7 @@ Partial Public Class QuatreVues
 				Sauf.Add(Rep)
 			End If
 		Else 'on veut faire une semelle de révolution
-			Dim Genre As String = "Droite Cercle Courbe MiCô Courbe de Bézier"
+			Dim Genre As String = "Droite Cercle Courbe JaltaRio Courbe de Bézier"
 			Rep = Repère(Genre, Où, Près, Sauf, Dans)
 			Sauf = New Collection
 			' With nothing picked, the chosen axis stays, and the next click tries again for a
@@ -354,7 +354,7 @@ Partial Public Class QuatreVues
         Dim AB As Vecteur
         Dim AC As Vecteur
         Dim BC As Vecteur
-        Dim Genre As String = "Droite Cercle Courbe MiCô Courbe de Bézier"
+        Dim Genre As String = "Droite Cercle Courbe JaltaRio Courbe de Bézier"
 
         Rep = Repère(Genre, Où, Près, Nothing, Dans)
         If Genre = "Droite" Then
@@ -383,7 +383,7 @@ Partial Public Class QuatreVues
             Cercle1 = New Cercle(0, 2 * PI)
             Refresh()
         End If
-        If Genre = "Courbe MiCô" Then
+        If Genre = "Courbe JaltaRio" Then
             CourbeLT1 = CType(Géométrie.Item(Rep), CourbeLT)
             Dim n As Integer = 0
             Dim Température As New Droite(0, 1)

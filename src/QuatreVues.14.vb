@@ -53,13 +53,13 @@ Partial Public Class QuatreVues
                 HelpProvider1.SetHelpKeyword(Me, "Bouton Cercle 3D")
             Case 3
                 '** Construction d'une Courbe
-                Mode = "Courbe MiCô"
+                Mode = "Courbe JaltaRio"
                 AfficheInfoBulle(("Lieu de points définissant une courbe" ) & ControlChars.Cr & "<Return> ou <Entrée> pour valider")
                 ContextMenu = MenuCourbe
                 HelpProvider1.SetHelpKeyword(Me, "Bouton Courbe (3D)")
             Case 4
                 '** Construction d'une surface
-                Mode = "Surface MiCô"
+                Mode = "Surface JaltaRio"
                 ' A new collection for each surface, so curves from an earlier surface are not
                 ' carried over.
                 Construction = New Collection

@@ -127,7 +127,7 @@ Partial Public Class QuatreVues
                         Else
                             MsgBox("Un carreau de Bézier doit avoir plusieurs directrices", MsgBoxStyle.Information, "ATTENTION")
                         End If
-                    Case "Surface MiCô"
+                    Case "Surface JaltaRio"
                         If Surface1.Valider() Then
                             Surface1.Visible = True
                             Géométrie.Add(Surface1)
@@ -138,7 +138,7 @@ Partial Public Class QuatreVues
                             MsgBox("Erreur lors de la création de surface", MsgBoxStyle.Information, "ATTENTION")
                         End If
 
-                    Case "Courbe MiCô"
+                    Case "Courbe JaltaRio"
                         'DIVERS
                         If Not ValidX And Not ValidY And Not ValidZ Then
                             ' Tangenter must succeed before the curve is validated and stored. The
@@ -156,7 +156,7 @@ Partial Public Class QuatreVues
                             CourbeDalrator(Nothing, 0, 0, 0)
                         End If
 
-                    Case "Editer Courbe MiCô"
+                    Case "Editer Courbe JaltaRio"
                         CourbeLT1.Valider()
                         Géométrie.Remove(Iédit)
                         ' Removing the entity and inserting the edited one before the same index
@@ -219,13 +219,13 @@ Partial Public Class QuatreVues
                                 Chaine = "Courbe de Bézier"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+CourbeLT" Then
-                                Chaine = "Courbe MiCô"
+                                Chaine = "Courbe JaltaRio"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+SurfaceBézier" Then
                                 Chaine = "Surface Bézier"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+Surface" Then
-                                Chaine = "Surface MiCô"
+                                Chaine = "Surface JaltaRio"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+Plan" Then
                                 Chaine = "Plan"
@@ -271,13 +271,13 @@ Partial Public Class QuatreVues
                                 Chaine = "Courbe de Bézier"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+CourbeLT" Then
-                                Chaine = "Courbe MiCô"
+                                Chaine = "Courbe JaltaRio"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+SurfaceBézier" Then
                                 Chaine = "Surface Bézier"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+Surface" Then
-                                Chaine = "Surface MiCô"
+                                Chaine = "Surface JaltaRio"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+Plan" Then
                                 Chaine = "Plan"
@@ -315,13 +315,13 @@ Partial Public Class QuatreVues
                                 Chaine = "Courbe de Bézier"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+CourbeLT" Then
-                                Chaine = "Courbe MiCô"
+                                Chaine = "Courbe JaltaRio"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+SurfaceBézier" Then
                                 Chaine = "Surface Bézier"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+Surface" Then
-                                Chaine = "Surface MiCô"
+                                Chaine = "Surface JaltaRio"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+Plan" Then
                                 Chaine = "Plan"
@@ -354,13 +354,13 @@ Partial Public Class QuatreVues
                                 Chaine = "Courbe de Bézier"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+CourbeLT" Then
-                                Chaine = "Courbe MiCô"
+                                Chaine = "Courbe JaltaRio"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+SurfaceBézier" Then
                                 Chaine = "Surface Bézier"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+Surface" Then
-                                Chaine = "Surface MiCô"
+                                Chaine = "Surface JaltaRio"
                             End If
                             If Chaine = "Vallevo.ModuleGéométrie+Plan" Then
                                 Chaine = "Plan"

@@ -10,12 +10,12 @@ Partial Public Class QuatreVues
     Private Sub ContourSurface()
 
         Dim Objet, Générat As Object
-        Objet = "Surface MiCô Surface Bézier"
+        Objet = "Surface JaltaRio Surface Bézier"
         Rep = Repère(Objet, Où, Près, , Dans)
 
         ' This runs only once Repère has replaced Objet with a single type name, because the full
         ' list matches neither branch.
-        If Objet = "Surface MiCô" Then
+        If Objet = "Surface JaltaRio" Then
 
             'En attendant le formalisme OO
             Surface1 = Géométrie.Item(Rep)
@@ -113,10 +113,10 @@ Partial Public Class QuatreVues
     Private Sub Génératrices()
 
         Dim Objet, Générat As Object
-        Objet = "Surface MiCô Surface Bézier"
+        Objet = "Surface JaltaRio Surface Bézier"
         Rep = Repère(Objet, Où, Près, , Dans)
 
-        If Objet = "Surface MiCô" Then
+        If Objet = "Surface JaltaRio" Then
 
             'En attendant le formalisme OO
             Surface1 = Géométrie.Item(Rep)
@@ -177,7 +177,7 @@ Partial Public Class QuatreVues
 
         Dim Réponse As String, Objet As String
 
-        Objet = "Point Droite Courbe de Bézier Courbe MiCô Surface Bézier Surface MiCô Cercle Plan"
+        Objet = "Point Droite Courbe de Bézier Courbe JaltaRio Surface Bézier Surface JaltaRio Cercle Plan"
 
         Rep = Repère(Objet, Où, Près, , Dans)
 

@@ -45,6 +45,8 @@ Partial Public Class QuatreVues
             Case "Courbe de Bézier" : Call CourbeBézier(Vue, X, Y, Z)
             Case "Courbe JaltaRio" : Call CourbeDalrator(Vue, X, Y, Z)
             Case "Courbe intersection" : Call CourbesIntersection()
+            Case "Iso U" : Call CourbeIsoU()
+            Case "Iso V" : Call CourbeIsoV()
             Case "Courbe hélice" : Call CourbeHélice(Vue, X, Y, Z)
             Case "contour surface" : Call ContourSurface()
             Case "génératrices surface" : Call Génératrices()

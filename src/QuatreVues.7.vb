@@ -8,7 +8,7 @@ Partial Public Class QuatreVues
     Private Sub SurfaceCôme()
         Dim Cmd As String
 
-        Cmd = "Courbe MiCô Courbe de Bézier Droite Cercle"
+        Cmd = "Courbe JaltaRio Courbe de Bézier Droite Cercle"
         Rep = Repère(Cmd, Où, Près, , Dans)
         Select Case Cmd
             Case "Rien"
