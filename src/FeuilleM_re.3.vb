@@ -139,9 +139,9 @@ partial Public Class FeuilleMère
     ' These Taille points are read back into Lieu by LireBézier.
     Write(FF, Cbz.Taille)
     For I1 = 1 To Cbz.Taille
-      Write(FF, Cbz.PointAt(I1).X)
-      Write(FF, Cbz.PointAt(I1).Y)
-      Write(FF, Cbz.PointAt(I1).Z)
+      Write(FF, Cbz.Points(I1).X)
+      Write(FF, Cbz.Points(I1).Y)
+      Write(FF, Cbz.Points(I1).Z)
     Next
     Write(FF, Cbz.Couleur.ToArgb)
     EcrireStyle(FF, Cbz.Style)
@@ -298,6 +298,71 @@ partial Public Class FeuilleMère
     EcrireStyle(FF, Car.StyleIsos)
     Write(FF, Car.Largeur)
     Write(FF, Car.Visible)
+  End Sub
+
+  ''' <summary>
+  ''' Writes the upper bound of the dash pattern, then each value. A pattern that is Nothing (the
+  ''' continuous style) is written as -1 with no values.
+  ''' </summary>
+  Private Sub EcrireStyle(ByVal FF As Integer, ByVal Style() As Single)
+    Dim I1 As Integer
+    If Style Is Nothing Then
+      Write(FF, -1)
+    Else
+      Write(FF, UBound(Style))
+      For I1 = 0 To UBound(Style)
+        Write(FF, Style(I1))
+      Next
+    End If
+  End Sub
+
+  Private Sub LireStyle(ByVal FF As Integer, ByRef Style() As Single)
+    Dim N As Integer, I1 As Integer
+    Input(FF, N)
+    If N = -1 Then
+      Style = Nothing
+    Else
+      ReDim Style(N)
+      For I1 = 0 To N
+        Input(FF, Style(I1))
+      Next
+    End If
+  End Sub
+
+  ''' <summary>
+  ''' Writes both upper bounds, then the values row by row. A matrix that is Nothing is written
+  ''' as -1, -1 with no values.
+  ''' </summary>
+  Private Sub EcrireMatrice(ByVal FF As Integer, ByVal Matrice(,) As Double)
+    Dim I1 As Integer, I2 As Integer
+    If Matrice Is Nothing Then
+      Write(FF, -1)
+      Write(FF, -1)
+    Else
+      Write(FF, UBound(Matrice, 1))
+      Write(FF, UBound(Matrice, 2))
+      For I1 = 0 To UBound(Matrice, 1)
+        For I2 = 0 To UBound(Matrice, 2)
+          Write(FF, Matrice(I1, I2))
+        Next
+      Next
+    End If
+  End Sub
+
+  Private Sub LireMatrice(ByVal FF As Integer, ByRef Matrice(,) As Double)
+    Dim N1 As Integer, N2 As Integer, I1 As Integer, I2 As Integer
+    Input(FF, N1)
+    Input(FF, N2)
+    If N1 = -1 Then
+      Matrice = Nothing
+    Else
+      ReDim Matrice(N1, N2)
+      For I1 = 0 To N1
+        For I2 = 0 To N2
+          Input(FF, Matrice(I1, I2))
+        Next
+      Next
+    End If
   End Sub
 
 #End Region

@@ -256,6 +256,27 @@ Partial Public Class FeuilleMère
         EcrirePolice(FF, Txt.Police)
         Write(FF, Txt.Alignement)
     End Sub
+    ''' <summary>
+    ''' Reads the fields in the order EcrireTexte writes them.
+    ''' </summary>
+    Private Function LireTexte(ByVal FF As Integer) As ModuleGéométrie.Texte
+        Dim nCoul As Integer
+        Dim Txt As ModuleGéométrie.Texte
+
+        Input(FF, Txt.Position.X)
+        Input(FF, Txt.Position.Y)
+        Input(FF, Txt.Position.Z)
+        Input(FF, Txt.Chaine)
+        Input(FF, nCoul)
+        Txt.Couleur = Color.FromArgb(nCoul)
+        If nCoul = -16777216 Then Txt.Couleur = Color.Black
+        Input(FF, Txt.Visible)
+        Input(FF, Txt.Tag)
+        Txt.Police = LirePolice(FF)
+        Input(FF, Txt.Alignement)
+
+        Return Txt
+    End Function
     Private Sub EcrireZone(ByVal FF As Integer, ByVal Zon As ModuleGéométrie.Zone)
         Dim pnt As Object
         ' A zone with no contour is written with a count of 0, so a count always comes before the
@@ -271,4 +292,187 @@ Partial Public Class FeuilleMère
         Write(FF, Zon.Visible)
         Write(FF, Zon.Transparence)
     End Sub
+    ''' <summary>
+    ''' Reads the fields in the order EcrireZone writes them. The contour is always a new
+    ''' collection, empty when the count is 0.
+    ''' </summary>
+    Private Function LireZone(ByVal FF As Integer) As ModuleGéométrie.Zone
+        Dim nCoul, I, nCount As Integer
+        Dim Zon As ModuleGéométrie.Zone
+
+        Input(FF, nCount)
+        Zon.Contour = New Collection
+        For I = 1 To nCount
+            Zon.Contour.Add(LirePoint(FF))
+        Next
+        Input(FF, nCoul)
+        Zon.Couleur = Color.FromArgb(nCoul)
+        If nCoul = -16777216 Then Zon.Couleur = Color.Black
+        Input(FF, Zon.Tag)
+        Input(FF, Zon.Visible)
+        Input(FF, Zon.Transparence)
+
+        Return Zon
+    End Function
+    ''' <summary>
+    ''' Writes the plain fields first, then the four lists Géométrie, Ecritures, LienPrincipal and
+    ''' LienRéférent. Each list is its count (-1 when Nothing) followed, for each item, by its
+    ''' type name and its data, as EcrireSurface does for the generators.
+    ''' </summary>
+    Private Sub EcrireSymbole(ByVal FF As Integer, ByVal Smb As ModuleGéométrie.Symbole)
+        Dim Liste As Collection
+        Dim objct As Object
+        Dim Crd As Coordonnées
+
+        Write(FF, Smb.Nom)
+        Write(FF, Smb.Tag)
+        Write(FF, Smb.HVA)
+        Write(FF, Smb.Orientation)
+        Write(FF, Smb.Position.X)
+        Write(FF, Smb.Position.Y)
+        Write(FF, Smb.Position.Z)
+        Write(FF, Smb.Xmin)
+        Write(FF, Smb.Xmax)
+        Write(FF, Smb.Ymin)
+        Write(FF, Smb.Ymax)
+        Write(FF, Smb.Couleur.ToArgb)
+        Write(FF, Smb.Visible)
+
+        For Each Liste In New Collection() {Smb.Géométrie, Smb.Ecritures, Smb.LienPrincipal, Smb.LienRéférent}
+            If Liste Is Nothing Then
+                Write(FF, -1)
+            Else
+                Write(FF, Liste.Count)
+                For Each objct In Liste
+                    Write(FF, objct.GetType.ToString)
+                    Select Case objct.GetType.ToString
+                        Case "System.Boolean" : Write(FF, CBool(objct))
+                        Case "Vallevo.ModuleGéométrie+Coordonnées"
+                            Crd = objct
+                            Write(FF, Crd.X)
+                            Write(FF, Crd.Y)
+                            Write(FF, Crd.Z)
+                        Case "Vallevo.ModuleGéométrie+Droite" : EcrireDroite(FF, objct)
+                        Case "Vallevo.ModuleGéométrie+Cercle" : EcrireCercle(FF, objct)
+                        Case "Vallevo.ModuleGéométrie+CourbeLT" : EcrireCourbeLT(FF, objct)
+                        Case "Vallevo.ModuleGéométrie+Zone" : EcrireZone(FF, objct)
+                        Case "Vallevo.ModuleGéométrie+Texte" : EcrireTexte(FF, objct)
+                    End Select
+                Next
+            End If
+        Next
+    End Sub
+    ''' <summary>
+    ''' Reads the fields in the order EcrireSymbole writes them. A list saved with a count of -1
+    ''' stays Nothing.
+    ''' </summary>
+    Private Function LireSymbole(ByVal FF As Integer) As ModuleGéométrie.Symbole
+        Dim nCoul, I, J, nCount As Integer
+        Dim Type As String
+        Dim Drapeau As Boolean
+        Dim X, Y, Z As Double
+        Dim Listes(3) As Collection
+        Dim Smb As ModuleGéométrie.Symbole
+
+        Input(FF, Smb.Nom)
+        Input(FF, Smb.Tag)
+        Input(FF, Smb.HVA)
+        Input(FF, Smb.Orientation)
+        Input(FF, Smb.Position.X)
+        Input(FF, Smb.Position.Y)
+        Input(FF, Smb.Position.Z)
+        Input(FF, Smb.Xmin)
+        Input(FF, Smb.Xmax)
+        Input(FF, Smb.Ymin)
+        Input(FF, Smb.Ymax)
+        Input(FF, nCoul)
+        Smb.Couleur = Color.FromArgb(nCoul)
+        If nCoul = -16777216 Then Smb.Couleur = Color.Black
+        ' Color.Empty is written as 0. It is restored so that the symbol keeps drawing its shapes
+        ' in their own colours.
+        If nCoul = 0 Then Smb.Couleur = Color.Empty
+        Input(FF, Smb.Visible)
+
+        For I = 0 To 3
+            Input(FF, nCount)
+            If nCount > -1 Then
+                Listes(I) = New Collection
+                For J = 1 To nCount
+                    Input(FF, Type)
+                    Select Case Type
+                        Case "System.Boolean"
+                            Input(FF, Drapeau)
+                            Listes(I).Add(Drapeau)
+                        Case "Vallevo.ModuleGéométrie+Coordonnées"
+                            Input(FF, X)
+                            Input(FF, Y)
+                            Input(FF, Z)
+                            Listes(I).Add(New Coordonnées(X, Y, Z))
+                        Case "Vallevo.ModuleGéométrie+Droite" : Listes(I).Add(LireDroite(FF))
+                        Case "Vallevo.ModuleGéométrie+Cercle" : Listes(I).Add(LireCercle(FF))
+                        Case "Vallevo.ModuleGéométrie+CourbeLT" : Listes(I).Add(LireCourbeLT(FF))
+                        Case "Vallevo.ModuleGéométrie+Zone" : Listes(I).Add(LireZone(FF))
+                        Case "Vallevo.ModuleGéométrie+Texte" : Listes(I).Add(LireTexte(FF))
+                    End Select
+                Next
+            End If
+        Next
+        Smb.Géométrie = Listes(0)
+        Smb.Ecritures = Listes(1)
+        Smb.LienPrincipal = Listes(2)
+        Smb.LienRéférent = Listes(3)
+
+        Return Smb
+    End Function
+    Private Sub EcrirePoint(ByVal FF As Integer, ByVal Pt As Point3D)
+        Write(FF, Pt.X)
+        Write(FF, Pt.Y)
+        Write(FF, Pt.Z)
+        Write(FF, Pt.Couleur.ToArgb)
+        EcrireStyle(FF, Pt.Style)
+        Write(FF, Pt.Visible)
+    End Sub
+    ''' <summary>
+    ''' Reads the fields in the order EcrirePoint writes them.
+    ''' </summary>
+    Private Function LirePoint(ByVal FF As Integer) As Point3D
+        Dim nCoul As Integer
+        Dim Pt As Point3D
+
+        Input(FF, Pt.Coor.X)
+        Input(FF, Pt.Coor.Y)
+        Input(FF, Pt.Coor.Z)
+        Input(FF, nCoul)
+        Pt.Couleur = Color.FromArgb(nCoul)
+        If nCoul = -16777216 Then Pt.Couleur = Color.Black
+        LireStyle(FF, Pt.Style)
+        Input(FF, Pt.Visible)
+
+        Return Pt
+    End Function
+    ''' <summary>
+    ''' Writes the font name, its size in points and its style. A missing font is written as an
+    ''' empty name alone.
+    ''' </summary>
+    Private Sub EcrirePolice(ByVal FF As Integer, ByVal Police As Font)
+        If Police Is Nothing Then
+            Write(FF, "")
+        Else
+            Write(FF, Police.Name)
+            Write(FF, Police.SizeInPoints)
+            Write(FF, CInt(Police.Style))
+        End If
+    End Sub
+    Private Function LirePolice(ByVal FF As Integer) As Font
+        Dim Nom As String
+        Dim Taille As Single
+        Dim nStyle As Integer
+
+        Input(FF, Nom)
+        If Nom = "" Then Return Nothing
+        Input(FF, Taille)
+        Input(FF, nStyle)
+
+        Return New Font(Nom, Taille, CType(nStyle, FontStyle))
+    End Function
 End Class

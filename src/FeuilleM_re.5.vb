@@ -4,6 +4,17 @@ Imports VB = Microsoft.VisualBasic
 Partial Public Class FeuilleMère
     Inherits System.Windows.Forms.Form
 
+    Private Sub EcrireQuatreVues3D(ByVal FF As Integer, ByVal Vues As QuatreVues)
+        ' Same order as LireQuatreVues3D: F, G, D, P, each as its matrix then its depth.
+        EcrireMatrice(FF, Vues.VueF.Matrice)
+        Write(FF, Vues.VueF.Profondeur)
+        EcrireMatrice(FF, Vues.VueG.Matrice)
+        Write(FF, Vues.VueG.Profondeur)
+        EcrireMatrice(FF, Vues.VueD.Matrice)
+        Write(FF, Vues.VueD.Profondeur)
+        EcrireMatrice(FF, Vues.VueP.Matrice)
+        Write(FF, Vues.VueP.Profondeur)
+    End Sub
     Private Function LireQuatreVues3D(ByVal FF As Integer) As QuatreVues
         LireQuatreVues3D = New QuatreVues
         ' The four views are read in the order F, G, D, P, each as a matrix followed by its depth,
@@ -51,6 +62,9 @@ Partial Public Class FeuilleMère
         Input(FF, LirePlanche.Dessin1.VoirBordure)
         Input(FF, LirePlanche.Tag)
     End Function
+    Private Sub LireMiCôPlan3(ByVal FF As Integer)
+        MsgBox("Ce fichier est enregistré dans un ancien format qui n' est pas lu par cette version.", 16, "ERREUR")
+    End Sub
     Private Sub MnuFichierOuvrir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFichierOuvrir.Click
         HelpProvider1.SetHelpKeyword(Me, "Ouvrir")  'Aide contextuelle
         Dim b As MsgBoxResult
