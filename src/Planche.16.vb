@@ -184,10 +184,11 @@ Partial Public Class Planche
             End If
             ErrMess.Dispose()
             Dim o1, o2 As Object 'Object
-            ' Each element is offset by the radius toward its pick point. The intersection of the
-            ' two offsets becomes the centre of the joining arc.
-            o1 = Elément1.Parallèle(Rayon1, Elem1Pt, Dessin1)
-            o2 = Elément2.Parallèle(Rayon1, Elem2Pt, Dessin1)
+            ' Each element is offset by the radius toward the other one's pick point (a pick point
+            ' lies on its own element). The intersection of the two offsets becomes the centre of
+            ' the joining arc.
+            o1 = Elément1.Parallèle(Rayon1, Elem2Pt, Dessin1)
+            o2 = Elément2.Parallèle(Rayon1, Elem1Pt, Dessin1)
             Dim PointIntersection As Coordonnées
             ' The midpoint of the two pick points is passed to Intersection as the reference
             ' point.
