@@ -417,11 +417,11 @@ Partial Public Class Planche
                     CourbeLT12.Lieu.Add(CourbeLT1(1))
                     CourbeLT11.Tangenter()
 
-                    ' Each half is refined until it holds at least four times as many Lieu points
+                    ' Each half is thinned until it holds at most four times as many Lieu points
                     ' as the source curve, so the pieces keep a comparable density.
                     Do
                         CourbeLT11.Approximer()
-                    Loop While CourbeLT11.Lieu.Count < CourbeLT1.Lieu.Count * 4
+                    Loop While CourbeLT11.Lieu.Count > CourbeLT1.Lieu.Count * 4
 
                     CourbeLT11.Valider()
                     CourbeLT11.Style = CourbeLT1.Style
@@ -433,7 +433,7 @@ Partial Public Class Planche
 
                     Do
                         CourbeLT12.Approximer()
-                    Loop While CourbeLT12.Lieu.Count < CourbeLT1.Lieu.Count * 4
+                    Loop While CourbeLT12.Lieu.Count > CourbeLT1.Lieu.Count * 4
 
                     CourbeLT12.Valider()
                     CourbeLT12.Style = CourbeLT1.Style
