@@ -348,6 +348,7 @@ Partial Public Class Planche
 
             Géométrie.Add(TypeGéométrie)
         Next
+        PetitPoucet()
         ' A paste empties the buffer and disables the menu, so the same elements cannot be pasted
         ' a second time.
         ElémentsCopiés = New Collection
