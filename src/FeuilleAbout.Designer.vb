@@ -38,7 +38,7 @@ Partial Class FeuilleAbout
         Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 21.75!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label1.Location = New System.Drawing.Point(8, 8)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(296, 32)
+        Me.Label1.Size = New System.Drawing.Size(296, 40)
         Me.Label1.TabIndex = 0
         Me.Label1.Text = "SyveVik"
         Me.Label1.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -46,9 +46,9 @@ Partial Class FeuilleAbout
         'Label2
         '
         Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label2.Location = New System.Drawing.Point(304, 8)
+        Me.Label2.Location = New System.Drawing.Point(304, 4)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(144, 16)
+        Me.Label2.Size = New System.Drawing.Size(144, 20)
         Me.Label2.TabIndex = 1
         Me.Label2.Text = "Version 1.0.0"
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleRight
@@ -58,7 +58,7 @@ Partial Class FeuilleAbout
         Me.Label3.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Label3.Location = New System.Drawing.Point(360, 24)
         Me.Label3.Name = "Label3"
-        Me.Label3.Size = New System.Drawing.Size(88, 16)
+        Me.Label3.Size = New System.Drawing.Size(88, 20)
         Me.Label3.TabIndex = 2
         Me.Label3.Text = "2009"
         Me.Label3.TextAlign = System.Drawing.ContentAlignment.MiddleRight

@@ -339,6 +339,11 @@ Partial Public Class FeuilleMère
         HelpProvider1.HelpNamespace = ChmPath & "\Vallevo.chm" 'répertoire d'implantation du fichier d'aide spécifique textuel et graphique de l' application'
         HelpProvider1.SetHelpNavigator(Me, System.Windows.Forms.HelpNavigator.KeywordIndex)
         HelpProvider1.SetHelpKeyword(Me, "Généralités") 'Aide contextuelle
+        ' Under Mono closing the last child window raises no event on this window, so the MDI client
+        ' area tells when a child window goes (see FeuilleMère_LostFocus).
+        For Each Zone As Control In Me.Controls
+            If TypeOf Zone Is MdiClient Then AddHandler Zone.ControlRemoved, AddressOf FeuilleMère_LostFocus
+        Next
 
         ' Stored settings are read with first-run defaults: auto-load off, margin 7, empty code.
         OptionChargementInitialAutomatique = GetSetting(Appli, "Option", "OCIA", "False")
@@ -422,11 +427,13 @@ Partial Public Class FeuilleMère
     End Sub
     Private Sub FeuilleMère_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.GotFocus
         ' The context menu is attached only while the main window itself has focus. LostFocus
-        ' removes it again.
+        ' removes it again when a child window is active.
         Me.ContextMenu = MenuContextuel
     End Sub
-    Private Sub FeuilleMère_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LostFocus
-        Me.ContextMenu = Nothing
+    Private Sub FeuilleMère_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LostFocus, Me.MdiChildActivate
+        ' Under Mono the focus goes to the MDI client area rather than to the window itself, so the
+        ' menu stays while no child window is active and goes when one is.
+        If ActiveMdiChild Is Nothing Then Me.ContextMenu = MenuContextuel Else Me.ContextMenu = Nothing
     End Sub
     Private Sub MnuFichierRécents_Select(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFichierRécents.Select
         HelpProvider1.SetHelpKeyword(Me, "Récents") 'Aide contextuelle

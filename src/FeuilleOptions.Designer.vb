@@ -833,9 +833,9 @@ Partial Class FeuilleOptions
 		Me.BackColor = System.Drawing.SystemColors.Control
 		Me.ClientSize = New System.Drawing.Size(505, 392)
 		Me.ControlBox = False
-		Me.Controls.Add(Me.TabControl1)
 		Me.Controls.Add(Me.BoutonValider)
 		Me.Controls.Add(Me.BoutonAnnuler)
+		Me.Controls.Add(Me.TabControl1)
 		Me.DockPadding.Bottom = 30
 		Me.MaximizeBox = False
 		Me.MinimizeBox = False

@@ -57,8 +57,9 @@ Public Class FeuilleOptions
 		OptionChargementInitialAutomatique = Automatique.Checked
 
 		' Bounds and unit change the scale and framing of the views, so framing is recomputed and
-		' the active window redrawn. Vues4 is Nothing when no four-view window exists.
-		If Not Vues4 Is Nothing Then
+		' the active window redrawn. Vues4 is Nothing, or disposed once closed, when no four-view
+		' window exists.
+		If Not Vues4 Is Nothing AndAlso Not Vues4.IsDisposed Then
 			Vues4.Cadrage()
 			Fmère.ActiveMdiChild.Refresh()
 		End If
