@@ -345,8 +345,8 @@ Partial Module ModuleGéométrie
             ' The helper axis is picked by the largest component so that it differs from the
             ' normal. Vcr and Vx are then unit vectors square to the normal and to each other, and
             ' row 2 holds the unit normal read by a, b and c.
-            If Vct1.X > Vct1.Y And Vct1.X > Vct1.Z Then Vct = New Vecteur(0, 1, 0) _
-                Else If Vct1.Y > Vct1.X And Vct1.Y > Vct1.Z Then Vct = New Vecteur(0, 0, 1) _
+            If Math.Abs(Vct1.X) > Math.Abs(Vct1.Y) And Math.Abs(Vct1.X) > Math.Abs(Vct1.Z) Then Vct = New Vecteur(0, 1, 0) _
+                Else If Math.Abs(Vct1.Y) > Math.Abs(Vct1.X) And Math.Abs(Vct1.Y) > Math.Abs(Vct1.Z) Then Vct = New Vecteur(0, 0, 1) _
                     Else Vct = New Vecteur(1, 0, 0)
             Vcr = ProdVect(Vct1, Vct)
             Vcr.Longueur = 1

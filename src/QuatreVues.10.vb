@@ -333,17 +333,6 @@ Partial Public Class QuatreVues
                     Plan1 = New Plan
                     Refresh()
                 End If
-            Else
-                Plan1.Décalage.X = Point1.X
-                Plan1.Décalage.Y = Point1.Y
-                Plan1.Décalage.Z = Point1.Z
-                Plan1.Couleur = CouleurPlan
-                Plan1.Style = StyleContinu
-                Géométrie.Add(Plan1)
-                PetitPoucet()
-                Point1 = New Point3D
-                Plan1 = New Plan
-                Refresh()
             End If
         End If
         Edit.Dispose()

@@ -1,0 +1,219 @@
+Imports System.Reflection
+Imports Vallevo.ModuleGlobal
+Imports Vallevo.ModuleGéométrie
+
+''' <summary>
+''' The 3D window's construction jobs (points, lines, circles, curves, surfaces, planes), run as a
+''' user would: a construction menu item, then left clicks in the views (Vue.PictureBox1's
+''' MouseDown), Shift and Enter through the window's KeyDown, typed values in the dialogs.
+''' </summary>
+Public Class Construction3DTests
+    Private Shared ReadOnly Tol As Double = 0.000001
+
+    ''' <summary>Opens Fenêtres ▸ Espace 3D on an empty geometry in a ±100 workspace, runs body, closes it.</summary>
+    Private Shared Sub With3D(body As Action(Of QuatreVues))
+        Ui.StartMain(Sub(f)
+                         Géométrie = New Collection : Traçabilité = New Collection : PetitPoucet()
+                         Espace.Xmini = -100 : Espace.Xmaxi = 100 : Espace.Ymini = -100 : Espace.Ymaxi = 100
+                         Espace.Zmini = -100 : Espace.Zmaxi = 100 : Unité = 1
+                         Ui.ClickMenu(f, "Fenêtres", "Espace 3D")
+                         Dim q = Vues4
+                         Ui.WaitUntil(Function() q.Visible AndAlso q.IsHandleCreated)
+                         Try
+                             body(q)
+                         Finally
+                             q.Dispose()
+                         End Try
+                     End Sub)
+    End Sub
+
+    ''' <summary>Left click in view v at the pixel showing model point (x, y, z).</summary>
+    Private Shared Sub Clic(v As Vue, x As Double, y As Double, z As Double)
+        Dim p = Déplace(New Coordonnées(x, y, z), v.Matrice)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, CInt(Math.Round(p.X * Echelle + v.H0)),
+                                    CInt(Math.Round(v.PictureBox1.Height - (p.Y * Echelle + v.V0))), 0)
+        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(v.PictureBox1, {e})
+    End Sub
+
+    ''' <summary>Left click in view v on a corner of plane p's pictogram (a square of ±30 pixels in the plane).</summary>
+    Private Shared Sub ClicPlan(v As Vue, p As Plan)
+        Dim c = Déplace(New Coordonnées(30 / Echelle, 30 / Echelle, 0), p.Matrice, p.Décalage)
+        Clic(v, c.X, c.Y, c.Z)
+    End Sub
+
+    ''' <summary>Opens the item's context menu (its Popup starts a new construction) and clicks the item.</summary>
+    Private Shared Sub Choisir(item As MenuItem)
+        GetType(Menu).Assembly.GetType("System.Windows.Forms.ContextMenu").GetMethod("OnPopup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item.Parent, {EventArgs.Empty})
+        item.PerformClick()
+    End Sub
+
+    ''' <summary>A key pressed in the 3D window (its KeyDown, as KeyPreview routes it).</summary>
+    Private Shared Sub Touche(q As QuatreVues, k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(q, {New KeyEventArgs(k)})
+    End Sub
+
+    ''' <summary>Answers the next EditeurPoint with (x, y, z).</summary>
+    Private Shared Sub TaperPoint(x As Double, y As Double, z As Double)
+        Ui.OnNextModal(Sub(d)
+                           Dim ep = DirectCast(d, EditeurPoint)
+                           ep.ValX = x : ep.valY = y : ep.valZ = z
+                           Ui.ClickButton(d, "Valider")
+                       End Sub)
+    End Sub
+
+    Private Shared Sub AssertPoint(x As Double, y As Double, z As Double, c As Coordonnées, Optional tol As Double = 0.000001)
+        Assert.True(Math.Abs(c.X - x) <= tol AndAlso Math.Abs(c.Y - y) <= tol AndAlso Math.Abs(c.Z - z) <= tol,
+                    String.Format("expected ({0}, {1}, {2}), got ({3}, {4}, {5})", x, y, z, c.X, c.Y, c.Z))
+    End Sub
+
+    Private Shared Function Dernier() As Object
+        Return Géométrie(Géométrie.Count)
+    End Function
+
+    <Fact>
+    Public Sub PointPointageTakesTwoViews()
+        With3D(Sub(q)
+                   Choisir(q.MnuPointPointage)
+                   Clic(q.VueD, 20, 30, 0)
+                   Assert.Equal(0, Géométrie.Count)
+                   Clic(q.VueF, 20, 0, 40)
+                   Assert.Equal(1, Géométrie.Count)
+                   AssertPoint(20, 30, 40, Dernier().Coor, 0.5 / Echelle)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PointCoordonnéesAndShiftClick()
+        With3D(Sub(q)
+                   TaperPoint(1, 2, 3)
+                   Choisir(q.MnuCréationPointCoordonnées)
+                   AssertPoint(1, 2, 3, Dernier().Coor)
+                   Choisir(q.MnuPointPointage)
+                   TaperPoint(-4, 5, 6)
+                   Touche(q, Keys.ShiftKey Or Keys.Shift)
+                   Clic(q.VueD, 50, 50, 0)
+                   AssertPoint(-4, 5, 6, Dernier().Coor)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PointMilieuCentreExtrémité()
+        With3D(Sub(q)
+                   Dim d As New Droite(0, 1) With {.Pt0 = New Coordonnées(0, 0, 0), .Pt1 = New Coordonnées(40, 20, 60), .Visible = True}
+                   Géométrie.Add(d)
+                   Choisir(q.MnuPointMilieu)
+                   Clic(q.VueD, 10, 5, 0)
+                   AssertPoint(20, 10, 30, Dernier().Coor)
+                   Choisir(q.MnuPointExtrémité)
+                   Clic(q.VueD, 38, 19, 0)
+                   AssertPoint(40, 20, 60, Dernier().Coor)
+               End Sub)
+    End Sub
+
+    Private Shared Function Pt(x As Double, y As Double, z As Double) As Point3D
+        Return New Point3D(x, y, z)
+    End Function
+
+    Private Shared Function Seg(a As Point3D, b As Point3D) As Droite
+        Return New Droite(0, 1) With {.Pt0 = a.Coor, .Pt1 = b.Coor, .Visible = True}
+    End Function
+
+    ''' <summary>Answers the next MsgBox with OK and keeps its text in Message.</summary>
+    Private Shared Message As String
+    Private Shared Sub AttendreMessage()
+        Message = Nothing
+        Ui.OnNextModal(Sub(d)
+                           Message = CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
+                           Ui.ClickButton(d, "OK")
+                       End Sub)
+    End Sub
+
+    ''' <summary>Answers the next EditeurLongueur/EditeurValeur/EditeurAngle with n.</summary>
+    Private Shared Sub TaperNombre(n As Double)
+        Ui.OnNextModal(Sub(d)
+                           CallByName(d, "Nombre", CallType.Let, n)
+                           Ui.ClickButton(d, "Valider")
+                       End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Droite2PointsAndPointsConfondus()
+        With3D(Sub(q)
+                   Dim a = Pt(10, 10, 10), b = Pt(50, 30, 20)
+                   Géométrie.Add(a) : Géométrie.Add(b)
+                   Choisir(q.MnuCréationDroite2Points)
+                   Clic(q.VueD, 10, 10, 0) : Clic(q.VueD, 50, 30, 0)
+                   Dim d As Droite = Dernier()
+                   AssertPoint(10, 10, 10, d.Pt0) : AssertPoint(50, 30, 20, d.Pt1)
+                   AttendreMessage()
+                   Clic(q.VueD, 10, 10, 0) : Clic(q.VueD, 10, 10, 0)
+                   Assert.Contains("Points confondus", Message)
+                   Assert.Equal(3, Géométrie.Count)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DroiteParallèleEtPerpendiculaire()
+        With3D(Sub(q)
+                   Géométrie.Add(Seg(Pt(10, 20, 30), Pt(50, 20, 30))) : Géométrie.Add(Pt(30, 60, 40))
+                   Choisir(q.MnuCréationDroiteParallèle)
+                   Clic(q.VueD, 40, 20, 0) : Clic(q.VueD, 30, 60, 0)
+                   Dim d As Droite = Dernier()
+                   AssertPoint(10, 60, 40, d.Pt0) : AssertPoint(50, 60, 40, d.Pt1)
+                   Choisir(q.mnuCréationDroitePerpendiculaire)
+                   Clic(q.VueD, 40, 20, 0) : Clic(q.VueD, 30, 60, 0)
+                   d = Dernier()
+                   AssertPoint(30, 60, 40, d.Pt0) : AssertPoint(30, 20, 30, d.Pt1)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CercleAxePointEt3PointsEtConcentrique()
+        With3D(Sub(q)
+                   Géométrie.Add(Seg(Pt(20, 30, 10), Pt(20, 30, 70))) : Géométrie.Add(Pt(50, 30, 40))
+                   Choisir(q.MnuCréationCercleAxeRayon)
+                   Clic(q.VueF, 20, 0, 60) : Clic(q.VueD, 50, 30, 0)
+                   Dim c As Cercle = Dernier()
+                   AssertPoint(20, 30, 40, c.Centre.Coor) : Assert.Equal(30, c.Rayon, 6)
+                   Géométrie.Add(Pt(60, 10, 0)) : Géométrie.Add(Pt(40, 30, 0)) : Géométrie.Add(Pt(60, 50, 0))
+                   Choisir(q.MnuCréationCercle3Points)
+                   Clic(q.VueD, 60, 10, 0) : Clic(q.VueD, 40, 30, 0) : Clic(q.VueD, 60, 50, 0)
+                   c = Dernier()
+                   AssertPoint(60, 30, 0, c.Centre.Coor) : Assert.Equal(20, c.Rayon, 6)
+                   Choisir(q.MnuCréationCercleConcentrique)
+                   TaperNombre(5)
+                   Clic(q.VueD, 80, 30, 0)
+                   c = Dernier()
+                   AssertPoint(60, 30, 0, c.Centre.Coor) : Assert.Equal(5, c.Rayon, 6)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PlanDirection3PointsParallèle()
+        With3D(Sub(q)
+                   Géométrie.Add(Seg(Pt(50, 10, 20), Pt(10, 10, 20))) : Géométrie.Add(Pt(30, 60, 40))
+                   Choisir(q.MnuCréationPlanDirection)
+                   Clic(q.VueD, 40, 10, 0) : Clic(q.VueD, 30, 60, 0)
+                   Dim p As Plan = Dernier()
+                   Assert.True(p.Visible)
+                   Assert.Equal(-1, p.a, 6) : Assert.Equal(-30, p.D, 6)
+                   Assert.Equal(1, Math.Sqrt(p.Matrice(0, 0) ^ 2 + p.Matrice(0, 1) ^ 2 + p.Matrice(0, 2) ^ 2), 6)
+                   Géométrie.Add(Pt(60, 10, 5)) : Géométrie.Add(Pt(80, 10, 5)) : Géométrie.Add(Pt(60, 50, 5))
+                   Choisir(q.MnuCréationPlan3points)
+                   Clic(q.VueD, 60, 10, 0) : Clic(q.VueD, 80, 10, 0) : Clic(q.VueD, 60, 50, 0)
+                   p = Dernier()
+                   Assert.Equal(1, Math.Abs(p.c), 6) : Assert.Equal(5, p.D * p.c, 6)
+                   Choisir(q.MnuCréationPlanParallèle)
+                   ClicPlan(q.VueD, p) : Clic(q.VueD, 30, 60, 0)
+                   p = Dernier()
+                   Assert.Equal(40, p.D * p.c, 6)
+                   Dim n = Géométrie.Count
+                   Géométrie.Add(Pt(-60, -10, 5)) : Géométrie.Add(Pt(-40, -10, 5)) : Géométrie.Add(Pt(-20, -10, 5))
+                   AttendreMessage()
+                   Choisir(q.MnuCréationPlan3points)
+                   Clic(q.VueD, -60, -10, 0) : Clic(q.VueD, -40, -10, 0) : Clic(q.VueD, -20, -10, 0)
+                   Assert.Contains("alignés", Message)
+                   Assert.Equal(n + 3, Géométrie.Count)
+               End Sub)
+    End Sub
+End Class
