@@ -10,8 +10,10 @@ Partial Module ModuleGéométrie
                 Dim Srf As New Surface(New VB.Collection)
                 Dim Num As Integer
                 ' Integer conversion rounds to even, so an upper bound of 20 gives 10 curves and 5
-                ' gives 2. Num must be at least 2, or u becomes 0/0.
+                ' gives 2. Num is at least 2, or u becomes 0/0 (a surface of straight generatrices
+                ' has an upper bound of 1).
                 Num = UBound(Trame, 1) / 2
+                If Num < 2 Then Num = 2
                 Dim n As Integer
                 For n = 1 To Num
                     Dim u As Double

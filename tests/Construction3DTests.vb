@@ -216,4 +216,158 @@ Public Class Construction3DTests
                    Assert.Equal(n + 3, Géométrie.Count)
                End Sub)
     End Sub
+
+    ''' <summary>A circle of centre c and radius r in a plane parallel to XY.</summary>
+    Private Shared Function CercleXY(x As Double, y As Double, z As Double, r As Double) As Cercle
+        Dim c As New Cercle(Seg(Pt(x, y, z), Pt(x, y, z + 1)), Pt(x + r, y, z))
+        Return c
+    End Function
+
+    <Fact>
+    Public Sub PointCentreProjectionIntersectionDansPlan()
+        With3D(Sub(q)
+                   Géométrie.Add(CercleXY(40, 40, 10, 20))
+                   Choisir(q.MnuPointCentre)
+                   Clic(q.VueD, 60, 40, 0)
+                   AssertPoint(40, 40, 10, Dernier().Coor)
+                   Géométrie.Add(Seg(Pt(-60, -60, 20), Pt(-20, -60, 20))) : Géométrie.Add(Pt(-40, -30, 50))
+                   Choisir(q.MnuPointProjection)
+                   Clic(q.VueD, -40, -30, 0) : Clic(q.VueD, -30, -60, 0)
+                   AssertPoint(-40, -60, 20, Dernier().Coor)
+                   Dim pl As New Plan(New Coordonnées(-50, 50, 30), New Vecteur(0, 0, 1))
+                   Géométrie.Add(pl)
+                   Choisir(q.MnuPointDansPlan)
+                   ClicPlan(q.VueD, pl) : Clic(q.VueD, -45, 55, 0)
+                   AssertPoint(-45, 55, 30, Dernier().Coor, 0.5 / Echelle)
+                   Géométrie.Add(Seg(Pt(-70, 70, 0), Pt(-70, 70, 60)))
+                   Choisir(q.MnuPointIntersection)
+                   ClicPlan(q.VueD, pl) : Clic(q.VueF, -70, 0, 10)
+                   AssertPoint(-70, 70, 30, Dernier().Coor)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub DroiteTangenteEtIntersection()
+        With3D(Sub(q)
+                   Géométrie.Add(CercleXY(40, 40, 10, 20))
+                   Choisir(q.MnuCréationDroiteTangente)
+                   Clic(q.VueD, 60, 40, 0)
+                   Dim d As Droite = Dernier()
+                   AssertPoint(60, 40, 10, d.Pt0, 0.5 / Echelle)
+                   Assert.Equal(20, DistPP(d.Pt0, New Coordonnées(40, 40, 10)), 6)
+                   Assert.Equal(0, ProdScal(New Vecteur(d.Pt0, d.Pt1), New Vecteur(New Coordonnées(40, 40, 10), d.Pt0)), 6)
+                   Assert.Equal(0, d.Pt1.Z - d.Pt0.Z, 6)
+                   Dim p1 As New Plan(New Coordonnées(-50, -50, 30), New Vecteur(0, 0, 1))
+                   Dim p2 As New Plan(New Coordonnées(-50, -50, 30), New Vecteur(1, 0, 0))
+                   Géométrie.Add(p1) : Géométrie.Add(p2)
+                   Choisir(q.MnuCréationDroiteIntersection)
+                   ClicPlan(q.VueD, p1) : ClicPlan(q.VueG, p2)
+                   d = Dernier()
+                   Assert.Equal(-50, d.Pt0.X, 6) : Assert.Equal(30, d.Pt0.Z, 6)
+                   Assert.Equal(-50, d.Pt1.X, 6) : Assert.Equal(30, d.Pt1.Z, 6)
+                   Assert.NotEqual(d.Pt0.Y, d.Pt1.Y)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PlanDeCercleEtPerpendiculaire()
+        With3D(Sub(q)
+                   Géométrie.Add(CercleXY(40, 40, 10, 20))
+                   Choisir(q.MnuCréationPlanCercle)
+                   Clic(q.VueD, 60, 40, 0)
+                   Dim p As Plan = Dernier()
+                   Assert.Equal(1, Math.Abs(p.c), 6) : Assert.Equal(10, p.D * p.c, 6)
+                   Géométrie.Add(Seg(Pt(-60, -60, 20), Pt(-20, -60, 20)))
+                   Choisir(q.MnuCréationPlanPerpendiculaire)
+                   Clic(q.VueD, -30, -60, 0)
+                   p = Dernier()
+                   Assert.Equal(1, Math.Abs(p.a), 6) : Assert.Equal(-30, p.D * p.a, 0.6)
+                   Choisir(q.MnuCréationPlanPerpendiculaire)
+                   Clic(q.VueD, 40, 60, 0)
+                   p = Dernier()
+                   Assert.Equal(1, Math.Abs(p.a), 3) : Assert.Equal(40, p.D * p.a, 0.5)
+               End Sub)
+    End Sub
+
+    ''' <summary>Clicks toolbar button i of the 3D window (its ButtonClick).</summary>
+    Private Shared Sub Bouton(q As QuatreVues, i As Integer)
+        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(q.BarreOutils, {New ToolBarButtonClickEventArgs(q.BarreOutils.Buttons(i))})
+    End Sub
+
+    ''' <summary>A surface ruled between two segments, validated.</summary>
+    Private Shared Function Réglée(d1 As Droite, d2 As Droite) As Surface
+        Dim s As New Surface(New Collection)
+        s.Génératrices.Add(d1) : s.Génératrices.Add(d2)
+        s.Valider() : s.Visible = True
+        Return s
+    End Function
+
+    <Fact>
+    Public Sub CourbeBézierEtCourbeLieu()
+        With3D(Sub(q)
+                   Géométrie.Add(Pt(-60, -60, 0)) : Géométrie.Add(Pt(-40, -20, 10)) : Géométrie.Add(Pt(-20, -60, 20))
+                   Choisir(q.MnuCourbeBézier)
+                   Clic(q.VueD, -60, -60, 0) : Clic(q.VueD, -40, -20, 0) : Clic(q.VueD, -20, -60, 0)
+                   Touche(q, Keys.Enter)
+                   Dim b As Bézier = Dernier()
+                   Assert.Equal(3, b.Réseau.Count)
+                   AssertPoint(-40, -20, 10, b.Réseau(2)) : AssertPoint(-20, -60, 20, b.Points(b.NbPoints))
+                   For Each lancer As Action In {Sub() Choisir(q.MnuCourbeLieu), Sub() Bouton(q, 3)}
+                       lancer()
+                       Clic(q.VueD, -60, -60, 0) : Clic(q.VueD, -40, -20, 0) : Clic(q.VueD, -20, -60, 0)
+                       Touche(q, Keys.Enter)
+                       Dim c As CourbeLT = Dernier()
+                       Assert.Equal(3, c.Lieu.Count)
+                       AssertPoint(-60, -60, 0, c.Lieu(1)) : AssertPoint(-40, -20, 10, c.Lieu(2))
+                   Next
+                   Assert.Equal(6, Géométrie.Count)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CourbesIsoSectionContourGénératrices()
+        With3D(Sub(q)
+                   Dim s = Réglée(Seg(Pt(20, 20, 0), Pt(20, 20, 40)), Seg(Pt(60, 20, 0), Pt(60, 20, 40)))
+                   Géométrie.Add(s)
+                   For Each iso In {q.MnuCourbeIsoU, q.MnuCourbeIsoV}
+                       Choisir(iso)
+                       TaperNombre(0.5)
+                       Clic(q.VueF, 20, 0, 0)
+                   Next
+                   Assert.Equal(3, Géométrie.Count)
+                   Dim u As CourbeLT = Géométrie(2), v As CourbeLT = Géométrie(3)
+                   AssertPoint(20, 20, 20, u.Lieu(1)) : AssertPoint(60, 20, 20, u.Lieu(2))
+                   AssertPoint(40, 20, 0, v.Lieu(1)) : AssertPoint(40, 20, 40, v.Lieu(v.Lieu.Count))
+                   Dim pl As New Plan(New Coordonnées(-50, -50, 10), New Vecteur(0, 0, 1))
+                   Géométrie.Add(pl)
+                   Choisir(q.MnuCourbeIntersection)
+                   ClicPlan(q.VueD, pl) : Clic(q.VueF, 20, 0, 0)
+                   Dim c As CourbeLT = Dernier()
+                   AssertPoint(60, 20, 10, c.Lieu(1), 0.001) : AssertPoint(20, 20, 10, c.Lieu(c.Lieu.Count), 0.001)
+                   Dim n = Géométrie.Count
+                   Choisir(q.MnuCourbesGénératrices)
+                   Clic(q.VueF, 20, 0, 0)
+                   Assert.Equal(n + 2, Géométrie.Count)
+                   AssertPoint(60, 20, 40, CType(Dernier(), Droite).Pt1)
+                   Choisir(q.MnuCourbeContour)
+                   Clic(q.VueF, 20, 0, 0)
+                   Assert.Equal(n + 6, Géométrie.Count)
+                   c = Dernier()
+                   AssertPoint(20, 20, 0, c.Lieu(1)) : AssertPoint(60, 20, 0, c.Lieu(2))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CourbeHélice()
+        With3D(Sub(q)
+                   Géométrie.Add(Seg(Pt(20, 30, 0), Pt(20, 30, 80))) : Géométrie.Add(Pt(50, 30, 0))
+                   Choisir(q.MnuCourbeHélice)
+                   TaperNombre(10) : TaperNombre(2)
+                   Clic(q.VueF, 20, 0, 50) : Clic(q.VueD, 50, 30, 0)
+                   Dim c As CourbeLT = Dernier()
+                   Assert.Equal(25, c.Lieu.Count)
+                   AssertPoint(50, 30, 0, c.Lieu(1)) : AssertPoint(50, 30, 20, c.Lieu(25), 0.000001)
+                   AssertPoint(-10, 30, 5, c.Lieu(7), 0.000001)
+               End Sub)
+    End Sub
 End Class
