@@ -80,7 +80,7 @@ Partial Public Class QuatreVues
                 Point1 = Nothing : Point2 = Nothing : CourbeLT1 = Nothing
             End If
             If Bézier1.Visible Then
-                Point2 = New Point3D(Bézier1.PointU(Bézier1.Upoint(Point1.Coor)))
+                Point2 = New Point3D(Bézier1.ProjPoint(Point1.Coor))
                 Géométrie.Add(Point2)
                 PetitPoucet()
                 Me.Refresh()

@@ -448,6 +448,15 @@ Public Class Construction3DTests
                    Choisir(q.MnuPointProjection)
                    Clic(q.VueD, 80, 40, 0) : ClicPlan(q.VueD, pl)
                    AssertPoint(80, 40, 30, Dernier().Coor)
+                   Dim b As New Bézier(New Collection From {New Coordonnées(-80, 0, 10), New Coordonnées(-70, 60, 10), New Coordonnées(40, 0, 10)})
+                   b.Visible = True
+                   Géométrie.Add(b) : Géométrie.Add(Pt(0, 60, 30))
+                   Choisir(q.MnuPointProjection)
+                   Clic(q.VueD, 0, 60, 0) : Clic(q.VueD, -80, 0, 0)
+                   ' The foot is at least as near the point as every point drawn on the curve.
+                   Dim près = DistPP(Dernier().Coor, New Coordonnées(0, 60, 30))
+                   Assert.True(b.Lieu.Cast(Of Coordonnées).All(Function(c) près <= DistPP(c, New Coordonnées(0, 60, 30)) + 0.000001))
+                   Assert.Equal(10, Dernier().Z, 6)
                    Dim pv As New Plan(New Coordonnées(40, -50, 0), New Vecteur(1, 0, 0))
                    Géométrie.Add(pv)
                    Dim n = Géométrie.Count
