@@ -194,9 +194,9 @@ Partial Public Class QuatreVues
                     X = New ModuleGéométrie.Vecteur(.Tangentes0(1).X, .Tangentes0(1).Y, .Tangentes0(1).Z)
                     X.Longueur = 1
                     '--
-                    If X.X > X.Y And X.X > X.Z Then
+                    If Math.Abs(X.X) > Math.Abs(X.Y) And Math.Abs(X.X) > Math.Abs(X.Z) Then
                         Y = New ModuleGéométrie.Vecteur(0, 1, 0)
-                    ElseIf X.Y > X.X And X.Y > X.Z Then
+                    ElseIf Math.Abs(X.Y) > Math.Abs(X.X) And Math.Abs(X.Y) > Math.Abs(X.Z) Then
                         Y = New ModuleGéométrie.Vecteur(0, 0, 1)
                     Else
                         Y = New ModuleGéométrie.Vecteur(1, 0, 0)
@@ -306,9 +306,9 @@ Partial Public Class QuatreVues
                     X.Y = .Réseau(2).Y - .Réseau(1).Y
                     X.Z = .Réseau(2).Z - .Réseau(1).Z
                     X.Longueur = 1
-                    If X.X > X.Y And X.X > X.Z Then
+                    If Math.Abs(X.X) > Math.Abs(X.Y) And Math.Abs(X.X) > Math.Abs(X.Z) Then
                         Y = New ModuleGéométrie.Vecteur(0, 1, 0)
-                    ElseIf X.Y > X.X And X.Y > X.Z Then
+                    ElseIf Math.Abs(X.Y) > Math.Abs(X.X) And Math.Abs(X.Y) > Math.Abs(X.Z) Then
                         Y = New ModuleGéométrie.Vecteur(0, 0, 1)
                     Else
                         Y = New ModuleGéométrie.Vecteur(1, 0, 0)
