@@ -266,9 +266,9 @@ Partial Public Class QuatreVues
                         Matrice(2, 0) = Z.X
                         Matrice(2, 1) = Z.Y
                         Matrice(2, 2) = Z.Z
-                        Axe.X = ModuleGlobal.CourbeLT1.Points.Item(I).X
-                        Axe.Y = ModuleGlobal.CourbeLT1.Points.Item(I).Y
-                        Axe.Z = ModuleGlobal.CourbeLT1.Points.Item(I).Z
+                        Axe.X = ModuleGlobal.CourbeLT1.Lieu.Item(I).X
+                        Axe.Y = ModuleGlobal.CourbeLT1.Lieu.Item(I).Y
+                        Axe.Z = ModuleGlobal.CourbeLT1.Lieu.Item(I).Z
                         Obj2 = ModuleGéométrie.Monter(Obj1, Matrice, Axe)
                         ModuleGlobal.Surface1.Génératrices.Add(Obj2)
                     Next
