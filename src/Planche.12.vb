@@ -405,7 +405,7 @@ Partial Public Class Planche
                         "C'est la couleur du fond", MsgBoxStyle.Information, "ATTENTION") : Exit Sub
             Else
                 CouleurParDéfaut = ColorDialog1.Color
-                If 255 - Texte1.Couleur.R + (255 - Texte1.Couleur.G) + (255 - Texte1.Couleur.B) < 256 Then
+                If 255 - CouleurParDéfaut.R + (255 - CouleurParDéfaut.G) + (255 - CouleurParDéfaut.B) < 256 Then
                     MsgBox("Cette couleur claire n'est pas très adaptée pour un dessin sur fond blanc", _
                                             MsgBoxStyle.Information, "ATTENTION")
                 End If

@@ -156,6 +156,14 @@ Partial Public Class Planche
         Cote1.PointCote = New Point3D(H, V, Me.Dessin1.Profondeur)
         ' The label is placed on the dimension point itself.
         Cote1.PointTexte = Cote1.PointCote
+        ' PointCote chooses the angle's sector, so the angle is measured again in that sector.
+        If Cote1.Type = 32 Or Cote1.Type = 33 Then
+            Dim PtInt As Coordonnées = IntersectionDroites2D(Cote1.DroiteA, Cote1.DroiteB)
+            Dim Vect1 As New Vecteur(PtInt, IntersectionDroites2D(DroitePara(Cote1.DroiteA, Cote1.PointCote), Cote1.DroiteB))
+            Dim Vect2 As New Vecteur(PtInt, IntersectionDroites2D(DroitePara(Cote1.DroiteB, Cote1.PointCote), Cote1.DroiteA))
+            Cote1.Valeur = 180 * Math.Acos(ProdScal(Vect1, Vect2) / (Vect1.Longueur * Vect2.Longueur)) / Math.PI
+            If Cote1.Type = 33 Then Cote1.Valeur = 360.0 - Cote1.Valeur
+        End If
         EntitésSélectionnées = New Collection : Voir(Cote1)
     End Sub
 

@@ -317,9 +317,10 @@ Partial Public Class Planche
             Cote1.Text = Strings.Left(Cote1.Text, InStr(Cote1.Text, "absolu") - 1)
         Else
             MnuCoteAbsolu.Checked = True
-            ' An empty Text gets the formatted value first, so the suffix follows a number.
-            ' Unchecking afterwards leaves that number as explicit text, not an empty string.
-            If Cote1.Text = "" Then Cote1.Text = Format(Cote1.Valeur, Cote1.Format)
+            ' An empty Text gets the formatted value first (a length in the sheet's unit, as it
+            ' is drawn), so the suffix follows a number. Unchecking afterwards leaves that number
+            ' as explicit text, not an empty string.
+            If Cote1.Text = "" Then Cote1.Text = Format(Cote1.Valeur / If(Cote1.Type = 32 Or Cote1.Type = 33, 1, Unité), Cote1.Format)
             Cote1.Text &= "absolu"
         End If
         EntitésSélectionnées = New Collection
