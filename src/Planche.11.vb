@@ -417,8 +417,8 @@ Partial Public Class Planche
 		Dim TypeEntité As String = Entités
 		Rep = Repère(TypeEntité, Où, Près, Nothing, Dans)
 		Select Case TypeEntité
-			' Points take no line style: nothing is changed or redrawn.
-			Case "Point"
+			' Points and symbols take no line style: nothing is changed or redrawn.
+			Case "Point", "Symbole"
 			' Nothing was picked, so only the view is redrawn.
 			Case "Rien"
 				Me.Refresh()
@@ -437,7 +437,7 @@ Partial Public Class Planche
 		Dim TypeEntité As String = Entités
 		Rep = Repère(TypeEntité, Où, Près, Nothing, Dans)
 		Select Case TypeEntité
-			Case "Point"
+			Case "Point", "Symbole"
 			Case "Rien"
 				Me.Refresh()
 			Case Else
@@ -455,7 +455,7 @@ Partial Public Class Planche
 		Dim TypeEntité As String = Entités
 		Rep = Repère(TypeEntité, Où, Près, Nothing, Dans)
 		Select Case TypeEntité
-			Case "Point"
+			Case "Point", "Symbole"
 			Case "Rien"
 				Me.Refresh()
 			Case Else
@@ -473,7 +473,7 @@ Partial Public Class Planche
 		Dim TypeEntité As String = Entités
 		Rep = Repère(TypeEntité, Où, Près, Nothing, Dans)
 		Select Case TypeEntité
-			Case "Point"
+			Case "Point", "Symbole"
 			Case "Rien"
 				Me.Refresh()
 			Case Else

@@ -371,24 +371,28 @@ Partial Public Class Planche
 
     Private Sub MnuTraitsForts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTraitsForts.Click
         Mode = "Trait : Fort"
+        Entités = " Droite Courbe de Bézier Courbe JaltaRio  Cercle"
         Me.ContextMenu = MenuSélectionner 'Activation du contextMenu
         AfficheInfoBulle("Nature de trait : FORT" & vbCr & "Sélectionner une droite, un cercle," & vbCr & "ou une courbe")
     End Sub
 
     Private Sub MnuTraitsPointillés_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTraitsPointillés.Click
         Mode = "Trait : Pointillé"
+        Entités = " Droite Courbe de Bézier Courbe JaltaRio  Cercle"
         Me.ContextMenu = MenuSélectionner 'Activation du contextMenu
         AfficheInfoBulle("Nature de trait : POINTILLE" & vbCr & "Sélectionner une droite, un cercle," & vbCr & "ou une courbe")
     End Sub
 
     Private Sub MnuTraitsMixtes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTraitsMixtes.Click
         Mode = "Trait : Mixte"
+        Entités = " Droite Courbe de Bézier Courbe JaltaRio  Cercle"
         Me.ContextMenu = MenuSélectionner 'Activation du contextMenu
         AfficheInfoBulle("Nature de trait : MIXTE" & vbCr & "Sélectionner une droite, un cercle," & vbCr & "ou une courbe")
     End Sub
 
     Private Sub MnuTraitsFins_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTraitsFins.Click
         Mode = "Trait : Fin"
+        Entités = " Droite Courbe de Bézier Courbe JaltaRio  Cercle"
         Me.ContextMenu = MenuSélectionner 'Activation du contextMenu
         AfficheInfoBulle("Nature de trait : FIN" & vbCr & "Sélectionner une droite, un cercle," & vbCr & "ou une courbe")
     End Sub

@@ -141,8 +141,10 @@ Public Class AnnotationTests
     <Fact>
     Public Sub TraitPointilléSurLaDroiteCliquéeSelonLeFiltre()
         SurPlanche(Sub(p)
-                       Ajouter(p, Dr(0, 0, 60, 0), Dr(0, 20, 60, 20))
+                       Ajouter(p, Dr(0, 0, 60, 0), Dr(0, 20, 60, 20), New Texte(New Coordonnées(30, 40, 0), "A", Color.Black, True, CStr(p.Tag), Police, 0))
                        Ui.ClickMenu(p, "Trait", "Pointillé")
+                       ' A text takes no line style: it is not picked.
+                       Clic(p, 30, 40)
                        MenuDroit(p, "Cercle")
                        Clic(p, 30, 20)
                        Assert.Null(Géométrie.OfType(Of Droite)().Last().Style)
