@@ -101,6 +101,7 @@ Partial Public Class Planche
         ' Recomputed even when the dialog is cancelled. It is the product of the three factors;
         ' for example, scale 0.5, screen 4 and zoom 2 give 4.
         Dessin1.RapportGlobal = Dessin1.EchDessin * Dessin1.EchEcran * Dessin1.Zoom
+        Près = PréciRep / Dessin1.RapportGlobal
         Dessin1.Encadrement()
         Refresh()
         F2.Dispose()
