@@ -81,6 +81,47 @@ Public Class SortieTests
         Return False
     End Function
 
+    ' Runs action, which shows a SaveFileDialog for a .bmp, answers it and returns the saved picture.
+    Private Shared Function Image(action As Action) As Bitmap
+        Dim fichier = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".bmp")
+        Ui.OnNextModal(Sub(d) Enregistrer(d, fichier))
+        action()
+        Using b As New Bitmap(fichier)
+            Image = New Bitmap(b)
+        End Using
+        File.Delete(fichier)
+    End Function
+
+    <Fact>
+    Public Sub F12EnregistreLEcranDansUnBmp()
+        Dim couleur = Color.FromArgb(20, 140, 60)
+        Ui.StartMain(Sub(f)
+                         Dim fond = f.Controls.OfType(Of MdiClient)().First()
+                         fond.BackColor = couleur
+                         ' Lets X show the window before the picture is taken.
+                         Dim montré = Date.Now.AddSeconds(1)
+                         Ui.WaitUntil(Function() Date.Now > montré)
+                         Dim bmp = Image(Sub() Appel(f, "OnKeyDown", New KeyEventArgs(Keys.F12)))
+                         Dim r = fond.RectangleToScreen(fond.ClientRectangle)
+                         Assert.Equal(Screen.PrimaryScreen.Bounds.Size, bmp.Size)
+                         Assert.Equal(couleur.ToArgb(), bmp.GetPixel(r.X + r.Width \ 2, r.Y + r.Height \ 2).ToArgb())
+                     End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FichierBitmapEnregistreLeRectangleTire()
+        SurPlanche(Sub(f, p)
+                       Ui.ClickMenu(p, "Sortie", "Fichier Bitmap")
+                       Dim b = p.Dessin1.PictureBox1
+                       Appel(b, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 160, 110, 0))
+                       Appel(b, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 40, 30, 0))
+                       Dim bmp = Image(Sub() Appel(b, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 40, 30, 0)))
+                       Assert.Equal(New Size(120, 80), bmp.Size)
+                       ' The sheet's white, not the rectangle's blue outline.
+                       Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(60, 40).ToArgb())
+                   End Sub)
+    End Sub
+
     <Fact>
     Public Sub ImprimanteImprimeLaFeuilleSurUnePageAvecSesTraits()
         SurPlanche(Sub(f, p)
