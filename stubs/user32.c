@@ -14,6 +14,10 @@ extern int XFree(void *);
 extern int XGetGeometry(Display *, Window, Window *, int *, int *, unsigned int *, unsigned int *,
                         unsigned int *, unsigned int *);
 extern int XTranslateCoordinates(Display *, Window, Window, int, int, int *, int *, Window *);
+typedef int (*XErrorHandler)(Display *, void *);
+extern XErrorHandler XSetErrorHandler(XErrorHandler);
+
+static int Ignore(Display *d, void *e) { (void)d; (void)e; return 0; }
 
 typedef struct { int left, top, right, bottom; } RECT;
 
@@ -45,13 +49,16 @@ int GetWindowRect(void *hwnd, RECT *r)
     Window w, root, child;
     int x, y, ok = 0;
     unsigned int wd, ht, border, depth;
+    XErrorHandler before;
     if (!d) return 0;
     w = hwnd ? (Window)hwnd : XDefaultRootWindow(d);
+    before = XSetErrorHandler(Ignore); /* a window that is gone answers 0, as user32 does */
     if (XGetGeometry(d, w, &root, &x, &y, &wd, &ht, &border, &depth)
         && XTranslateCoordinates(d, w, root, 0, 0, &x, &y, &child)) {
         r->left = x; r->top = y; r->right = x + (int)wd; r->bottom = y + (int)ht;
         ok = 1;
     }
+    XSetErrorHandler(before);
     XCloseDisplay(d);
     return ok;
 }

@@ -46,7 +46,7 @@ Public Class SortieTests
         Ui.ClickMenu(p, "Sortie", "Imprimante")
         Dim nouveaux As String() = Nothing
         Ui.WaitUntil(Function()
-                         nouveaux = Directory.GetFiles(DossierPdf, "*.pdf").Except(avant).OrderBy(Function(n) File.GetLastWriteTimeUtc(n)).ToArray()
+                         nouveaux = Directory.GetFiles(DossierPdf, "*.pdf").Except(avant).OrderBy(Function(n) CInt(Text.RegularExpressions.Regex.Match(n, "job_(\d+)").Groups(1).Value)).ToArray()
                          Return nouveaux.Length >= pages AndAlso Not Sortie("lpstat", "-o").Contains("PDF-")
                      End Function, 60000)
         Assert.Equal(pages, nouveaux.Length)
@@ -82,12 +82,12 @@ Public Class SortieTests
     End Function
 
     ' Runs action, which shows a SaveFileDialog for a .bmp, answers it and returns the saved picture.
-    Private Shared Function Image(action As Action) As Bitmap
+    Private Shared Function ImageEnregistrée(action As Action) As Bitmap
         Dim fichier = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".bmp")
         Ui.OnNextModal(Sub(d) Enregistrer(d, fichier))
         action()
         Using b As New Bitmap(fichier)
-            Image = New Bitmap(b)
+            ImageEnregistrée = New Bitmap(b)
         End Using
         File.Delete(fichier)
     End Function
@@ -101,7 +101,7 @@ Public Class SortieTests
                          ' Lets X show the window before the picture is taken.
                          Dim montré = Date.Now.AddSeconds(1)
                          Ui.WaitUntil(Function() Date.Now > montré)
-                         Dim bmp = Image(Sub() Appel(f, "OnKeyDown", New KeyEventArgs(Keys.F12)))
+                         Dim bmp = ImageEnregistrée(Sub() Appel(f, "OnKeyDown", New KeyEventArgs(Keys.F12)))
                          Dim r = fond.RectangleToScreen(fond.ClientRectangle)
                          Assert.Equal(Screen.PrimaryScreen.Bounds.Size, bmp.Size)
                          Assert.Equal(couleur.ToArgb(), bmp.GetPixel(r.X + r.Width \ 2, r.Y + r.Height \ 2).ToArgb())
@@ -115,7 +115,7 @@ Public Class SortieTests
                        Dim b = p.Dessin1.PictureBox1
                        Appel(b, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 160, 110, 0))
                        Appel(b, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 40, 30, 0))
-                       Dim bmp = Image(Sub() Appel(b, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 40, 30, 0)))
+                       Dim bmp = ImageEnregistrée(Sub() Appel(b, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 40, 30, 0)))
                        Assert.Equal(New Size(120, 80), bmp.Size)
                        ' The sheet's white, not the rectangle's blue outline.
                        Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(60, 40).ToArgb())
@@ -139,14 +139,16 @@ Public Class SortieTests
     Public Sub ImprimanteDecoupeUneFeuilleA3EnDeuxPagesA4()
         SurPlanche(Sub(f, p)
                        p.Dessin1.Reformater(420, 297)
-                       Trait(p, 30, 150, 390, 150)
+                       Trait(p, 30, 150, 250, 150)
                        Dim pages = Imprimer(p, 2)
-                       ' Portrait pages side by side, the second one starting 210 - Marge mm further right.
+                       ' Portrait pages side by side, the second one starting 210 - Marge mm further right,
+                       ' where the line ends at fin.
                        Dim m = Marge - 0.2
+                       Dim fin = 250 - m - (210 - Marge)
                        Assert.True(pages(0).Width < pages(0).Height)
                        Assert.True(Noir(pages(0), 100 - m, 150 - m))
-                       Assert.True(Noir(pages(1), 300 - m - (210 - Marge), 150 - m))
-                       Assert.False(Noir(pages(1), 300 - m - (210 - Marge), 110 - m))
+                       Assert.True(Noir(pages(1), fin - 1.5, 150 - m))
+                       Assert.False(Noir(pages(1), fin + 1.5, 150 - m))
                    End Sub)
     End Sub
 End Class
