@@ -371,24 +371,28 @@ Partial Public Class Planche
 
     Private Sub MnuTraitsForts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTraitsForts.Click
         Mode = "Trait : Fort"
+        Entités = " Droite Courbe de Bézier Courbe JaltaRio  Cercle"
         Me.ContextMenu = MenuSélectionner 'Activation du contextMenu
         AfficheInfoBulle("Nature de trait : FORT" & vbCr & "Sélectionner une droite, un cercle," & vbCr & "ou une courbe")
     End Sub
 
     Private Sub MnuTraitsPointillés_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTraitsPointillés.Click
         Mode = "Trait : Pointillé"
+        Entités = " Droite Courbe de Bézier Courbe JaltaRio  Cercle"
         Me.ContextMenu = MenuSélectionner 'Activation du contextMenu
         AfficheInfoBulle("Nature de trait : POINTILLE" & vbCr & "Sélectionner une droite, un cercle," & vbCr & "ou une courbe")
     End Sub
 
     Private Sub MnuTraitsMixtes_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTraitsMixtes.Click
         Mode = "Trait : Mixte"
+        Entités = " Droite Courbe de Bézier Courbe JaltaRio  Cercle"
         Me.ContextMenu = MenuSélectionner 'Activation du contextMenu
         AfficheInfoBulle("Nature de trait : MIXTE" & vbCr & "Sélectionner une droite, un cercle," & vbCr & "ou une courbe")
     End Sub
 
     Private Sub MnuTraitsFins_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuTraitsFins.Click
         Mode = "Trait : Fin"
+        Entités = " Droite Courbe de Bézier Courbe JaltaRio  Cercle"
         Me.ContextMenu = MenuSélectionner 'Activation du contextMenu
         AfficheInfoBulle("Nature de trait : FIN" & vbCr & "Sélectionner une droite, un cercle," & vbCr & "ou une courbe")
     End Sub
@@ -405,7 +409,7 @@ Partial Public Class Planche
                         "C'est la couleur du fond", MsgBoxStyle.Information, "ATTENTION") : Exit Sub
             Else
                 CouleurParDéfaut = ColorDialog1.Color
-                If 255 - Texte1.Couleur.R + (255 - Texte1.Couleur.G) + (255 - Texte1.Couleur.B) < 256 Then
+                If 255 - CouleurParDéfaut.R + (255 - CouleurParDéfaut.G) + (255 - CouleurParDéfaut.B) < 256 Then
                     MsgBox("Cette couleur claire n'est pas très adaptée pour un dessin sur fond blanc", _
                                             MsgBoxStyle.Information, "ATTENTION")
                 End If
