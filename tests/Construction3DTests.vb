@@ -8,7 +8,6 @@ Imports Vallevo.ModuleGéométrie
 ''' MouseDown), Shift and Enter through the window's KeyDown, typed values in the dialogs.
 ''' </summary>
 Public Class Construction3DTests
-    Private Shared ReadOnly Tol As Double = 0.000001
 
     ''' <summary>Opens Fenêtres ▸ Espace 3D on an empty geometry in a ±100 workspace, runs body, closes it.</summary>
     Private Shared Sub With3D(body As Action(Of QuatreVues))
