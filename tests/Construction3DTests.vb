@@ -101,7 +101,7 @@ Public Class Construction3DTests
     End Sub
 
     <Fact>
-    Public Sub PointMilieuCentreExtrémité()
+    Public Sub PointMilieuEtExtrémité()
         With3D(Sub(q)
                    Dim d As New Droite(0, 1) With {.Pt0 = New Coordonnées(0, 0, 0), .Pt1 = New Coordonnées(40, 20, 60), .Visible = True}
                    Géométrie.Add(d)
