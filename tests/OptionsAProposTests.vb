@@ -12,14 +12,16 @@ Public Class OptionsAProposTests
 
     ' Dark pixels the control draws (0 when Mono finds its text taller than the control).
     Private Shared Function Encre(c As Control) As Integer
+        Dim n = 0
         Using image As New Bitmap(c.Width, c.Height)
             c.DrawToBitmap(image, New Rectangle(0, 0, c.Width, c.Height))
             For x = 0 To image.Width - 1
                 For y = 0 To image.Height - 1
-                    If image.GetPixel(x, y).GetBrightness() < 0.3 Then Encre += 1
+                    If image.GetPixel(x, y).GetBrightness() < 0.3 Then n += 1
                 Next
             Next
         End Using
+        Return n
     End Function
 
     <Fact>
