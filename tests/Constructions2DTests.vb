@@ -1,0 +1,182 @@
+Imports System.Reflection
+
+''' <summary>The 2D sheet's construction jobs (J29 to J34): points, lines, hatching, circles, curves, zones.</summary>
+Public Class Constructions2DTests
+    ' ---- driving the sheet as a user would ----
+
+    ' Opens a blank sheet (Fenêtres ▸ Nouveau dessin 2D) on an empty geometry and runs test with it.
+    Private Shared Sub SurPlanche(test As Action(Of Planche))
+        Ui.StartMain(Sub(f)
+                         Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
+                         Dim p = f.MdiChildren.OfType(Of Planche)().Last()
+                         p.Show()
+                         Géométrie = New Collection
+                         Traçabilité = New Collection
+                         PetitPoucet()
+                         Application.DoEvents()
+                         Try
+                             test(p)
+                         Finally
+                             p.Hide()
+                             p.Close()
+                         End Try
+                     End Sub)
+    End Sub
+
+    Private Shared Sub Appel(o As Object, t As Type, nom As String, ParamArray args() As Object)
+        t.GetMethod(nom, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, args)
+    End Sub
+
+    ' Clicks the toolbar button whose Tag is tag.
+    Private Shared Sub Outil(p As Planche, tag As String)
+        Dim b = p.BarreOutils.Buttons.Cast(Of ToolBarButton)().First(Function(x) CStr(x.Tag) = tag)
+        Appel(p.BarreOutils, GetType(ToolBar), "OnButtonClick", New ToolBarButtonClickEventArgs(b))
+    End Sub
+
+    ' A left click on the sheet at the sheet position (h, v).
+    Private Shared Sub Clic(p As Planche, h As Double, v As Double, Optional shift As Boolean = False)
+        Dim d = p.Dessin1
+        Application.DoEvents()
+        Dim x = CInt(Math.Round(h * d.RapportGlobal + d.H0 + d.dH))
+        Dim y = CInt(Math.Round(d.V0 - d.dV - v * d.RapportGlobal))
+        If shift Then Touche(p, Keys.ShiftKey Or Keys.Shift)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
+        Appel(d.PictureBox1, GetType(Control), "OnMouseDown", e)
+        Appel(d.PictureBox1, GetType(Control), "OnMouseUp", e)
+        If shift Then Appel(p, GetType(Control), "OnKeyUp", New KeyEventArgs(Keys.ShiftKey))
+        Application.DoEvents()
+    End Sub
+
+    Private Shared Sub Touche(p As Planche, k As Keys)
+        Appel(p, GetType(Control), "OnKeyDown", New KeyEventArgs(k))
+        Application.DoEvents()
+    End Sub
+
+    ' Types text in the text box named nom of dialog d.
+    Private Shared Sub Taper(d As Form, nom As String, texte As String)
+        Dim t = Ui.Find(Of TextBox)(d, nom)
+        t.Text = texte
+        t.Modified = True
+        Appel(t, GetType(Control), "OnTextChanged", EventArgs.Empty)
+    End Sub
+
+    Private Shared Function Dernier() As Object
+        Return Géométrie.Item(Géométrie.Count)
+    End Function
+
+    ' Puts a segment from (h0, v0) to (h1, v1) of the front view on the sheet.
+    Private Shared Function Segment(p As Planche, h0 As Double, v0 As Double, h1 As Double, v1 As Double) As Droite
+        Dim d As New Droite(0, 1)
+        d.Pt0 = New Coordonnées(h0, 0, v0)
+        d.Pt1 = New Coordonnées(h1, 0, v1)
+        d.Visible = True
+        d.Couleur = Color.Red
+        Géométrie.Add(d)
+        p.Refresh()
+        Return d
+    End Function
+
+    Private Shared Sub Près(h As Double, v As Double, c As Coordonnées, Optional tol As Double = 0.5)
+        Assert.True(Math.Abs(c.X - h) < tol AndAlso Math.Abs(c.Z - v) < tol AndAlso Math.Abs(c.Y) < 0.000001,
+                    $"({c.X}, {c.Y}, {c.Z}) is not ({h}, 0, {v})")
+    End Sub
+
+    Private Shared Sub Valeur(d As Form, nom As String, texte As String)
+        Taper(d, nom, texte)
+        Ui.ClickButton(d, "Valider")
+    End Sub
+
+    <Fact>
+    Public Sub PointsPointésSaisisEtConstruits()
+        SurPlanche(Sub(p)
+                       Outil(p, "POINT")
+                       Clic(p, 20, 30)
+                       Près(20, 30, Dernier().Coor)
+                       Ui.OnNextModal(Sub(d)
+                                          Taper(d, "Horizontale", "40")
+                                          Valeur(d, "Verticale", "10")
+                                      End Sub)
+                       Clic(p, 5, 5, shift:=True)
+                       Près(40, 10, Dernier().Coor, 0.000001)
+                       Ui.OnNextModal(Sub(d)
+                                          Taper(d, "Horizontale", "-7")
+                                          Valeur(d, "Verticale", "12")
+                                      End Sub)
+                       p.MnuCréationPointCoordonnées.PerformClick()
+                       Près(-7, 12, Dernier().Coor, 0.000001)
+                       Segment(p, 0, 0, 60, 20)
+                       p.MnuPointMilieu.PerformClick()
+                       Clic(p, 30, 10)
+                       Près(30, 10, Dernier().Coor, 0.000001)
+                       p.MnuPointExtrémité.PerformClick()
+                       Clic(p, 59.5, 20)
+                       Près(60, 20, Dernier().Coor, 0.000001)
+                       p.MnuPointProjection.PerformClick()
+                       Clic(p, 20, 30)
+                       Clic(p, 45, 15)
+                       Près(27, 9, Dernier().Coor, 0.2)
+                       Dim n = Géométrie.Count
+                       Touche(p, Keys.Escape)
+                       Assert.Equal(n - 1, Géométrie.Count)
+                   End Sub)
+    End Sub
+
+    Private Shared Sub Extrémités(d As Droite, h0 As Double, v0 As Double, h1 As Double, v1 As Double, Optional tol As Double = 0.5)
+        Près(h0, v0, d.Pt0, tol)
+        Près(h1, v1, d.Pt1, tol)
+    End Sub
+
+    <Fact>
+    Public Sub DroitesConstruites()
+        SurPlanche(Sub(p)
+                       Outil(p, "DROITE")
+                       Clic(p, 0, 0)
+                       Clic(p, 50, 0)
+                       Extrémités(Dernier(), 0, 0, 50, 0)
+                       Dim base As Droite = Dernier()
+                       p.MnuDroiteVerticale.PerformClick()
+                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "25"))
+                       Clic(p, 70, 70, shift:=True)
+                       Dim dv As Droite = Dernier()
+                       Assert.Equal(25, dv.Pt0.X, 6) : Assert.Equal(25, dv.Pt1.X, 6)
+                       Assert.True(Math.Abs(dv.Pt1.Z - dv.Pt0.Z) > 100)
+                       p.MnuDroiteHorizontale.PerformClick()
+                       Clic(p, 80, 40)
+                       Dim dh As Droite = Dernier()
+                       Assert.Equal(dh.Pt0.Z, dh.Pt1.Z, 6) : Assert.Equal(40, dh.Pt0.Z, 0)
+                       p.MnuDroiteOblique.PerformClick()
+                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "30"))
+                       Clic(p, 100, 20)
+                       Dim dob As Droite = Dernier()
+                       Assert.Equal(Math.Tan(Math.PI / 6), (dob.Pt1.Z - dob.Pt0.Z) / (dob.Pt1.X - dob.Pt0.X), 6)
+                       Assert.Equal(dob.Pt0.Z + (100 - dob.Pt0.X) * Math.Tan(Math.PI / 6), 20, 0)
+                       p.MnuDroiteParallèle.PerformClick()
+                       Clic(p, 10, 0)
+                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "15"))
+                       Clic(p, 10, 30)
+                       Dim dp As Droite = Dernier()
+                       Assert.Equal(15, DistPD(dp.Pt0, base), 6) : Assert.Equal(15, DistPD(dp.Pt1, base), 6) : Assert.True(dp.Pt0.Z > 10)
+                       p.MnuDroitePerpendiculaire.PerformClick()
+                       Clic(p, 40, 0)
+                       Clic(p, 40, -30)
+                       Extrémités(Dernier(), 40, -30, 40, 0)
+                       p.MnuDroiteMédiatrice.PerformClick()
+                       Clic(p, 45, 0)
+                       Extrémités(Dernier(), 25, 25, 25, -25, 0.3)
+                       p.MnuDroiteBissectrice.PerformClick()
+                       Clic(p, 45, 0)
+                       Clic(p, 25, -20)
+                       Dim db As Droite = Dernier()
+                       Près(25, 0, db.Pt0, 0.3)
+                       Assert.Equal(-1, (db.Pt1.Z - db.Pt0.Z) / (db.Pt1.X - db.Pt0.X), 1)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Explore()
+        SurPlanche(Sub(p)
+                       Dim d = p.Dessin1
+                       Console.WriteLine($"RG={d.RapportGlobal} H0={d.H0} V0={d.V0} dH={d.dH} dV={d.dV} Prof={d.Profondeur} n={Géométrie.Count}")
+                   End Sub)
+    End Sub
+End Class
