@@ -183,6 +183,12 @@ Partial Public Class Dessin
         PictureBox1.Refresh()
     End Sub
 
+    ' The sheet's Refresh (Invalidate of its children) reaches only this control under Mono:
+    ' the picture box that draws everything is invalidated with it.
+    Private Sub Dessin_Invalidated(ByVal sender As Object, ByVal e As InvalidateEventArgs) Handles Me.Invalidated
+        PictureBox1.Invalidate()
+    End Sub
+
     Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown
         Dim Clic1 As Coordonnées
         Dim XPlan, YPlan As Double

@@ -60,6 +60,11 @@ Public Class Constructions2DTests
         Appel(t, GetType(Control), "OnTextChanged", EventArgs.Empty)
     End Sub
 
+    ' The text of a MsgBox (Mono's message box form draws it).
+    Private Shared Function Texte(d As Form) As String
+        Return d.Text & ": " & CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
+    End Function
+
     Private Shared Function Dernier() As Object
         Return Géométrie.Item(Géométrie.Count)
     End Function
@@ -169,6 +174,83 @@ Public Class Constructions2DTests
                        Dim db As Droite = Dernier()
                        Près(25, 0, db.Pt0, 0.3)
                        Assert.Equal(-1, (db.Pt1.Z - db.Pt0.Z) / (db.Pt1.X - db.Pt0.X), 1)
+                   End Sub)
+    End Sub
+
+    ' The circle's centre and radius, and its drawn points on that circle in the sheet's plane.
+    Private Shared Sub Cercle(c As Cercle, h As Double, v As Double, r As Double, Optional tol As Double = 0.5)
+        Près(h, v, c.Centre.Coor, tol)
+        Assert.Equal(r, c.Rayon, tol)
+        For Each q As Coordonnées In c.Points
+            Assert.Equal(0, q.Y, 6)
+            Assert.Equal(c.Rayon, Math.Sqrt((q.X - c.Centre.X) ^ 2 + (q.Z - c.Centre.Z) ^ 2), 6)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub CerclesConstruits()
+        SurPlanche(Sub(p)
+                       Outil(p, "CERCLE")
+                       Clic(p, 50, 50)
+                       Clic(p, 70, 50)
+                       Cercle(Dernier(), 50, 50, 20)
+                       p.MnuPointCentre.PerformClick()
+                       Clic(p, 50, 70)
+                       Près(50, 50, Dernier().Coor)
+                       p.MnuCercleCentreRayon.PerformClick()
+                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "10"))
+                       Clic(p, 120, 50)
+                       Cercle(Dernier(), 120, 50, 10)
+                       p.MnuCercleConcentrique.PerformClick()
+                       Clic(p, 50, 70)
+                       Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Valider"))
+                       Clic(p, 50, 80)
+                       Cercle(Dernier(), 50, 50, 30)
+                       p.MnuCercle3Points.PerformClick()
+                       Clic(p, 0, -50)
+                       Clic(p, 20, -30)
+                       Clic(p, 40, -50)
+                       Cercle(Dernier(), 20, -50, 20)
+                       Segment(p, -100, -150, -100, 0)
+                       Segment(p, -150, -100, 0, -100)
+                       Segment(p, -110, -30, -30, -110)
+                       p.MnuCercleTangent3droites.PerformClick()
+                       Clic(p, -100, -70)
+                       Clic(p, -70, -100)
+                       Clic(p, -70, -70)
+                       Dim r = (120 - 60 * Math.Sqrt(2)) / 2
+                       Cercle(Dernier(), r - 100, r - 100, r, 0.000001)
+                       p.MnuCercleTangent.PerformClick()
+                       Clic(p, -90, -100)
+                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "5"))
+                       Clic(p, -100, -90)
+                       Cercle(Dernier(), -95, -95, 5, 0.000001)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TangenteAUnCercleEtTangenteImpossible()
+        SurPlanche(Sub(p)
+                       Outil(p, "CERCLE")
+                       Clic(p, 0, 0)
+                       Clic(p, 20, 0)
+                       Dim c As Cercle = Dernier()
+                       p.MnuDroiteTangente.PerformClick()
+                       Clic(p, 0, c.Rayon)
+                       Clic(p, 40, 0)
+                       Dim t As Droite = Dernier()
+                       Assert.Equal(c.Rayon, DistPD(c.Centre.Coor, t), 6)
+                       Assert.True(t.Pt0.Z > 0)
+                       Dim n = Géométrie.Count
+                       Dim message As String = Nothing
+                       Ui.OnNextModal(Sub(d)
+                                          message = Texte(d)
+                                          Ui.ClickButton(d, "OK")
+                                      End Sub)
+                       Clic(p, 0, c.Rayon)
+                       Clic(p, 5, 5)
+                       Assert.Contains("Tangente impossible", message)
+                       Assert.Equal(n, Géométrie.Count)
                    End Sub)
     End Sub
 
