@@ -254,6 +254,52 @@ Public Class Constructions2DTests
                    End Sub)
     End Sub
 
+    Private Shared Sub Passages(lieu As Collection, ParamArray hv() As Double)
+        Assert.Equal(hv.Length \ 2, lieu.Count)
+        For k = 0 To lieu.Count - 1
+            Près(hv(2 * k), hv(2 * k + 1), lieu(k + 1))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub CourbesParPointsDeBézierEtParallèle()
+        SurPlanche(Sub(p)
+                       Outil(p, "COURBE")
+                       Clic(p, 0, 0) : Clic(p, 20, 20) : Clic(p, 40, 0) : Clic(p, 60, 20)
+                       Touche(p, Keys.Enter)
+                       Dim c As CourbeLT = Dernier()
+                       Passages(c.Lieu, 0, 0, 20, 20, 40, 0, 60, 20)
+                       Assert.True(c.Points.Count > 4)
+                       p.MnuCourbeJaltaRio.PerformClick()
+                       Clic(p, 0, 50) : Clic(p, 30, 80) : Clic(p, 60, 50)
+                       Touche(p, Keys.Enter)
+                       Passages(DirectCast(Dernier(), CourbeLT).Lieu, 0, 50, 30, 80, 60, 50)
+                       p.MnuCourbeBézier.PerformClick()
+                       Clic(p, 100, 0) : Clic(p, 120, 40) : Clic(p, 140, 0)
+                       Touche(p, Keys.Enter)
+                       Dim b As Bézier = Dernier()
+                       Passages(b.Réseau, 100, 0, 120, 40, 140, 0)
+                       Près(120, 20, b.Lieu(b.Lieu.Count \ 2 + 1), 1)
+                       p.MnuCourbeParallèle.PerformClick()
+                       Clic(p, 120, 20)
+                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "5"))
+                       Clic(p, 120, 40)
+                       Dim b2 As CourbeLT = Dernier()
+                       For Each q As Coordonnées In b2.Lieu
+                           Assert.Equal(5, DistPtElément(q, b), 1)
+                       Next
+                       p.MnuCourbeParallèle.PerformClick()
+                       Clic(p, 30, 80)
+                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "5"))
+                       Clic(p, 30, 90)
+                       Dim c2 As CourbeLT = Dernier()
+                       For Each q As Coordonnées In c2.Lieu
+                           Assert.Equal(5, DistPtElément(q, Géométrie(2)), 1)
+                       Next
+                       Assert.True(c2.Lieu(8).Z > 84)
+                   End Sub)
+    End Sub
+
     <Fact>
     Public Sub Explore()
         SurPlanche(Sub(p)
