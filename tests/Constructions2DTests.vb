@@ -7,6 +7,7 @@ Public Class Constructions2DTests
     ' Opens a blank sheet (Fenêtres ▸ Nouveau dessin 2D) on an empty geometry and runs test with it.
     Private Shared Sub SurPlanche(test As Action(Of Planche))
         Ui.StartMain(Sub(f)
+                         NuméroPlanche = 0
                          Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
                          Dim p = f.MdiChildren.OfType(Of Planche)().Last()
                          p.Show()
@@ -300,11 +301,103 @@ Public Class Constructions2DTests
                    End Sub)
     End Sub
 
+    ' A 40 x 20 rectangle, its sides picked one by one (Contourer) in the current mode.
+    Private Shared Sub Rectangle(p As Planche)
+        Segment(p, 0, 0, 40, 0) : Segment(p, 40, 0, 40, 20) : Segment(p, 40, 20, 0, 20) : Segment(p, 0, 20, 0, 0)
+        Clic(p, 20, 0) : Clic(p, 40, 10) : Clic(p, 20, 20) : Clic(p, 0, 10)
+    End Sub
+
     <Fact>
-    Public Sub Explore()
+    Public Sub HachuresDécoupéesParLeContourEtSurface()
         SurPlanche(Sub(p)
-                       Dim d = p.Dessin1
-                       Console.WriteLine($"RG={d.RapportGlobal} H0={d.H0} V0={d.V0} dH={d.dH} dV={d.dV} Prof={d.Profondeur} n={Géométrie.Count}")
+                       p.MnuHachures.PerformClick()
+                       Rectangle(p)
+                       Dim message As String = Nothing
+                       Ui.OnNextModal(Sub(d)
+                                          Ui.ClickButton(d, "+45°")
+                                          Ui.Find(Of NumericUpDown)(d, "Ecartement").Value = 2
+                                          Ui.Find(Of CheckBox)(d, "Alluminium").Checked = False
+                                          Ui.ClickButton(d, "VALIDER")
+                                      End Sub)
+                       Ui.OnNextModal(Sub(d)
+                                          message = Texte(d)
+                                          Ui.ClickButton(d, "OK")
+                                      End Sub)
+                       Touche(p, Keys.Enter)
+                       Assert.Equal(Math.PI / 4, AngleHachures)
+                       Assert.True(Géométrie.Count > 20)
+                       Dim surface As Double = 0
+                       For k = 5 To Géométrie.Count
+                           Dim h As Droite = Géométrie(k)
+                           For Each q In {h.Pt0, h.Pt1}
+                               Assert.InRange(q.X, -0.000001, 40.000001) : Assert.InRange(q.Z, -0.000001, 20.000001)
+                           Next
+                           Assert.Equal(1, (h.Pt1.Z - h.Pt0.Z) / (h.Pt1.X - h.Pt0.X), 6)
+                           surface += h.Longueur * 2
+                       Next
+                       Assert.InRange(surface, 760, 840)
+                       Assert.Equal("Hachures: Surface hachurée ~ " & Int(surface), message)
                    End Sub)
     End Sub
+
+    <Fact>
+    Public Sub CentreDeGravitéDUnContour()
+        SurPlanche(Sub(p)
+                       p.MnuPointCentreGravité.PerformClick()
+                       Rectangle(p)
+                       Touche(p, Keys.Enter)
+                       Près(20, 10, Dernier().Coor, 0.1)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ZoneRemplieDeLaCouleurDuContourOuDeLaCouleurChoisie()
+        SurPlanche(Sub(p)
+                       Outil(p, "ZONE")
+                       Rectangle(p)
+                       Touche(p, Keys.Enter)
+                       Dim z As Zone = Dernier()
+                       Assert.Equal(Color.FromArgb(255, 0, 0).ToArgb(), z.Couleur.ToArgb())
+                       Assert.Equal({0.0, 0, 40, 0, 40, 20, 0, 20, 0, 0}, z.Contour.Cast(Of Point3D)().SelectMany(Function(q) {q.X, q.Y}))
+                       Assert.Equal(p.Tag, z.Tag)
+                       Ui.OnNextModal(Sub(d)
+                                          p.ColorDialog1.Color = Color.Blue
+                                          Ui.ClickButton(d, "OK")
+                                      End Sub)
+                       p.MnuZoneCouleur.PerformClick()
+                       Rectangle(p)
+                       Touche(p, Keys.Enter)
+                       Assert.Equal(Color.Blue.ToArgb(), DirectCast(Dernier(), Zone).Couleur.ToArgb())
+                   End Sub)
+    End Sub
+
+    ' Shift+F2 as a user types it (the Shift key goes down first), answering the password box.
+    Private Shared Sub ShiftF2(p As Planche, motDePasse As String)
+        Ui.OnNextModal(Sub(d)
+                           d.Controls.OfType(Of TextBox)().First().Text = motDePasse
+                           Ui.ClickButton(d, "OK")
+                       End Sub)
+        Touche(p, Keys.ShiftKey Or Keys.Shift)
+        Touche(p, Keys.F2 Or Keys.Shift)
+        Appel(p, GetType(Control), "OnKeyUp", New KeyEventArgs(Keys.ShiftKey))
+    End Sub
+
+    <Fact>
+    Public Sub LieuDeCourbeDerrièreShiftF2EtSonMotDePasse()
+        SurPlanche(Sub(p)
+                       ShiftF2(p, "motpasse")
+                       Assert.False(p.MnuPointsLieu.Visible)
+                       ShiftF2(p, "modepas")
+                       Assert.True(p.MnuPointsLieu.Visible)
+                       p.MnuCourbeBézier.PerformClick()
+                       Clic(p, 0, 0) : Clic(p, 20, 40) : Clic(p, 40, 0)
+                       Touche(p, Keys.Enter)
+                       Dim b As Bézier = Dernier()
+                       p.MnuPointsLieu.PerformClick()
+                       Clic(p, 20, 20)
+                       Assert.Equal(1 + b.Lieu.Count, Géométrie.Count)
+                       Près(40, 0, Dernier().Coor)
+                   End Sub)
+    End Sub
+
 End Class
