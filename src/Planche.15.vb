@@ -23,8 +23,9 @@ Partial Public Class Planche
         ' twice.
         Sauf.Add(Rep)
         ' A bare Object in Elément1 or Elément2 marks an empty slot. The first pick fills
-        ' Elément1, and the next fills Elément2.
-        If Elément1.GetType.ToString = "System.Object" Then
+        ' Elément1, and the next fills Elément2. A click near no element picks none.
+        If E = "Rien" Then
+        ElseIf Elément1.GetType.ToString = "System.Object" Then
             Elément1 = Géométrie.Item(Rep)
             T1 = Où
             Voir(Elément1)
