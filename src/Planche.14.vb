@@ -404,7 +404,7 @@ Partial Public Class Planche
 
     Private Sub CercleConcentrique(ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal H As Double, ByVal V As Double)
         Dim Quoi As String = ""
-        If Not Droite1.Visible Then Quoi = "Cercle"
+        If Not Cercle1.Visible Then Quoi = "Cercle"
         Rep = Repère(Quoi, Où, Près, Nothing, Dans)
         If Quoi = "Cercle" Then
             Cercle1 = CType(Géométrie.Item(Rep), Cercle)
@@ -426,6 +426,8 @@ Partial Public Class Planche
             InpDis.Nombre = Math.Abs(Cercle1.Rayon - DistPP(Point1.Coor, Cercle1.Centre.Coor))
             If InpDis.ShowDialog = DialogResult.OK Then
                 Cercle1 = Cercle1.Parallèle(Math.Abs(InpDis.Nombre), Point1.Coor, Dessin1)
+            Else
+                Cercle1 = New Cercle(0.0#, 6.283185307179586) : Point1 = New Point3D : EntitésSélectionnées = New Collection : Refresh()
             End If
             InpDis.Dispose()
             If Cercle1.Rayon > 0.001 Then
