@@ -471,7 +471,7 @@ Partial Public Class Planche
                 If Cercle1.Rayon > 0.0# Then  'protection division par 0
                     For I = 0 To 2
                         For J = 0 To 2
-                            Cercle1.Matrice(I, J) = Dessin1.Matrice(I, J)
+                            Cercle1.Matrice(I, J) = Dessin1.Matrice(J, I)
                         Next
                     Next
                     Cercle1.Valider(36)

@@ -76,7 +76,7 @@ Partial Public Class Planche
                 Dim Vect As New Vecteur(O.X, O.Y, O.Z)
                 C.Vecteur = Vect
                 C.Rayon = Rayon1
-                C.Matrice = Dessin1.Matrice
+                Inverse(Dessin1.Matrice, C.Matrice)
                 C.Couleur = CouleurParDéfaut
                 C.Visible = True
                 C.Valider(36)

@@ -435,4 +435,29 @@ Public Class Constructions2DTests
                    End Sub)
     End Sub
 
+    <Fact>
+    Public Sub CerclesDansLePlanDUnePlancheDeCôté()
+        SurPlanche(Sub(p)
+                       ' A sheet on a side plane (model X, Y, Z = depth, H, V), as the 3D window makes one.
+                       p.Dessin1.Matrice = New Double(,) {{0, 0, 1}, {1, 0, 0}, {0, 1, 0}}
+                       Dim d1 As New Droite(0, 1) : d1.Pt0 = New Coordonnées(0, -100, -150) : d1.Pt1 = New Coordonnées(0, -100, 0) : d1.Visible = True
+                       Dim d2 As New Droite(0, 1) : d2.Pt0 = New Coordonnées(0, -150, -100) : d2.Pt1 = New Coordonnées(0, 0, -100) : d2.Visible = True
+                       Géométrie.Add(d1) : Géométrie.Add(d2) : p.Refresh()
+                       Outil(p, "CERCLE")
+                       Choisir(p.MnuCercle3Points)
+                       Clic(p, 0, -50) : Clic(p, 20, -30) : Clic(p, 40, -50)
+                       Choisir(p.MnuCercleTangent)
+                       Clic(p, -90, -100)
+                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "5"))
+                       Clic(p, -100, -90)
+                       Assert.Equal(4, Géométrie.Count)
+                       For Each c As Cercle In {Géométrie(3), Géométrie(4)}
+                           For Each q As Coordonnées In c.Points
+                               Assert.Equal(0, q.X, 6)
+                               Assert.Equal(c.Rayon, DistPP(q, c.Centre.Coor), 6)
+                           Next
+                       Next
+                       Assert.Equal(-95, DirectCast(Géométrie(4), Cercle).Centre.Y, 6)
+                   End Sub)
+    End Sub
 End Class
