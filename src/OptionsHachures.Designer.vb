@@ -125,7 +125,7 @@ Partial Class OptionsHachures
         Me.Button1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button1.Location = New System.Drawing.Point(112, 96)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(88, 24)
+        Me.Button1.Size = New System.Drawing.Size(88, 26)
         Me.Button1.TabIndex = 8
         Me.Button1.Text = "ANNULER"
         '
@@ -135,7 +135,7 @@ Partial Class OptionsHachures
         Me.Button2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button2.Location = New System.Drawing.Point(208, 96)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(88, 24)
+        Me.Button2.Size = New System.Drawing.Size(88, 26)
         Me.Button2.TabIndex = 9
         Me.Button2.Text = "VALIDER"
         '

@@ -76,6 +76,14 @@ Public Class Constructions2DTests
         Return d.Text & ": " & CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
     End Function
 
+    ' Whether the button's caption is drawn (Mono leaves it out of a button too low for its font).
+    Private Shared Function Lisible(b As ButtonBase) As Boolean
+        Using bmp As New Bitmap(b.Width, b.Height)
+            b.DrawToBitmap(bmp, New Rectangle(0, 0, b.Width, b.Height))
+            Return Enumerable.Range(0, b.Width * b.Height).Any(Function(i) bmp.GetPixel(i Mod b.Width, i \ b.Width).GetBrightness() < 0.3)
+        End Using
+    End Function
+
     Private Shared Function Dernier() As Object
         Return Géométrie.Item(Géométrie.Count)
     End Function
@@ -338,6 +346,7 @@ Public Class Constructions2DTests
                        Rectangle(p)
                        Dim message As String = Nothing
                        Ui.OnNextModal(Sub(d)
+                                          Assert.All(d.Controls.OfType(Of Button)(), Sub(b) Assert.True(Lisible(b), b.Text))
                                           Ui.ClickButton(d, "+45°")
                                           Ui.Find(Of NumericUpDown)(d, "Ecartement").Value = 2
                                           Ui.Find(Of CheckBox)(d, "Alluminium").Checked = False
