@@ -23,8 +23,8 @@ Partial Public Class Planche
                 Point2 = New Point3D
                 Point3 = New Point3D
                 Droite1 = New Droite
-                Cercle1 = New Cercle
-                Bézier1 = New Bézier
+                Cercle1 = New Cercle(0.0#, 6.283185307179586)
+                Bézier1 = New Bézier(New Collection)
                 CourbeLT1 = New CourbeLT(New Collection)
                 Cote1 = New Cote
                 Texte1 = New Texte
@@ -69,6 +69,8 @@ Partial Public Class Planche
                         CourbeLT1 = New CourbeLT(New Collection)
                         Sauf = New Collection
                     Case "Courbe de Bézier"
+                        ' A curve with no control point is not stored (its empty Lieu breaks later picks).
+                        If Bézier1.Réseau.Count = 0 Then Exit Select
                         Bézier1.Couleur = CouleurParDéfaut
                         Bézier1.Visible = True
                         Géométrie.Add(Bézier1)
