@@ -388,7 +388,7 @@ suivantIdx:
             End If
         Next
         d = DistPD(Crc.Centre.Coor, DClick)
-        If d < DistMini Then TypEdit = 0 : IdEdit = 0
+        If d < DistMini Then DistMini = d : TypEdit = 0 : IdEdit = 0
         d = DistPD(CType(Crc.Points.Item(2), Coordonnées), DClick)
         If d < DistMini Then
             DistMini = d : TypEdit = 2 : IdEdit = 2

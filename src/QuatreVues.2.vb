@@ -285,7 +285,7 @@ Partial Public Class QuatreVues
     Private Sub VueP_Focalisée(ByVal dX As Double, ByVal dY As Double, ByVal dZ As Double) Handles VueP.Focalisée
         If Shift Then
             Dim V As New Vecteur(dX, dY, dZ)
-            Dim N As New Vecteur(VueF.Matrice(0, 2), VueF.Matrice(1, 2), VueF.Matrice(2, 2))
+            Dim N As New Vecteur(VueP.Matrice(0, 2), VueP.Matrice(1, 2), VueP.Matrice(2, 2))
             Dim P As Vecteur = ProdVect(V, N)
             If P.Longueur < 0.1 Then Exit Sub
             Dim D As New Droite(0, 1)
