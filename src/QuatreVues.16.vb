@@ -269,8 +269,8 @@ Partial Public Class QuatreVues
         ' The cursor position, in client coordinates, becomes the crossing point of the four
         ' views. VueF is top left, VueG top right, VueD bottom left and VueP bottom right.
         VueF.Width = PointToClient(Cursor.Position).X
-        VueF.Height = PointToClient(Cursor.Position).Y
-        VueD.Top = VueF.Height
+        VueF.Height = PointToClient(Cursor.Position).Y - VueF.Top
+        VueD.Top = VueF.Top + VueF.Height
         VueD.Width = VueF.Width
         ' The bottom row shares the height left over after the top row and the toolbar.
         VueD.Height = ClientSize.Height - BarreOutils.Height - VueF.Height

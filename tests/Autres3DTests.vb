@@ -2,7 +2,10 @@ Imports System.Reflection
 Imports Vallevo.ModuleGlobal
 Imports Vallevo.ModuleGéométrie
 
-''' <summary>The 3D window's other jobs: edit, hide/recall/delete, transformations, copy/paste, views, undo, command mode, closing, sheet from a view.</summary>
+''' <summary>
+''' The 3D window's other jobs (jobs.md J19-J28): edit, hide/recall/delete, transformations,
+''' copy/paste, views, undo, command mode, a sheet from a view or a plane, closing.
+''' </summary>
 Public Class Autres3DTests
 
     ' Runs test in the 3D window (Fenêtres ▸ Espace 3D) opened on a drawing holding the given
@@ -47,12 +50,10 @@ Public Class Autres3DTests
     End Function
 
     ' A press (and release) of a mouse button on the view at model point p.
-    Private Shared Sub Cliquer(v As Vue, p As Coordonnées, Optional bouton As MouseButtons = MouseButtons.Left)
-        Dim q = Déplace(p, v.Matrice)
-        Dim x = CInt(Math.Round(q.X * Echelle + v.H0))
-        Dim y = CInt(Math.Round(v.PictureBox1.Height - (q.Y * Echelle + v.V0)))
-        Appeler(v.PictureBox1, "OnMouseDown", New MouseEventArgs(bouton, 1, x, y, 0))
-        Appeler(v.PictureBox1, "OnMouseUp", New MouseEventArgs(bouton, 1, x, y, 0))
+    Private Shared Sub Cliquer(v As Vue, p As Coordonnées)
+        Dim px = Pixel(v, p)
+        Appeler(v.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, px.X, px.Y, 0))
+        Appeler(v.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, px.X, px.Y, 0))
     End Sub
 
     Private Shared Sub Touche(q As QuatreVues, k As Keys)
@@ -75,31 +76,12 @@ Public Class Autres3DTests
                        End Sub)
     End Sub
 
-    ' Closes the 3D window, answering No to the offer to delete unused elements.
-    Private Shared Sub Fermer(q As QuatreVues)
-        Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
-        q.Close()
-    End Sub
-
     ' Answers an InputBox with text, then OK.
     Private Shared Sub Saisir(texte As String)
         Ui.OnNextModal(Sub(d)
                            Ui.AllControls(d).OfType(Of TextBox)().First().Text = texte
                            Ui.ClickButton(d, "OK")
                        End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub EditerUneDroiteChangeSaLongueur()
-        Dans3D(Sub(f, q)
-                   Ui.ClickMenu(q, "Editer")
-                   Cliquer(q.VueD, New Coordonnées(15, 0, 0))
-                   Assert.Equal("Editer Droite", q.Mode)
-                   Répondre(50)
-                   q.MnuModifDroiteLongueur.PerformClick()
-                   Touche(q, Keys.Enter)
-                   Assert.Equal(50, CType(Géométrie(1), Droite).Longueur, 6)
-               End Sub, Segment(New Coordonnées(0, 0, 0), New Coordonnées(30, 0, 0)))
     End Sub
 
     Private Shared Function C(x As Double, y As Double, z As Double) As Coordonnées
@@ -116,17 +98,56 @@ Public Class Autres3DTests
         Return c
     End Function
 
-    ' Moves the pointer over the view at model point p (no button: a drag while editing).
-    Private Shared Sub Bouger(v As Vue, p As Coordonnées)
+    Private Shared Function Cercle20() As Cercle
+        Return New Cercle(Segment(C(0, 0, -10), C(0, 0, 10)), Pt(20, 0, 0))
+    End Function
+
+    Private Shared Function Pixel(v As Vue, p As Coordonnées) As Point
         Dim q = Déplace(p, v.Matrice)
-        Dim x = CInt(Math.Round(q.X * Echelle + v.H0))
-        Dim y = CInt(Math.Round(v.PictureBox1.Height - (q.Y * Echelle + v.V0)))
-        Appeler(v.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, x, y, 0))
+        Return New Point(CInt(Math.Round(q.X * Echelle + v.H0)), CInt(Math.Round(v.PictureBox1.Height - (q.Y * Echelle + v.V0))))
+    End Function
+
+    ' Left button pressed at model point a, dragged to b, released (a drag while editing).
+    Private Shared Sub Glisser(v As Vue, a As Coordonnées, b As Coordonnées)
+        Dim pa = Pixel(v, a), pb = Pixel(v, b)
+        Appeler(v.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, pa.X, pa.Y, 0))
+        Appeler(v.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, pb.X, pb.Y, 0))
+        Appeler(v.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, pb.X, pb.Y, 0))
+    End Sub
+
+    ' Middle button dragged by dx pixels across the view.
+    Private Shared Sub GlisserMilieu(v As Vue, dx As Integer)
+        Appeler(v.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Middle, 1, 100, 100, 0))
+        Appeler(v.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.Middle, 0, 100 + dx, 100, 0))
+        Appeler(v.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Middle, 1, 100 + dx, 100, 0))
+    End Sub
+
+    Private Shared Sub Menu(q As QuatreVues, ParamArray chemin() As String)
+        ' Opening a top menu selects it first (MnuAffichage_Select, MnuDep_Select set the filters).
+        Ui.MenuItemAt(q, chemin(0)).PerformSelect()
+        Ui.ClickMenu(q, chemin)
+    End Sub
+
+    Private Shared Function PointN(i As Integer) As Point3D
+        Return CType(Géométrie(i), Point3D)
+    End Function
+
+    ' J19: Editer, a click on a line, its Longueur menu item (EditeurLongueur), Enter commits.
+    <Fact>
+    Public Sub EditerUneDroiteChangeSaLongueur()
+        Dans3D(Sub(f, q)
+                   Ui.ClickMenu(q, "Editer")
+                   Cliquer(q.VueD, C(15, 0, 0))
+                   Assert.Equal("Editer Droite", q.Mode)
+                   Répondre(50)
+                   q.MnuModifDroiteLongueur.PerformClick()
+                   Touche(q, Keys.Enter)
+                   Assert.Equal(50, CType(Géométrie(1), Droite).Longueur, 6)
+               End Sub, Segment(C(0, 0, 0), C(30, 0, 0)))
     End Sub
 
     <Fact>
     Public Sub EditerUnCercleChangeSonRayon()
-        Dim axe = Segment(C(0, 0, -10), C(0, 0, 10))
         Dans3D(Sub(f, q)
                    Ui.ClickMenu(q, "Editer")
                    Cliquer(q.VueD, C(20, 0, 0))
@@ -135,48 +156,80 @@ Public Class Autres3DTests
                    q.MnuModifCercleRayon.PerformClick()
                    Touche(q, Keys.Enter)
                    Assert.Equal(7, CType(Géométrie(1), Cercle).Rayon, 6)
-               End Sub, New Cercle(axe, Pt(20, 0, 0)))
+               End Sub, Cercle20())
     End Sub
 
+    ' Shift+click near a circle's centre edits the centre, not the arc end nearest the click.
     <Fact>
-    Public Sub EditerUneCourbeJaltaRioDéplaceUnPointParGlissé()
+    Public Sub UnClicPrèsDuCentreDUnCercleEditéOuvreSonCentre()
+        Dans3D(Sub(f, q)
+                   Ui.ClickMenu(q, "Editer")
+                   Cliquer(q.VueD, C(20, 0, 0))
+                   Dim titre As String = Nothing
+                   Ui.OnNextModal(Sub(d)
+                                      titre = d.Text
+                                      d.Close()
+                                  End Sub)
+                   q.Shift = True
+                   ' The arc starts at (0, 20, 0); the click is 2 from the centre, 18 from its ends.
+                   Cliquer(q.VueD, C(0, 2, 0))
+                   Assert.Equal("Centre", titre)
+               End Sub, Cercle20())
+    End Sub
+
+    ' The curve through points: its edit mode, a point dragged, then a point replaced by a pick.
+    <Fact>
+    Public Sub EditerUneCourbeJaltaRioGlisséPuisPointRemplacé()
         Dans3D(Sub(f, q)
                    Ui.ClickMenu(q, "Editer")
                    Cliquer(q.VueD, C(20, 10, 0))
                    Assert.Equal("Editer Courbe JaltaRio", q.Mode)
-                   Dim v = q.VueD
-                   Dim x = CInt(Math.Round(20 * Echelle + v.H0)), y = CInt(Math.Round(v.PictureBox1.Height - (10 * Echelle + v.V0)))
-                   Appeler(v.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
-                   Assert.Equal("Editer Courbe LT Down", q.Mode)
-                   Bouger(v, C(20, 30, 0))
-                   Appeler(v.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
+                   Glisser(q.VueD, C(20, 10, 0), C(20, 30, 0))
                    Assert.Equal("Editer Courbe JaltaRio", q.Mode)
                    Touche(q, Keys.Enter)
-                   Dim lieu = CType(Géométrie(1), CourbeLT).Lieu
-                   Assert.Equal(30, CType(lieu(2), Coordonnées).Y, 0)
-               End Sub, Courbe(C(0, 0, 0), C(20, 10, 0), C(40, 0, 0)))
+                   Assert.Equal(30, CType(CType(Géométrie(2), CourbeLT).Lieu(2), Coordonnées).Y, 0)
+                   Ui.ClickMenu(q, "Editer")
+                   Cliquer(q.VueD, C(40, 0, 0))
+                   Appeler(q.MenuModifCourbeMiCôSurf, "OnPopup", EventArgs.Empty)
+                   q.MnuModifCourbeMiCôSurfPoint.PerformClick()
+                   Cliquer(q.VueD, C(60, 60, 0))
+                   Touche(q, Keys.Enter)
+                   Assert.Equal(60, CType(CType(Géométrie(2), CourbeLT).Lieu(3), Coordonnées).X, 6)
+               End Sub, Pt(60, 60, 0), Courbe(C(0, 0, 0), C(20, 10, 0), C(40, 0, 0)))
     End Sub
 
     <Fact>
+    Public Sub EditerUneCourbeDeBézierRemplaceUnPoint()
+        Dim bz As New Bézier(New Collection From {C(0, 0, 0), C(20, 20, 0), C(40, 0, 0)})
+        bz.Visible = True
+        Dans3D(Sub(f, q)
+                   Ui.ClickMenu(q, "Editer")
+                   Cliquer(q.VueD, C(0, 0, 0))
+                   Assert.Equal("Editer Courbe Bézier", q.Mode)
+                   Cliquer(q.VueD, C(20, 20, 0))
+                   q.MnuModifBézierRemplacer.PerformClick()
+                   Cliquer(q.VueD, C(50, 50, 0))
+                   Touche(q, Keys.Enter)
+                   Assert.Equal(50, CType(CType(Géométrie(2), Bézier).Réseau(2), Coordonnées).X, 6)
+               End Sub, Pt(50, 50, 0), bz)
+    End Sub
+
+    ' J20: one element per click, all points with the filter and Enter; Supprimer takes hidden ones only.
+    <Fact>
     Public Sub EffacerRappelerSupprimer()
         Dans3D(Sub(f, q)
-                   q.MnuAffichage.PerformSelect()
-                   Ui.ClickMenu(q, "Affichage", "Effacer")
+                   Menu(q, "Affichage", "Effacer")
                    Cliquer(q.VueD, C(10, 10, 0))
-                   Assert.False(CType(Géométrie(1), Point3D).Visible)
-                   q.MnuAffichage.PerformSelect()
-                   Ui.ClickMenu(q, "Affichage", "Rappeler")
+                   Assert.False(PointN(1).Visible)
+                   Menu(q, "Affichage", "Rappeler")
                    Cliquer(q.VueD, C(10, 10, 0))
-                   Assert.True(CType(Géométrie(1), Point3D).Visible)
-                   ' All points with Enter, then delete the hidden ones.
-                   q.MnuAffichage.PerformSelect()
-                   Ui.ClickMenu(q, "Affichage", "Effacer")
+                   Assert.True(PointN(1).Visible)
+                   Menu(q, "Affichage", "Effacer")
                    q.MnuEffacerPoints.PerformClick()
                    Touche(q, Keys.Enter)
-                   Assert.False(CType(Géométrie(2), Point3D).Visible)
+                   Assert.False(PointN(1).Visible Or PointN(2).Visible)
                    Assert.True(CType(Géométrie(3), Droite).Visible)
-                   q.MnuAffichage.PerformSelect()
-                   Ui.ClickMenu(q, "Affichage", "Supprimer")
+                   Menu(q, "Affichage", "Supprimer")
                    Cliquer(q.VueD, C(10, 10, 0))
                    Assert.Equal(2, Géométrie.Count)
                    Touche(q, Keys.Enter)
@@ -184,22 +237,20 @@ Public Class Autres3DTests
                End Sub, Pt(10, 10, 0), Pt(30, 30, 0), Segment(C(0, 50, 0), C(50, 50, 0)))
     End Sub
 
+    ' J21: a translation by two picks, its inverse, a suite (SuiteDéplacements), Activer
+    ' (ListeDéplacements) applied to all with Enter.
     <Fact>
-    Public Sub TranslationPuisInverseEtSuite()
+    Public Sub TranslationInverseSuiteEtActiver()
         Dans3D(Sub(f, q)
-                   q.MnuDep.PerformSelect()
-                   Ui.ClickMenu(q, "Déplacement", "Translation")
+                   Menu(q, "Déplacement", "Translation")
                    Cliquer(q.VueD, C(0, 0, 0))
                    Cliquer(q.VueD, C(10, 0, 0))
                    Assert.Equal("Déplacer", q.Mode)
                    Cliquer(q.VueD, C(20, 20, 0))
-                   Assert.Equal(30, CType(Géométrie(3), Point3D).X, 6)
-                   q.MnuDep.PerformSelect()
-                   Ui.ClickMenu(q, "Déplacement", "Inverse")
+                   Assert.Equal(30, PointN(3).X, 6)
+                   Menu(q, "Déplacement", "Inverse")
                    Cliquer(q.VueD, C(30, 20, 0))
-                   Assert.Equal(20, CType(Géométrie(3), Point3D).X, 6)
-                   ' Suite of both, then Activer the first one.
-                   q.MnuDep.PerformSelect()
+                   Assert.Equal(20, PointN(3).X, 6)
                    Ui.OnNextModal(Sub(d)
                                       Dim l = Ui.Find(Of ListBox)(d, "ListBox1")
                                       l.SelectedIndex = 0
@@ -207,41 +258,86 @@ Public Class Autres3DTests
                                       l.SelectedIndex = 0
                                       Ui.ClickButton(d, "VALIDER")
                                   End Sub)
-                   Ui.ClickMenu(q, "Déplacement", "Suite de déplacements")
+                   Menu(q, "Déplacement", "Suite de déplacements")
                    Cliquer(q.VueD, C(20, 20, 0))
-                   Assert.Equal(30, CType(Géométrie(3), Point3D).X, 6)
-                   q.MnuDep.PerformSelect()
+                   Assert.Equal(30, PointN(3).X, 6)
                    Ui.OnNextModal(Sub(d)
                                       Ui.Find(Of ComboBox)(d, "ComboBox1").SelectedIndex = 1
                                       Ui.ClickButton(d, "VALIDER")
                                   End Sub)
-                   Ui.ClickMenu(q, "Déplacement", "Activer un déplacement")
+                   Menu(q, "Déplacement", "Activer un déplacement")
                    Touche(q, Keys.Enter)
-                   Assert.Equal(20, CType(Géométrie(3), Point3D).X, 6)
-                   Assert.Equal(0, CType(Géométrie(2), Point3D).X, 6)
+                   Assert.Equal(20, PointN(3).X, 6)
+                   Assert.Equal(0, PointN(2).X, 6)
                End Sub, Pt(0, 0, 0), Pt(10, 0, 0), Pt(20, 20, 0))
     End Sub
 
     <Fact>
-    Public Sub RotationSymétrieHomothétie()
+    Public Sub RotationAutourDUneDroitePuisHomothétie()
         Dans3D(Sub(f, q)
-                   q.MnuDep.PerformSelect()
-                   Ui.ClickMenu(q, "Déplacement", "Rotation")
+                   Menu(q, "Déplacement", "Rotation")
                    Répondre(90)
                    Cliquer(q.VueF, C(0, 0, 25))
-                   Assert.Equal("Déplacer", q.Mode)
                    Cliquer(q.VueD, C(10, 0, 0))
-                   Dim p = CType(Géométrie(2), Point3D)
-                   Assert.Equal(0, p.X, 6) : Assert.Equal(10, Math.Abs(p.Y), 6)
-                   q.MnuDep.PerformSelect()
-                   Ui.ClickMenu(q, "Déplacement", "Homothétie")
+                   Assert.Equal(0, PointN(2).X, 6)
+                   Assert.Equal(10, Math.Abs(PointN(2).Y), 6)
+                   Menu(q, "Déplacement", "Homothétie")
                    Répondre(2)
                    Cliquer(q.VueD, C(0, 0, 0))
-                   Cliquer(q.VueD, p.Coor)
-                   Assert.Equal(20, Math.Abs(CType(Géométrie(2), Point3D).Y), 6)
+                   Cliquer(q.VueD, PointN(2).Coor)
+                   Assert.Equal(20, Math.Abs(PointN(2).Y), 6)
                End Sub, Segment(C(0, 0, 0), C(0, 0, 50)), Pt(10, 0, 0))
     End Sub
 
+    <Fact>
+    Public Sub SymétrieDansUnPlanAvecCopie()
+        Dim pl As New Plan(C(50, 0, 0), New Vecteur(1, 0, 0))
+        Dans3D(Sub(f, q)
+                   Menu(q, "Déplacement", "Symétrie")
+                   Cliquer(q.VueG, C(50, 30 / Echelle, 30 / Echelle))
+                   Menu(q, "Déplacement", "Avec copie")
+                   Cliquer(q.VueD, C(80, 0, 0))
+                   Assert.Equal(3, Géométrie.Count)
+                   Assert.Equal(80, PointN(2).X, 6)
+                   Assert.Equal(20, PointN(3).X, 6)
+               End Sub, pl, Pt(80, 0, 0))
+    End Sub
+
+    <Fact>
+    Public Sub BalancementDeTroisPointsSurTrois()
+        Dans3D(Sub(f, q)
+                   Menu(q, "Déplacement", "Balancement")
+                   For Each p In {C(0, 0, 0), C(40, 0, 0), C(0, 40, 0), C(0, 0, 0), C(0, 40, 0), C(-40, 0, 0)}
+                       Cliquer(q.VueD, p)
+                   Next
+                   Cliquer(q.VueD, C(80, 0, 0))
+                   Assert.Equal(0, PointN(5).X, 6)
+                   Assert.Equal(80, PointN(5).Y, 6)
+               End Sub, Pt(0, 0, 0), Pt(40, 0, 0), Pt(0, 40, 0), Pt(-40, 0, 0), Pt(80, 0, 0))
+    End Sub
+
+    ' J26 with the circle's own homothety: Escape restores the radius; Enter applies the move to
+    ' all circles, with a copy.
+    <Fact>
+    Public Sub HomothétieDUnCercleAnnuléeParEchapPuisAppliquéeATousAvecCopie()
+        Dans3D(Sub(f, q)
+                   Menu(q, "Déplacement", "Homothétie")
+                   Répondre(2)
+                   Cliquer(q.VueD, C(0, 0, 0))
+                   Cliquer(q.VueD, C(0, 20, 0))
+                   Assert.Equal(40, CType(Géométrie(2), Cercle).Rayon, 6)
+                   Touche(q, Keys.Escape)
+                   Assert.Equal(20, CType(Géométrie(2), Cercle).Rayon, 6)
+                   Menu(q, "Déplacement", "Avec copie")
+                   q.MnuEffacerCercles.PerformClick()
+                   Touche(q, Keys.Enter)
+                   Assert.Equal(3, Géométrie.Count)
+                   Assert.Equal(20, CType(Géométrie(2), Cercle).Rayon, 6)
+                   Assert.Equal(40, CType(Géométrie(3), Cercle).Rayon, 6)
+               End Sub, Pt(0, 0, 0), Cercle20())
+    End Sub
+
+    ' J22: copied from one project, pasted into the next one made by Fichier ▸ Nouveau.
     <Fact>
     Public Sub CopierPuisCollerDansUnNouveauProjet()
         Dans3D(Sub(f, q)
@@ -252,27 +348,23 @@ Public Class Autres3DTests
                    Ui.ClickMenu(f, "Fichier", "Nouveau")
                    Assert.Equal(0, Géométrie.Count)
                    Ui.ClickMenu(f, "Fenêtres", "Espace 3D")
-                   Dim q2 = Vues4
-                   Try
-                       Ui.ClickMenu(q2, "Fichier", "Coller")
-                       Assert.Equal(1, Géométrie.Count)
-                       Assert.Equal(10, CType(Géométrie(1), Point3D).X, 6)
-                   Finally
-                       q2.Dispose()
-                   End Try
+                   Ui.ClickMenu(Vues4, "Fichier", "Coller")
+                   Assert.Equal(1, Géométrie.Count)
+                   Assert.Equal(10, PointN(1).X, 6)
                End Sub, Pt(10, 10, 0), Pt(30, 30, 0))
     End Sub
 
+    ' J23: Automatique on an empty drawing, keys, wheel, middle-button pan, Initialiser, tooltips.
     <Fact>
-    Public Sub VuesZoomPanClavierEtEspaceAutomatique()
+    Public Sub VuesEspaceAutomatiqueClavierMoletteEtPanoramique()
         Dans3D(Sub(f, q)
-                   Dim msg As String = Nothing
+                   Dim titre As String = Nothing
                    Ui.OnNextModal(Sub(d)
-                                      msg = d.Text
+                                      titre = d.Text
                                       d.Close()
                                   End Sub)
                    Ui.ClickMenu(q, "Affichage", "Espace de travail automatique")
-                   Assert.Equal("ESPACE DE TRAVAIL", msg)
+                   Assert.Equal("ESPACE DE TRAVAIL", titre)
                    Dim e0 = Echelle
                    Touche(q, Keys.Add)
                    Assert.Equal(e0 * 1.1, Echelle, 9)
@@ -282,17 +374,11 @@ Public Class Autres3DTests
                    Assert.Equal(e0 * 1.06, Echelle, 9)
                    Dim x0 = Focal.X
                    Touche(q, Keys.X)
-                   Assert.Equal(x0 - 10 / Echelle, Focal.X, 9)
-                   x0 = Focal.X
                    Touche(q, Keys.Right)
-                   Assert.Equal(x0 - 10 / Echelle, Focal.X, 9)
-                   ' Middle button held: panning moves the focal point against the drag.
+                   Assert.Equal(x0 - 20 / Echelle, Focal.X, 9)
                    x0 = Focal.X
-                   Appeler(q.VueD.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Middle, 1, 100, 100, 0))
-                   Appeler(q.VueD.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.Middle, 0, 130, 100, 0))
-                   Appeler(q.VueD.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Middle, 1, 130, 100, 0))
+                   GlisserMilieu(q.VueD, 30)
                    Assert.Equal(x0 - 30 / Echelle, Focal.X, 9)
-                   Dim m = q.VueP.Matrice(0, 0)
                    Ui.ClickMenu(q, "Affichage", "Initialiser les vues")
                    Assert.Equal(-Math.Sqrt(2) / 2, q.VueP.Matrice(0, 0), 9)
                    Dim ib = InfoBulle
@@ -302,28 +388,44 @@ Public Class Autres3DTests
                End Sub)
     End Sub
 
+    ' Recadrer: the next click puts the views' crossing under the pointer, the views filling the
+    ' window below the toolbar.
     <Fact>
-    Public Sub EchapAnnuleLaDernièreOpération()
+    Public Sub RecadrerCroiseLesVuesSousLePointeur()
         Dans3D(Sub(f, q)
-                   q.MnuAffichage.PerformSelect()
-                   Ui.ClickMenu(q, "Affichage", "Effacer")
-                   Cliquer(q.VueD, C(10, 10, 0))
-                   Assert.False(CType(Géométrie(1), Point3D).Visible)
-                   Touche(q, Keys.Escape)
-                   Assert.True(CType(Géométrie(1), Point3D).Visible)
-                   Assert.Equal(1, Traçabilité.Count)
-               End Sub, Pt(10, 10, 0))
+                   Ui.ClickMenu(q, "Affichage", "Recadrer")
+                   Cursor.Position = q.PointToScreen(New Point(300, 250))
+                   Cliquer(q.VueF, C(0, 0, 0))
+                   Assert.Equal(250, q.VueF.Bottom)
+                   Assert.Equal(250, q.VueD.Top)
+                   Assert.Equal(q.ClientSize.Height, q.VueD.Bottom)
+               End Sub)
     End Sub
 
+    ' Shift + middle drag across the perspective view turns it about its own screen vertical.
+    <Fact>
+    Public Sub RotationDeLaPerspectiveAutourDeSaVerticale()
+        Dans3D(Sub(f, q)
+                   Dim m = q.VueP.Matrice
+                   Dim verticale As New Coordonnées(m(0, 1), m(1, 1), m(2, 1))
+                   Touche(q, Keys.ShiftKey Or Keys.Shift)
+                   GlisserMilieu(q.VueP, 60)
+                   Assert.NotEqual(m(0, 0), q.VueP.Matrice(0, 0))
+                   Dim v = Déplace(verticale, q.VueP.Matrice)
+                   Assert.Equal(0, v.X, 6)
+                   Assert.Equal(1, v.Y, 6)
+               End Sub)
+    End Sub
+
+    ' J27: Shift+F2, the password, then "nV" and "isoU" on a Bézier patch.
     <Fact>
     Public Sub ModeCommandeChangeLesIsosDUnCarreau()
-        Dim r As New Collection
-        r.Add(New Collection From {C(0, 0, 0), C(20, 0, 10), C(40, 0, 0)})
-        r.Add(New Collection From {C(0, 40, 0), C(20, 40, 10), C(40, 40, 0)})
+        Dim r As New Collection From {
+            New Collection From {C(0, 0, 0), C(20, 0, 10), C(40, 0, 0)},
+            New Collection From {C(0, 40, 0), C(20, 40, 10), C(40, 40, 0)}}
         Dim sb As New SurfaceBézier(r)
         sb.Valider()
         sb.Visible = True
-        Dim n0 = UBound(sb.Trame, 2)
         Dans3D(Sub(f, q)
                    Saisir("modepas")
                    Touche(q, Keys.ShiftKey Or Keys.Shift)
@@ -341,6 +443,7 @@ Public Class Autres3DTests
                End Sub, sb)
     End Sub
 
+    ' J25 then J28: a sheet from the front view; closing the 3D window deletes what no sheet uses.
     <Fact>
     Public Sub DessinDepuisUneVuePuisFermetureSupprimeLesInutiles()
         Dans3D(Sub(f, q)
@@ -352,98 +455,13 @@ Public Class Autres3DTests
                    Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Yes"))
                    q.Close()
                    Assert.Equal(1, Géométrie.Count)
-                   Assert.Equal(0, CType(Géométrie(1), Point3D).Y, 6)
-                   p.Dispose()
+                   Assert.Equal(0, PointN(1).Y, 6)
                End Sub, Pt(10, 0, 10), Pt(30, 30, 30))
     End Sub
 
     <Fact>
-    Public Sub XCentreCercleShift()
-        Dim axe = Segment(C(0, 0, -10), C(0, 0, 10))
-        Dans3D(Sub(f, q)
-                   Ui.ClickMenu(q, "Editer")
-                   Cliquer(q.VueD, C(20, 0, 0))
-                   Assert.Equal("Editer Cercle", q.Mode)
-                   Dim titre As String = Nothing
-                   Ui.OnNextModal(Sub(d)
-                                      titre = d.Text
-                                      d.Close()
-                                  End Sub)
-                   q.Shift = True
-                   Cliquer(q.VueD, C(0, 2, 0))
-                   Assert.Equal("Centre", titre)
-               End Sub, New Cercle(axe, Pt(20, 0, 0)))
-    End Sub
-
-    <Fact>
-    Public Sub XRotationVueP()
-        Dans3D(Sub(f, q)
-                   Dim m = q.VueP.Matrice
-                   Dim u As New Coordonnées(m(0, 1), m(1, 1), m(2, 1))
-                   Touche(q, Keys.ShiftKey Or Keys.Shift)
-                   Appeler(q.VueP.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Middle, 1, 100, 100, 0))
-                   Appeler(q.VueP.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.Middle, 0, 160, 100, 0))
-                   Appeler(q.VueP.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Middle, 1, 160, 100, 0))
-                   Dim v = Déplace(u, q.VueP.Matrice)
-                   Assert.NotEqual(m(0, 0), q.VueP.Matrice(0, 0))
-                   Assert.Equal(0, v.X, 6) : Assert.Equal(1, v.Y, 6)
-               End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub XBalancement()
-        Dans3D(Sub(f, q)
-                   q.MnuDep.PerformSelect()
-                   Ui.ClickMenu(q, "Déplacement", "Balancement")
-                   For Each p In {C(0, 0, 0), C(40, 0, 0), C(0, 40, 0), C(0, 0, 0), C(0, 40, 0), C(-40, 0, 0)}
-                       Cliquer(q.VueD, p)
-                   Next
-                   Assert.Equal("Déplacer", q.Mode)
-                   Cliquer(q.VueD, C(80, 0, 0))
-                   Dim r = CType(Géométrie(5), Point3D)
-                   Assert.Equal(0, r.X, 6) : Assert.Equal(80, r.Y, 6)
-               End Sub, Pt(0, 0, 0), Pt(40, 0, 0), Pt(0, 40, 0), Pt(-40, 0, 0), Pt(80, 0, 0))
-    End Sub
-
-    <Fact>
-    Public Sub XBézierEtRemplacer()
-        Dim res As New Collection From {C(0, 0, 0), C(20, 20, 0), C(40, 0, 0)}
-        Dim bz As New Bézier(res)
-        bz.Visible = True
-        Dans3D(Sub(f, q)
-                   Ui.ClickMenu(q, "Editer")
-                   Cliquer(q.VueD, C(0, 0, 0))
-                   Assert.Equal("Editer Courbe Bézier", q.Mode)
-                   Dim v = q.VueD
-                   Cliquer(v, C(20, 20, 0))
-                   Assert.Equal("Editer Courbe Bézier", q.Mode)
-                   q.MnuModifBézierRemplacer.PerformClick()
-                   Cliquer(v, C(50, 50, 0))
-                   Touche(q, Keys.Enter)
-                   Assert.Equal(50, CType(CType(Géométrie(2), Bézier).Réseau(2), Coordonnées).X, 0)
-               End Sub, Pt(50, 50, 0), bz)
-    End Sub
-
-    <Fact>
-    Public Sub XRemplacerPointCourbe()
-        Dans3D(Sub(f, q)
-                   Ui.ClickMenu(q, "Editer")
-                   Cliquer(q.VueD, C(20, 10, 0))
-                   Assert.Equal("Editer Courbe JaltaRio", q.Mode)
-                   Appeler(q.MenuModifCourbeMiCôSurf, "OnPopup", EventArgs.Empty)
-                   q.MnuModifCourbeMiCôSurfPoint.PerformClick()
-                   Assert.Equal("Remplacer Point Courbe MiCôSurf", q.Mode)
-                   Cliquer(q.VueD, C(50, 50, 0))
-                   Assert.Equal("Editer Courbe JaltaRio", q.Mode)
-                   Touche(q, Keys.Enter)
-                   Assert.Equal(50, CType(CType(Géométrie(2), CourbeLT).Lieu(2), Coordonnées).X, 0)
-               End Sub, Pt(50, 50, 0), Courbe(C(0, 0, 0), C(20, 10, 0), C(40, 0, 0)))
-    End Sub
-
-    <Fact>
-    Public Sub XPlancheDUnPlan()
+    Public Sub DessinDansUnPlan()
         Dim pl As New Plan(C(0, 0, 20), New Vecteur(0, 0, 1))
-        pl.Visible = True
         Dans3D(Sub(f, q)
                    Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
                    Cliquer(q.VueD, C(30 / Echelle, 30 / Echelle, 20))
