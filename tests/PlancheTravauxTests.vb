@@ -54,7 +54,9 @@ Public Class PlancheTravauxTests
         Souris(p, "OnMouseUp", MouseButtons.Left, h1, v1)
     End Sub
 
+    ' A key pressed on the sheet, once pending paints are done.
     Private Shared Sub Touche(p As Planche, k As Keys)
+        Application.DoEvents()
         Appel(p, "OnKeyDown", New KeyEventArgs(k))
         Appel(p, "OnKeyUp", New KeyEventArgs(k))
     End Sub
