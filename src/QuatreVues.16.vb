@@ -428,6 +428,7 @@ Partial Public Class QuatreVues
         For Each NewElt In ElémentsCopiés
             Géométrie.Add(NewElt)
         Next
+        PetitPoucet()
         ' The list is emptied and the item disabled, so a second paste cannot add the same
         ' elements again.
         ElémentsCopiés = New Collection

@@ -351,6 +351,8 @@ Public Class Autres3DTests
                    Ui.ClickMenu(Vues4, "Fichier", "Coller")
                    Assert.Equal(1, Géométrie.Count)
                    Assert.Equal(10, PointN(1).X, 6)
+                   Touche(Vues4, Keys.Escape)
+                   Assert.Equal(0, Géométrie.Count)
                End Sub, Pt(10, 10, 0), Pt(30, 30, 0))
     End Sub
 
