@@ -1,48 +1,17 @@
-Imports System.Reflection
-
 ''' <summary>The sheet's annotations (issue 9): dimensions, texts, line style, symbol button.</summary>
 Public Class AnnotationTests
     ' A new sheet (Fenêtres > Nouveau dessin 2D) on an empty project, run with test, then closed.
     Private Shared Sub SurPlanche(test As Action(Of Planche))
-        Ui.StartMain(Sub(f)
-                         Géométrie = New Collection : NuméroPlanche = 0 : Unité = 1
-                         Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
-                         Dim p = DirectCast(f.ActiveMdiChild, Planche)
-                         Try
-                             test(p)
-                         Finally
-                             Unité = 1
-                             Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Yes"))
-                             p.Close()
-                         End Try
-                     End Sub)
-    End Sub
-
-    ' A mouse event of the sheet's picture box at the sheet's coordinates (h, v).
-    Private Shared Sub Souris(p As Planche, quoi As String, h As Double, v As Double)
-        Dim d = p.Dessin1
-        Dim e As New MouseEventArgs(MouseButtons.Left, 1, CInt(h * d.RapportGlobal + d.H0 + d.dH), CInt(d.V0 - d.dV - v * d.RapportGlobal), 0)
-        GetType(Control).GetMethod(quoi, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d.PictureBox1, {e})
-    End Sub
-
-    Private Shared Sub Clic(p As Planche, h As Double, v As Double)
-        Souris(p, "OnMouseDown", h, v)
-        Souris(p, "OnMouseUp", h, v)
-    End Sub
-
-    Private Shared Sub Glisser(p As Planche, h0 As Double, v0 As Double, h1 As Double, v1 As Double)
-        Souris(p, "OnMouseDown", h0, v0)
-        Souris(p, "OnMouseMove", h1, v1)
-        Souris(p, "OnMouseUp", h1, v1)
-    End Sub
-
-    Private Shared Sub Entrée(p As Planche)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(p, {New KeyEventArgs(Keys.Enter)})
-    End Sub
-
-    Private Shared Sub Bouton(p As Planche, tag As String)
-        Dim b = p.BarreOutils.Buttons.Cast(Of ToolBarButton)().First(Function(x) CStr(x.Tag) = tag)
-        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(p.BarreOutils, {New ToolBarButtonClickEventArgs(b)})
+        SurNouvellePlanche(Sub()
+                               Géométrie = New Collection : NuméroPlanche = 0 : Unité = 1
+                           End Sub,
+                           Sub(f, p)
+                               Try
+                                   test(p)
+                               Finally
+                                   Unité = 1
+                               End Try
+                           End Sub)
     End Sub
 
     ' The item of the sheet's current right-click menu at a path of captions.
@@ -86,12 +55,12 @@ Public Class AnnotationTests
                        Assert.Equal(0.05, p.Dessin1.EchDessin)
                        Unité = 10
                        Ajouter(p, Pt(100, 200), Pt(400, 600))
-                       Bouton(p, "COTE")
+                       Outil(p, "COTE")
                        Clic(p, 100, 200)
                        Clic(p, 400, 600)
                        Clic(p, 600, 300)
                        MenuDroit(p, "Valeur absolue")
-                       Entrée(p)
+                       Touche(p, Keys.Enter)
                        Dim cote = Géométrie.OfType(Of Cote)().Single()
                        Assert.Equal(1, cote.Type)
                        Assert.Equal(500, cote.Valeur, 6)
@@ -105,12 +74,12 @@ Public Class AnnotationTests
     Public Sub CoteDAngleGlisséeDansLeSecteurVoisinMesureCeSecteur()
         SurPlanche(Sub(p)
                        Ajouter(p, Dr(0, 0, 60, 0), Dr(0, 0, 30, 30 * Math.Sqrt(3)))
-                       Bouton(p, "COTE")
+                       Outil(p, "COTE")
                        Clic(p, 50, 0)
                        Clic(p, 20, 20 * Math.Sqrt(3))
                        ' Pressed inside the 60° sector, released in the 120° one.
                        Glisser(p, 40, 15, -20, 20)
-                       Entrée(p)
+                       Touche(p, Keys.Enter)
                        Dim cote = Géométrie.OfType(Of Cote)().Single()
                        Assert.Equal(32, cote.Type)
                        Assert.Equal(120, cote.Valeur, 3)
@@ -120,15 +89,12 @@ Public Class AnnotationTests
     <Fact>
     Public Sub TextePlacéGardeSaChaînePositionEtAlignement()
         SurPlanche(Sub(p)
-                       Ui.OnNextModal(Sub(d)
-                                          Ui.AllControls(d).OfType(Of TextBox)().First().Text = "Vue de face"
-                                          Ui.ClickButton(d, "OK")
-                                      End Sub)
-                       Bouton(p, "TEXTE")
+                       Répondre("Vue de face", "OK")
+                       Outil(p, "TEXTE")
                        MenuDroit(p, "Alignement", "à droite")
                        Clic(p, 30, 40)
                        Glisser(p, 30, 40, 50, 60)
-                       Entrée(p)
+                       Touche(p, Keys.Enter)
                        Dim t = Géométrie.OfType(Of Texte)().Single()
                        Assert.Equal("Vue de face", t.Chaine)
                        Assert.Equal(2, t.Alignement)

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Vallevo.ModuleGlobal
 Imports Vallevo.ModuleGéométrie
 
@@ -56,34 +55,6 @@ Public Class Autres3DTests
         Appeler(v.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, px.X, px.Y, 0))
     End Sub
 
-    Private Shared Sub Touche(q As QuatreVues, k As Keys)
-        Appeler(q, "OnKeyDown", New KeyEventArgs(k))
-    End Sub
-
-    Private Shared Sub Appeler(c As Object, nom As String, e As EventArgs)
-        c.GetType().GetMethod(nom, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
-    End Sub
-
-    ' Answers an Editeur* dialog with a value, as typed, then Valider.
-    Private Shared Sub Répondre(valeur As Double)
-        Ui.OnNextModal(Sub(d)
-                           Dim tb = Ui.Find(Of TextBox)(d, "Cellule")
-                           tb.Focus()
-                           tb.SelectAll()
-                           tb.Modified = True
-                           tb.Text = valeur.ToString(Globalization.CultureInfo.CurrentCulture)
-                           Ui.ClickButton(d, "Valider")
-                       End Sub)
-    End Sub
-
-    ' Answers an InputBox with text, then OK.
-    Private Shared Sub Saisir(texte As String)
-        Ui.OnNextModal(Sub(d)
-                           Ui.AllControls(d).OfType(Of TextBox)().First().Text = texte
-                           Ui.ClickButton(d, "OK")
-                       End Sub)
-    End Sub
-
     Private Shared Function C(x As Double, y As Double, z As Double) As Coordonnées
         Return New Coordonnées(x, y, z)
     End Function
@@ -102,11 +73,6 @@ Public Class Autres3DTests
         Return New Cercle(Segment(C(0, 0, -10), C(0, 0, 10)), Pt(20, 0, 0))
     End Function
 
-    Private Shared Function Pixel(v As Vue, p As Coordonnées) As Point
-        Dim q = Déplace(p, v.Matrice)
-        Return New Point(CInt(Math.Round(q.X * Echelle + v.H0)), CInt(Math.Round(v.PictureBox1.Height - (q.Y * Echelle + v.V0))))
-    End Function
-
     ' Left button pressed at model point a, dragged to b, released (a drag while editing).
     Private Shared Sub Glisser(v As Vue, a As Coordonnées, b As Coordonnées)
         Dim pa = Pixel(v, a), pb = Pixel(v, b)
@@ -122,12 +88,6 @@ Public Class Autres3DTests
         Appeler(v.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Middle, 1, 100 + dx, 100, 0))
     End Sub
 
-    Private Shared Sub Menu(q As QuatreVues, ParamArray chemin() As String)
-        ' Opening a top menu selects it first (MnuAffichage_Select, MnuDep_Select set the filters).
-        Ui.MenuItemAt(q, chemin(0)).PerformSelect()
-        Ui.ClickMenu(q, chemin)
-    End Sub
-
     Private Shared Function PointN(i As Integer) As Point3D
         Return CType(Géométrie(i), Point3D)
     End Function
@@ -139,7 +99,7 @@ Public Class Autres3DTests
                    Ui.ClickMenu(q, "Editer")
                    Cliquer(q.VueD, C(15, 0, 0))
                    Assert.Equal("Editer Droite", q.Mode)
-                   Répondre(50)
+                   Répondre("50")
                    q.MnuModifDroiteLongueur.PerformClick()
                    Touche(q, Keys.Enter)
                    Assert.Equal(50, CType(Géométrie(1), Droite).Longueur, 6)
@@ -152,7 +112,7 @@ Public Class Autres3DTests
                    Ui.ClickMenu(q, "Editer")
                    Cliquer(q.VueD, C(20, 0, 0))
                    Assert.Equal("Editer Cercle", q.Mode)
-                   Répondre(7)
+                   Répondre("7")
                    q.MnuModifCercleRayon.PerformClick()
                    Touche(q, Keys.Enter)
                    Assert.Equal(7, CType(Géométrie(1), Cercle).Rayon, 6)
@@ -190,8 +150,7 @@ Public Class Autres3DTests
                    Assert.Equal(30, CType(CType(Géométrie(2), CourbeLT).Lieu(2), Coordonnées).Y, 0)
                    Ui.ClickMenu(q, "Editer")
                    Cliquer(q.VueD, C(40, 0, 0))
-                   Appeler(q.MenuModifCourbeMiCôSurf, "OnPopup", EventArgs.Empty)
-                   q.MnuModifCourbeMiCôSurfPoint.PerformClick()
+                   Choisir(q.MnuModifCourbeMiCôSurfPoint)
                    Cliquer(q.VueD, C(60, 60, 0))
                    Touche(q, Keys.Enter)
                    Assert.Equal(60, CType(CType(Géométrie(2), CourbeLT).Lieu(3), Coordonnées).X, 6)
@@ -276,13 +235,13 @@ Public Class Autres3DTests
     Public Sub RotationAutourDUneDroitePuisHomothétie()
         Dans3D(Sub(f, q)
                    Menu(q, "Déplacement", "Rotation")
-                   Répondre(90)
+                   Répondre("90")
                    Cliquer(q.VueF, C(0, 0, 25))
                    Cliquer(q.VueD, C(10, 0, 0))
                    Assert.Equal(0, PointN(2).X, 6)
                    Assert.Equal(10, Math.Abs(PointN(2).Y), 6)
                    Menu(q, "Déplacement", "Homothétie")
-                   Répondre(2)
+                   Répondre("2")
                    Cliquer(q.VueD, C(0, 0, 0))
                    Cliquer(q.VueD, PointN(2).Coor)
                    Assert.Equal(20, Math.Abs(PointN(2).Y), 6)
@@ -322,7 +281,7 @@ Public Class Autres3DTests
     Public Sub HomothétieDUnCercleAnnuléeParEchapPuisAppliquéeATousAvecCopie()
         Dans3D(Sub(f, q)
                    Menu(q, "Déplacement", "Homothétie")
-                   Répondre(2)
+                   Répondre("2")
                    Cliquer(q.VueD, C(0, 0, 0))
                    Cliquer(q.VueD, C(0, 20, 0))
                    Assert.Equal(40, CType(Géométrie(2), Cercle).Rayon, 6)
@@ -429,16 +388,16 @@ Public Class Autres3DTests
         sb.Valider()
         sb.Visible = True
         Dans3D(Sub(f, q)
-                   Saisir("modepas")
+                   Répondre("modepas", "OK")
                    Touche(q, Keys.ShiftKey Or Keys.Shift)
                    Touche(q, Keys.F2 Or Keys.Shift)
                    Assert.Equal("Commande", q.Mode)
-                   Saisir("nV")
-                   Saisir("7")
+                   Répondre("nV", "OK")
+                   Répondre("7", "OK")
                    Cliquer(q.VueD, C(0, 0, 0))
                    Assert.Equal(7, UBound(CType(Géométrie(1), SurfaceBézier).Trame, 2))
-                   Saisir("isoU")
-                   Saisir("1")
+                   Répondre("isoU", "OK")
+                   Répondre("1", "OK")
                    Cliquer(q.VueD, C(0, 0, 0))
                    Assert.Equal(2, Géométrie.Count)
                    Assert.IsType(Of Bézier)(Géométrie(2))

@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports Vallevo.ModuleGlobal
 Imports Vallevo.ModuleGéométrie
 
@@ -28,27 +27,14 @@ Public Class Construction3DTests
 
     ''' <summary>Left click in view v at the pixel showing model point (x, y, z).</summary>
     Private Shared Sub Clic(v As Vue, x As Double, y As Double, z As Double)
-        Dim p = Déplace(New Coordonnées(x, y, z), v.Matrice)
-        Dim e As New MouseEventArgs(MouseButtons.Left, 1, CInt(Math.Round(p.X * Echelle + v.H0)),
-                                    CInt(Math.Round(v.PictureBox1.Height - (p.Y * Echelle + v.V0))), 0)
-        GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(v.PictureBox1, {e})
+        Dim px = Pixel(v, New Coordonnées(x, y, z))
+        Appeler(v.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, px.X, px.Y, 0))
     End Sub
 
     ''' <summary>Left click in view v on a corner of plane p's pictogram (a square of ±30 pixels in the plane).</summary>
     Private Shared Sub ClicPlan(v As Vue, p As Plan)
         Dim c = Déplace(New Coordonnées(30 / Echelle, 30 / Echelle, 0), p.Matrice, p.Décalage)
         Clic(v, c.X, c.Y, c.Z)
-    End Sub
-
-    ''' <summary>Opens the item's context menu (its Popup starts a new construction) and clicks the item.</summary>
-    Private Shared Sub Choisir(item As MenuItem)
-        GetType(Menu).Assembly.GetType("System.Windows.Forms.ContextMenu").GetMethod("OnPopup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item.Parent, {EventArgs.Empty})
-        item.PerformClick()
-    End Sub
-
-    ''' <summary>A key pressed in the 3D window (its KeyDown, as KeyPreview routes it).</summary>
-    Private Shared Sub Touche(q As QuatreVues, k As Keys)
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(q, {New KeyEventArgs(k)})
     End Sub
 
     ''' <summary>Answers the next EditeurPoint with (x, y, z).</summary>
@@ -127,7 +113,7 @@ Public Class Construction3DTests
     Private Shared Sub AttendreMessage()
         Message = Nothing
         Ui.OnNextModal(Sub(d)
-                           Message = CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
+                           Message = TexteDuMessage(d)
                            Ui.ClickButton(d, "OK")
                        End Sub)
     End Sub
@@ -299,7 +285,7 @@ Public Class Construction3DTests
 
     ''' <summary>Clicks toolbar button i of the 3D window (its ButtonClick).</summary>
     Private Shared Sub Bouton(q As QuatreVues, i As Integer)
-        GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(q.BarreOutils, {New ToolBarButtonClickEventArgs(q.BarreOutils.Buttons(i))})
+        Appeler(q.BarreOutils, "OnButtonClick", New ToolBarButtonClickEventArgs(q.BarreOutils.Buttons(i)))
     End Sub
 
     ''' <summary>A surface ruled between two segments, validated.</summary>

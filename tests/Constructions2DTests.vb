@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>The 2D sheet's construction jobs (J29 to J34): points, lines, hatching, circles, curves, zones.</summary>
 Public Class Constructions2DTests
     ' ---- driving the sheet as a user would ----
@@ -24,64 +22,23 @@ Public Class Constructions2DTests
                      End Sub)
     End Sub
 
-    Private Shared Sub Appel(o As Object, t As Type, nom As String, ParamArray args() As Object)
-        t.GetMethod(nom, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(o, args)
-    End Sub
-
-    ' Clicks the toolbar button whose Tag is tag.
-    Private Shared Sub Outil(p As Planche, tag As String)
-        Dim b = p.BarreOutils.Buttons.Cast(Of ToolBarButton)().First(Function(x) CStr(x.Tag) = tag)
-        Appel(p.BarreOutils, GetType(ToolBar), "OnButtonClick", New ToolBarButtonClickEventArgs(b))
-    End Sub
-
-    ' Chooses item of a right-click menu (the menu pops up) or of the sheet's menu bar (its menu opens).
-    Private Shared Sub Choisir(item As MenuItem)
-        If TypeOf item.Parent Is ContextMenu Then
-            Appel(item.Parent, GetType(ContextMenu), "OnPopup", EventArgs.Empty)
-        Else
-            DirectCast(item.Parent, MenuItem).PerformSelect()
-        End If
-        item.PerformClick()
-    End Sub
-
-    ' A left click on the sheet at the sheet position (h, v).
+    ' A left click on the sheet at the sheet position (h, v), Shift held down if shift; then pending paints are done.
     Private Shared Sub Clic(p As Planche, h As Double, v As Double, Optional shift As Boolean = False)
-        Dim d = p.Dessin1
-        Application.DoEvents()
-        Dim x = CInt(Math.Round(h * d.RapportGlobal + d.H0 + d.dH))
-        Dim y = CInt(Math.Round(d.V0 - d.dV - v * d.RapportGlobal))
         If shift Then Touche(p, Keys.ShiftKey Or Keys.Shift)
-        Dim e As New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)
-        Appel(d.PictureBox1, GetType(Control), "OnMouseDown", e)
-        Appel(d.PictureBox1, GetType(Control), "OnMouseUp", e)
-        If shift Then Appel(p, GetType(Control), "OnKeyUp", New KeyEventArgs(Keys.ShiftKey))
+        Gestes.Clic(p, h, v)
+        If shift Then Appeler(p, "OnKeyUp", New KeyEventArgs(Keys.ShiftKey))
         Application.DoEvents()
     End Sub
 
+    ' A key pressed on the sheet; then pending paints are done.
     Private Shared Sub Touche(p As Planche, k As Keys)
-        Appel(p, GetType(Control), "OnKeyDown", New KeyEventArgs(k))
+        Gestes.Touche(p, k)
         Application.DoEvents()
     End Sub
 
-    ' Types text in the text box named nom of dialog d.
-    Private Shared Sub Taper(d As Form, nom As String, texte As String)
-        Dim t = Ui.Find(Of TextBox)(d, nom)
-        t.Text = texte
-        t.Modified = True
-        Appel(t, GetType(Control), "OnTextChanged", EventArgs.Empty)
-    End Sub
-
-    ' The text of a MsgBox (Mono's message box form draws it).
+    ' The title and text of a MsgBox.
     Private Shared Function Texte(d As Form) As String
-        Return d.Text & ": " & CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
-    End Function
-
-    ' Whether the button's caption is drawn (Mono leaves it out of a button too low for its font).
-    Private Shared Function Lisible(b As ButtonBase) As Boolean
-        Using bmp As New Bitmap(b.Width, b.Height)
-            b.DrawToBitmap(bmp, New Rectangle(0, 0, b.Width, b.Height))
-            Return Enumerable.Range(0, b.Width * b.Height).Any(Function(i) bmp.GetPixel(i Mod b.Width, i \ b.Width).GetBrightness() < 0.3)
-        End Using
+        Return d.Text & ": " & TexteDuMessage(d)
     End Function
 
     Private Shared Function Dernier() As Object
@@ -105,11 +62,6 @@ Public Class Constructions2DTests
                     $"({c.X}, {c.Y}, {c.Z}) is not ({h}, 0, {v})")
     End Sub
 
-    Private Shared Sub Valeur(d As Form, nom As String, texte As String)
-        Taper(d, nom, texte)
-        Ui.ClickButton(d, "Valider")
-    End Sub
-
     <Fact>
     Public Sub PointsPointésSaisisEtConstruits()
         SurPlanche(Sub(p)
@@ -117,14 +69,16 @@ Public Class Constructions2DTests
                        Clic(p, 20, 30)
                        Près(20, 30, Dernier().Coor)
                        Ui.OnNextModal(Sub(d)
-                                          Taper(d, "Horizontale", "40")
-                                          Valeur(d, "Verticale", "10")
+                                          Saisir(d, "40", "Horizontale")
+                                          Saisir(d, "10", "Verticale")
+                                          Ui.ClickButton(d, "Valider")
                                       End Sub)
                        Clic(p, 5, 5, shift:=True)
                        Près(40, 10, Dernier().Coor, 0.000001)
                        Ui.OnNextModal(Sub(d)
-                                          Taper(d, "Horizontale", "-7")
-                                          Valeur(d, "Verticale", "12")
+                                          Saisir(d, "-7", "Horizontale")
+                                          Saisir(d, "12", "Verticale")
+                                          Ui.ClickButton(d, "Valider")
                                       End Sub)
                        Choisir(p.MnuCréationPointCoordonnées)
                        Près(-7, 12, Dernier().Coor, 0.000001)
@@ -159,7 +113,7 @@ Public Class Constructions2DTests
                        Extrémités(Dernier(), 0, 0, 50, 0)
                        Dim base As Droite = Dernier()
                        Choisir(p.MnuDroiteVerticale)
-                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "25"))
+                       Répondre("25")
                        Clic(p, 70, 70, shift:=True)
                        Dim dv As Droite = Dernier()
                        Assert.Equal(25, dv.Pt0.X, 6) : Assert.Equal(25, dv.Pt1.X, 6)
@@ -169,14 +123,14 @@ Public Class Constructions2DTests
                        Dim dh As Droite = Dernier()
                        Assert.Equal(dh.Pt0.Z, dh.Pt1.Z, 6) : Assert.Equal(40, dh.Pt0.Z, 0)
                        Choisir(p.MnuDroiteOblique)
-                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "30"))
+                       Répondre("30")
                        Clic(p, 100, 20)
                        Dim dob As Droite = Dernier()
                        Assert.Equal(Math.Tan(Math.PI / 6), (dob.Pt1.Z - dob.Pt0.Z) / (dob.Pt1.X - dob.Pt0.X), 6)
                        Assert.Equal(dob.Pt0.Z + (100 - dob.Pt0.X) * Math.Tan(Math.PI / 6), 20, 0)
                        Choisir(p.MnuDroiteParallèle)
                        Clic(p, 10, 0)
-                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "15"))
+                       Répondre("15")
                        Clic(p, 10, 30)
                        Dim dp As Droite = Dernier()
                        Assert.Equal(15, DistPD(dp.Pt0, base), 6) : Assert.Equal(15, DistPD(dp.Pt1, base), 6) : Assert.True(dp.Pt0.Z > 10)
@@ -223,7 +177,7 @@ Public Class Constructions2DTests
                        Clic(p, 50, 70)
                        Près(50, 50, Dernier().Coor)
                        Choisir(p.MnuCercleCentreRayon)
-                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "10"))
+                       Répondre("10")
                        Clic(p, 120, 50)
                        Cercle(Dernier(), 120, 50, 10)
                        Choisir(p.MnuCercleConcentrique)
@@ -257,7 +211,7 @@ Public Class Constructions2DTests
                        Cercle(Dernier(), r - 100, r - 100, r, 0.000001)
                        Choisir(p.MnuCercleTangent)
                        Clic(p, -90, -100)
-                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "5"))
+                       Répondre("5")
                        Clic(p, -100, -90)
                        Cercle(Dernier(), -95, -95, 5, 0.000001)
                    End Sub)
@@ -321,7 +275,7 @@ Public Class Constructions2DTests
                        Près(120, 20, b.Lieu(b.Lieu.Count \ 2 + 1), 1)
                        Choisir(p.MnuCourbeParallèle)
                        Clic(p, 120, 20)
-                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "5"))
+                       Répondre("5")
                        Clic(p, 120, 40)
                        Dim b2 As CourbeLT = Dernier()
                        For Each q As Coordonnées In b2.Lieu
@@ -329,7 +283,7 @@ Public Class Constructions2DTests
                        Next
                        Choisir(p.MnuCourbeParallèle)
                        Clic(p, 30, 80)
-                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "5"))
+                       Répondre("5")
                        Clic(p, 30, 90)
                        Dim c2 As CourbeLT = Dernier()
                        For Each q As Coordonnées In c2.Lieu
@@ -352,7 +306,7 @@ Public Class Constructions2DTests
                        Rectangle(p)
                        Dim message As String = Nothing
                        Ui.OnNextModal(Sub(d)
-                                          Assert.All(d.Controls.OfType(Of Button)(), Sub(b) Assert.True(Lisible(b), b.Text))
+                                          Assert.All(d.Controls.OfType(Of Button)(), Sub(b) Assert.True(Encre(b) > 0, b.Text))
                                           Ui.ClickButton(d, "+45°")
                                           Ui.Find(Of NumericUpDown)(d, "Ecartement").Value = 2
                                           Ui.Find(Of CheckBox)(d, "Alluminium").Checked = False
@@ -423,13 +377,10 @@ Public Class Constructions2DTests
 
     ' Shift+F2 as a user types it (the Shift key goes down first), answering the password box.
     Private Shared Sub ShiftF2(p As Planche, motDePasse As String)
-        Ui.OnNextModal(Sub(d)
-                           d.Controls.OfType(Of TextBox)().First().Text = motDePasse
-                           Ui.ClickButton(d, "OK")
-                       End Sub)
+        Répondre(motDePasse, "OK")
         Touche(p, Keys.ShiftKey Or Keys.Shift)
         Touche(p, Keys.F2 Or Keys.Shift)
-        Appel(p, GetType(Control), "OnKeyUp", New KeyEventArgs(Keys.ShiftKey))
+        Appeler(p, "OnKeyUp", New KeyEventArgs(Keys.ShiftKey))
     End Sub
 
     <Fact>
@@ -463,7 +414,7 @@ Public Class Constructions2DTests
                        Clic(p, 0, -50) : Clic(p, 20, -30) : Clic(p, 40, -50)
                        Choisir(p.MnuCercleTangent)
                        Clic(p, -90, -100)
-                       Ui.OnNextModal(Sub(d) Valeur(d, "Cellule", "5"))
+                       Répondre("5")
                        Clic(p, -100, -90)
                        Assert.Equal(4, Géométrie.Count)
                        For Each c As Cercle In {Géométrie(3), Géométrie(4)}

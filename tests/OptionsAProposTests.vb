@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>The main window's other jobs: Options (main and 3D window), About, PRO activation, help.</summary>
 Public Class OptionsAProposTests
 
@@ -9,20 +7,6 @@ Public Class OptionsAProposTests
         boîte.SelectAll()
         boîte.Paste(texte)
     End Sub
-
-    ' Dark pixels the control draws (0 when Mono finds its text taller than the control).
-    Private Shared Function Encre(c As Control) As Integer
-        Dim n = 0
-        Using image As New Bitmap(c.Width, c.Height)
-            c.DrawToBitmap(image, New Rectangle(0, 0, c.Width, c.Height))
-            For x = 0 To image.Width - 1
-                For y = 0 To image.Height - 1
-                    If image.GetPixel(x, y).GetBrightness() < 0.3 Then n += 1
-                Next
-            Next
-        End Using
-        Return n
-    End Function
 
     <Fact>
     Public Sub OptionsValiderSetsTheWorkspaceAndUnitAndIgnoresABoundThatIsNotANumber()
@@ -94,13 +78,12 @@ Public Class OptionsAProposTests
                              f.MenuPRO.PerformClick()
                              Assert.Equal("Mot de passe attendu", titre)
                              Assert.False(PRO)
-                             GetType(Menu).Assembly.GetType("System.Windows.Forms.ContextMenu").GetMethod("OnPopup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.MenuContextuel, {EventArgs.Empty})
+                             Appeler(f.MenuContextuel, "OnPopup", EventArgs.Empty)
                              Assert.True(f.MenuPRO.Visible)
                              ' Shift+F3 with an empty code, then F3: no About while the edition is free.
-                             Dim touche = GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance)
                              Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "VALIDER"))
-                             touche.Invoke(f, {New KeyEventArgs(Keys.F3 Or Keys.Shift)})
-                             touche.Invoke(f, {New KeyEventArgs(Keys.F3)})
+                             Touche(f, Keys.F3 Or Keys.Shift)
+                             Touche(f, Keys.F3)
                              Assert.False(PRO)
                          End Sub)
         Finally

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The 2D sheet's other jobs (J39-J45, J48-J51, J55), run from a sheet as a user would: menus
 ''' opened then clicked, clicks and drags on the Dessin control, keys on the sheet, dialogs
@@ -12,71 +10,18 @@ Public Class PlancheTravauxTests
     ' Opens a blank sheet (Fenêtres ▸ Nouveau dessin 2D) on an empty drawing, runs test, then
     ' closes the sheet answering Yes to its question.
     Private Shared Sub SurPlanche(test As Action(Of Planche))
-        Ui.StartMain(Sub(f)
-                         Géométrie = New Collection : Traçabilité = New Collection : PetitPoucet()
-                         Déplacements = New Collection : Copie = True
-                         Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
-                         Dim p = DirectCast(f.ActiveMdiChild, Planche)
-                         Try
-                             test(p)
-                         Finally
-                             If Not p.IsDisposed Then
-                                 Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Yes"))
-                                 p.Close()
-                             End If
-                         End Try
-                     End Sub)
+        SurNouvellePlanche(Sub()
+                               Géométrie = New Collection : Traçabilité = New Collection : PetitPoucet()
+                               Déplacements = New Collection : Copie = True
+                           End Sub,
+                           Sub(f, p) test(p))
     End Sub
 
-    ' Opens the menu at path's first caption (its Select event) and clicks the item.
-    Private Shared Sub Menu(p As Planche, ParamArray path() As String)
-        Ui.MenuItemAt(p, path(0)).PerformSelect()
-        Ui.ClickMenu(p, path)
-    End Sub
-
-    Private Shared Sub Souris(p As Planche, quoi As String, b As MouseButtons, h As Double, v As Double)
-        Dim d = p.Dessin1
-        Appel(d.PictureBox1, quoi, New MouseEventArgs(b, 1, CInt(h * d.RapportGlobal + d.H0 + d.dH), CInt(d.V0 - d.dV - v * d.RapportGlobal), 0))
-    End Sub
-
-    ' A left click on the sheet at the plane position (h, v), once pending paints are done.
-    Private Shared Sub Clic(p As Planche, h As Double, v As Double)
-        Application.DoEvents()
-        Souris(p, "OnMouseDown", MouseButtons.Left, h, v)
-        Souris(p, "OnMouseUp", MouseButtons.Left, h, v)
-    End Sub
-
-    ' Presses the left button at (h0, v0), drags to (h1, v1) and releases it there.
-    Private Shared Sub Glisser(p As Planche, h0 As Double, v0 As Double, h1 As Double, v1 As Double)
-        Application.DoEvents()
-        Souris(p, "OnMouseDown", MouseButtons.Left, h0, v0)
-        Souris(p, "OnMouseMove", MouseButtons.Left, h1, v1)
-        Souris(p, "OnMouseUp", MouseButtons.Left, h1, v1)
-    End Sub
-
-    ' A key pressed on the sheet, once pending paints are done.
+    ' A key pressed and released on the sheet, once pending paints are done.
     Private Shared Sub Touche(p As Planche, k As Keys)
         Application.DoEvents()
-        Appel(p, "OnKeyDown", New KeyEventArgs(k))
-        Appel(p, "OnKeyUp", New KeyEventArgs(k))
-    End Sub
-
-    Private Shared Sub Appel(c As Control, nom As String, e As EventArgs)
-        GetType(Control).GetMethod(nom, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
-    End Sub
-
-    ' Types text into the dialog's text box as a user would (the box is marked as modified).
-    Private Shared Sub Saisir(d As Form, texte As String)
-        Dim t = Ui.AllControls(d).OfType(Of TextBox)().First()
-        t.Text = texte : t.Modified = True : Appel(t, "OnTextChanged", EventArgs.Empty)
-    End Sub
-
-    ' Answers the next dialog: types texte, then clicks bouton.
-    Private Shared Sub Répondre(texte As String, Optional bouton As String = "Valider")
-        Ui.OnNextModal(Sub(d)
-                           Saisir(d, texte)
-                           Ui.ClickButton(d, bouton)
-                       End Sub)
+        Appeler(p, "OnKeyDown", New KeyEventArgs(k))
+        Appeler(p, "OnKeyUp", New KeyEventArgs(k))
     End Sub
 
     ' The model point at plane position (h, v) and depth z (the sheet's depth by default).
@@ -442,13 +387,13 @@ Public Class PlancheTravauxTests
                        Touche(p, Keys.Subtract) : Touche(p, Keys.Subtract)
                        Assert.Equal(1.0, d.Zoom)
                        Assert.Equal(r, d.RapportGlobal, 9)
-                       Appel(d.PictureBox1, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 300, 300, 120))
+                       Appeler(d.PictureBox1, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 300, 300, 120))
                        Assert.Equal(r * 1.12, d.RapportGlobal, 9)
                        Touche(p, Keys.Right) : Touche(p, Keys.Up)
                        Assert.Equal({10.0, 10.0}, {d.dH, d.dV})
-                       Appel(d.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Middle, 1, 300, 300, 0))
-                       Appel(d.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.Middle, 0, 320, 330, 0))
-                       Appel(d.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Middle, 1, 320, 330, 0))
+                       Appeler(d.PictureBox1, "OnMouseDown", New MouseEventArgs(MouseButtons.Middle, 1, 300, 300, 0))
+                       Appeler(d.PictureBox1, "OnMouseMove", New MouseEventArgs(MouseButtons.Middle, 0, 320, 330, 0))
+                       Appeler(d.PictureBox1, "OnMouseUp", New MouseEventArgs(MouseButtons.Middle, 1, 320, 330, 0))
                        Assert.Equal({30.0, -20.0}, {d.dH, d.dV})
                        Souris(p, "OnMouseMove", MouseButtons.None, 50, 20)
                        Assert.Equal({"50", "20"}, p.HV.Text.Split({" "c}, StringSplitOptions.RemoveEmptyEntries))

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Reflection
 
 ''' <summary>Sheet output (J46 printing, J47 picture of a rectangle) and F12 pictures of the screen (J11).</summary>
 Public Class SortieTests
@@ -7,21 +6,9 @@ Public Class SortieTests
 
     ' Opens a blank sheet on an empty drawing, runs test, then closes the sheet answering Yes.
     Private Shared Sub SurPlanche(test As Action(Of FeuilleMère, Planche))
-        Ui.StartMain(Sub(f)
-                         Géométrie = New Collection : Traçabilité = New Collection : PetitPoucet()
-                         Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
-                         Dim p = DirectCast(f.ActiveMdiChild, Planche)
-                         Try
-                             test(f, p)
-                         Finally
-                             Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Yes"))
-                             p.Close()
-                         End Try
-                     End Sub)
-    End Sub
-
-    Private Shared Sub Appel(c As Control, nom As String, e As EventArgs)
-        GetType(Control).GetMethod(nom, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
+        SurNouvellePlanche(Sub()
+                               Géométrie = New Collection : Traçabilité = New Collection : PetitPoucet()
+                           End Sub, test)
     End Sub
 
     ' Answers a SaveFileDialog with the full path fichier.
@@ -101,7 +88,7 @@ Public Class SortieTests
                          ' Lets X show the window before the picture is taken.
                          Dim montré = Date.Now.AddSeconds(1)
                          Ui.WaitUntil(Function() Date.Now > montré)
-                         Dim bmp = ImageEnregistrée(Sub() Appel(f, "OnKeyDown", New KeyEventArgs(Keys.F12)))
+                         Dim bmp = ImageEnregistrée(Sub() Touche(f, Keys.F12))
                          Dim r = fond.RectangleToScreen(fond.ClientRectangle)
                          Assert.Equal(Screen.PrimaryScreen.Bounds.Size, bmp.Size)
                          Assert.Equal(couleur.ToArgb(), bmp.GetPixel(r.X + r.Width \ 2, r.Y + r.Height \ 2).ToArgb())
@@ -113,9 +100,9 @@ Public Class SortieTests
         SurPlanche(Sub(f, p)
                        Ui.ClickMenu(p, "Sortie", "Fichier Bitmap")
                        Dim b = p.Dessin1.PictureBox1
-                       Appel(b, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 160, 110, 0))
-                       Appel(b, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 40, 30, 0))
-                       Dim bmp = ImageEnregistrée(Sub() Appel(b, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 40, 30, 0)))
+                       Appeler(b, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 160, 110, 0))
+                       Appeler(b, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 40, 30, 0))
+                       Dim bmp = ImageEnregistrée(Sub() Appeler(b, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 40, 30, 0)))
                        Assert.Equal(New Size(120, 80), bmp.Size)
                        ' The sheet's white, not the rectangle's blue outline.
                        Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(60, 40).ToArgb())
