@@ -277,9 +277,10 @@ Fin:
         Entités = " Droite Courbe de Bézier Courbe JaltaRio  Cercle"
     End Sub
 
-    Private Sub Planche_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
-        ' A hidden sheet closes without asking and keeps its annotations.
-        If Me.Visible Then
+    Private Sub Planche_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' A hidden sheet closes without asking and keeps its annotations, and so does every sheet
+        ' when the main window closes (its own prompt then asks whether to save the project).
+        If Me.Visible And e.CloseReason <> CloseReason.MdiFormClosing Then
             Dim r As MsgBoxResult = MsgBox(Dessin1.Titre, MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "SUPPRIMER")
             If r = MsgBoxResult.Yes Then
                 Dim col As New Collection

@@ -251,7 +251,10 @@ Partial Public Class QuatreVues
     ''' Keeps only the visible items that lie in the plane of at least one 2D sheet, or carry its
     ''' Tag, and offers to delete the rest.
     ''' </summary>
-    Private Sub QuatreVues_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
+    Private Sub QuatreVues_Closing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+        ' Nothing is offered for deletion when the main window closes: its own prompt asks whether
+        ' to save the project.
+        If e.CloseReason = CloseReason.MdiFormClosing Then Exit Sub
         'Vérifier si tous les éléments de la collection sont utilisés 
         'par la planche de dessin (planches 2D uniquement)
 

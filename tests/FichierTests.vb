@@ -1,0 +1,141 @@
+Imports System.Globalization
+Imports System.IO
+Imports System.Reflection
+
+''' <summary>The main window's file jobs: new project, save, open, recent files, quit.</summary>
+Public Class FichierTests
+    Private ReadOnly Dossier As String = Path.Combine(Path.GetTempPath(), "FichierTests" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(Dossier)
+        SaveSetting(Appli, "Option", "OCIA", "False")
+        SaveSetting(Appli, "Récents", "Liste", "0")
+    End Sub
+
+    ''' <summary>Raises Activated, as a window manager would when the form gets the focus (Xvfb has none).</summary>
+    Private Shared Sub Activer(f As Form)
+        GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Shows the tab page of the project wizard that holds a button, as a user clicks it first.</summary>
+    Private Shared Sub Onglet(d As Form, texte As String)
+        Dim t = Ui.Find(Of TabControl)(d, "TabControl1")
+        t.SelectedTab = t.TabPages.Cast(Of TabPage)().First(Function(p) p.Text = texte)
+    End Sub
+
+    ''' <summary>Types a path into a file dialog (Open or Save) and confirms it.</summary>
+    Private Shared Sub Choisir(d As Form, chemin As String)
+        Dim nom = Ui.AllControls(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType() Is GetType(ComboBox))
+        nom.Text = chemin
+        Ui.ClickButton(d, If(d.Text = "OUVRIR", "Open", "Save"))
+    End Sub
+
+    ''' <summary>Text of a value and of all its fields, nested ones included.</summary>
+    Private Shared Function Empreinte(o As Object) As String
+        If o Is Nothing Then Return "Nothing"
+        If TypeOf o Is Color Then Return Hex(CType(o, Color).ToArgb)
+        If TypeOf o Is Font Then Return CType(o, Font).Name & " " & CType(o, Font).SizeInPoints & " " & CType(o, Font).Style.ToString
+        If TypeOf o Is Single Then Return CSng(o).ToString("G6", CultureInfo.InvariantCulture)
+        If o.GetType().IsPrimitive AndAlso Not TypeOf o Is Boolean Then Return CDbl(o).ToString("G12", CultureInfo.InvariantCulture)
+        If TypeOf o Is String OrElse o.GetType().IsPrimitive Then Return o.GetType().Name & ":" & o.ToString()
+        If TypeOf o Is IEnumerable Then Return "[" & String.Join(";", CType(o, IEnumerable).Cast(Of Object)().Select(AddressOf Empreinte)) & "]"
+        Return o.GetType().Name & "{" & String.Join(",", o.GetType().GetFields(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).
+            Select(Function(c) c.Name & "=" & Empreinte(c.GetValue(o)))) & "}"
+    End Function
+
+    ''' <summary>The drawing, the settings kept in the file and the windows of the project.</summary>
+    Private Shared Function Projet(f As FeuilleMère) As List(Of String)
+        Dim l As New List(Of String) From {
+            Empreinte(Espace), Empreinte({NuméroPlanche, Unité, TailleDesPoints, TailleDesFlèches, Marge, FormatCote, OrientationCote}),
+            Empreinte({CouleurRéférentiels, CouleurLigneRappel, CouleurPoints, CouleurDroites, CouleurCourbeBézier, CouleurParDéfaut,
+                CouleurContourCarreau, CouleurIsoCarreau, CouleurCourbeLT, CouleurTangente, CouleurIsoSurfaceLT, CouleurContourLT,
+                CouleurCercle, CouleurPlan, CouleurEffacé}),
+            Empreinte({Police, StylePointillé, StyleMixte, EpaisseurTraitFort, EpaisseurTraitMoyen, EpaisseurTraitFin})}
+        For Each o In Géométrie
+            l.Add(Empreinte(o))
+        Next
+        For Each w In f.MdiChildren
+            If TypeOf w Is QuatreVues Then
+                Dim q = CType(w, QuatreVues)
+                l.Add(Empreinte({q.VueF.Matrice, q.VueF.Profondeur, q.VueG.Matrice, q.VueG.Profondeur, q.VueD.Matrice, q.VueD.Profondeur, q.VueP.Matrice, q.VueP.Profondeur}))
+            Else
+                Dim d = CType(w, Planche).Dessin1
+                l.Add(Empreinte({w.Text, w.Tag, d.Matrice, d.Profondeur, d.EchDessin, d.LargeurPapier, d.HauteurPapier, d.CentrageH, d.CentrageV, d.H0, d.V0, d.Titre, d.VoirBordure}))
+            End If
+        Next
+        Return l
+    End Function
+
+    ''' <summary>One element of every kind the file holds.</summary>
+    Private Shared Sub Dessiner()
+        Dim P = Function(x As Double, y As Double, z As Double) New Coordonnées(x, y, z)
+        Dim Pt As New Point3D(10, 20, 30)
+        Pt.Style = StylePointillé
+        Géométrie.Add(Pt)
+        Dim Drt As New Droite(0, 1)
+        Drt.Pt0 = P(0, 0, 0) : Drt.Pt1 = P(50, 10, 5) : Drt.Couleur = Color.Red : Drt.Style = StyleMixte : Drt.Visible = True
+        Géométrie.Add(Drt)
+        Géométrie.Add(New Cercle(New Point3D(0, 0, 0), New Point3D(40, 0, 0), New Point3D(20, 20, 0)))
+        Dim Bz As New Bézier(New Collection From {P(0, 0, 0), P(20, 40, 0), P(60, 40, 10), P(80, 0, 10)})
+        Bz.Visible = True
+        Géométrie.Add(Bz)
+        Dim Clt As New CourbeLT(New Collection From {P(0, 0, 50), P(30, 20, 50), P(60, 0, 60)})
+        Géométrie.Add(Clt)
+        Dim Car As New SurfaceBézier(New Collection From {New Collection From {P(0, 0, 0), P(10, 10, 0), P(20, 0, 0)},
+                                                          New Collection From {P(0, 0, 30), P(10, 10, 30), P(20, 0, 30)}})
+        Car.Valider()
+        Géométrie.Add(Car)
+        Dim Srf As New Surface(New Collection From {Drt, Clt})
+        Srf.Valider()
+        Géométrie.Add(Srf)
+        Géométrie.Add(New Plan(P(0, 0, 0), P(1, 0, 0), P(0, 1, 1)))
+        Dim Cte As New Cote
+        Cte.Type = 1 : Cte.PointA = New Point3D(0, 0, 0) : Cte.PointB = New Point3D(50, 0, 0) : Cte.PointCote = New Point3D(25, 10, 0)
+        Cte.DroiteA = Drt : Cte.Text = "" : Cte.Valeur = 50 : Cte.Format = "0.##" : Cte.Couleur = Color.Green : Cte.Visible = True : Cte.Tag = "1"
+        Cte.TailleDesFlèches = 5 : Cte.Police = New Font("Arial", 9)
+        Géométrie.Add(Cte)
+        Géométrie.Add(New Texte(P(5, 5, 0), "Pièce, n° 1", Color.Blue, True, "1", New Font("Arial", 10, FontStyle.Bold), 2))
+        Géométrie.Add(New Zone(New Collection From {New Point3D(0, 0, 0), New Point3D(10, 0, 0), New Point3D(10, 10, 0)}, Color.FromArgb(128, 0, 128), True, 100, "2"))
+        If Symboles.Count = 0 Then DéfinitionSymbolesStandards()
+        Dim Smb As New Symbole(Symboles(1))
+        Smb.Position = New Vecteur(30, 40, 0) : Smb.Tag = "2"
+        Géométrie.Add(Smb)
+    End Sub
+
+    <Fact>
+    Public Sub EnregistrerPuisOuvrirRendLeDessinSesReglagesEtSesFenetres()
+        Dim chemin = Path.Combine(Dossier, "essai.cao")
+        Dim avant As List(Of String) = Nothing, après As List(Of String) = Nothing
+        Ui.StartMain(Sub(f)
+                         Ui.OnNextModal(Sub(d)
+                                            Activer(d)
+                                            Onglet(d, "Dessin")
+                                            Ui.ClickButton(d, "Nouveau dessin")
+                                        End Sub)
+                         Ui.ClickMenu(f, "Fichier", "Nouveau")
+                         Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
+                         Ui.ClickMenu(f, "Fenêtres", "Espace 3D")
+                         Dessiner()
+                         Espace = New StructureEspace(-10, 300, -20, 200, -30, 100)
+                         Unité = 10 : CouleurDroites = Color.Orange : CouleurParDéfaut = Color.Navy
+                         Police = New Font("Arial", 14, FontStyle.Italic) : StylePointillé = {3, 2} : EpaisseurTraitFin = 0.5
+                         Ui.OnNextModal(Sub(d) Choisir(d, chemin))
+                         Ui.ClickMenu(f, "Fichier", "Enregistrer")
+                         avant = Projet(f)
+                         Assert.StartsWith("essai", f.Text)
+
+                         Géométrie = New Collection : Espace = New StructureEspace(0, 1, 0, 1, 0, 1) : Unité = 1 : NuméroPlanche = 0
+                         CouleurDroites = Color.Black : Police = New Font("Arial", 8) : StylePointillé = {1, 1} : EpaisseurTraitFin = 1
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
+                         Ui.OnNextModal(Sub(d) Choisir(d, chemin))
+                         Ui.ClickMenu(f, "Fichier", "Ouvrir")
+                         après = Projet(f)
+                         ' Colours are compared by value; a symbol without a colour of its own draws its shapes in theirs.
+                         Assert.True(CType(Géométrie(12), Symbole).Couleur.IsEmpty)
+                         Assert.StartsWith("essai", f.Text)
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
+                     End Sub)
+        Assert.Equal(3 + 4 + 12, avant.Count)
+        Assert.Equal(avant, après)
+    End Sub
+End Class
