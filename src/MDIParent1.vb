@@ -141,10 +141,9 @@ Partial Public Class FeuilleMère
         Dim Chafr As Integer
         Dim F, f1 As Form
         Dim Dvp As Boolean
+        Dim Avant() As String = {Racine, DernierChemin, Me.Text}
 
         Fich = FreeFile()
-
-        RécentsUpdate(Fichier)
 
         'on garde la racine du fichier pour le nom de la feuille
         On Error Resume Next
@@ -163,6 +162,7 @@ Partial Public Class FeuilleMère
 
         ' Versions 1.0 and 1.5 share this layout. Sauvegarde always writes 1.5.
         If Format = "MiCôSystème 1.0" Or Format = "MiCôSystème 1.5" Then
+            RécentsUpdate(Fichier)
             Input(Fich, Espace.Xmini)
             Input(Fich, Espace.Xmaxi)
             Input(Fich, Espace.Ymini)
@@ -293,6 +293,8 @@ Partial Public Class FeuilleMère
                     System.Reflection.Assembly.GetExecutingAssembly.GetName.Version.Major & "." & _
                     System.Reflection.Assembly.GetExecutingAssembly.GetName.Version.Minor & "." & _
                     System.Reflection.Assembly.GetExecutingAssembly.GetName.Version.Build, 16, "ERREUR")
+                ' Nothing else changes: the open project keeps its name, folder and title.
+                Racine = Avant(0) : DernierChemin = Avant(1) : Me.Text = Avant(2)
             End If
         End If
 

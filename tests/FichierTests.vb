@@ -138,4 +138,64 @@ Public Class FichierTests
         Assert.Equal(3 + 4 + 12, avant.Count)
         Assert.Equal(avant, après)
     End Sub
+
+    <Fact>
+    Public Sub RecentsLePlusRecentEnTeteLesAbsentsCachesEtLaListeEffacee()
+        Dim a = Path.Combine(Dossier, "a.cao"), b = Path.Combine(Dossier, "b.cao"), c = Path.Combine(Dossier, "c.cao")
+        File.WriteAllText(a, "") : File.WriteAllText(b, "")
+        SaveSetting(Appli, "Récents", "Liste", "2") : SaveSetting(Appli, "Récents", "Fichier1", a) : SaveSetting(Appli, "Récents", "Fichier2", b)
+        Ui.StartMain(Sub(f)
+                         File.Delete(b)
+                         Ui.OnNextModal(Sub(d) Choisir(d, c))
+                         Ui.ClickMenu(f, "Fichier", "Enregistrer")
+                         f.MnuFichier.PerformSelect()
+                         Dim r = f.MnuFichierRécents.MenuItems
+                         Assert.Equal({"c", "a"}, {r(0).Text, r(1).Text})
+                         Assert.Equal({True, True, False, False}, {r(0).Visible, r(1).Visible, r(2).Visible, r(3).Visible})
+                         Assert.Equal(c, GetSetting(Appli, "Récents", "Fichier1"))
+                         f.MenuItem1.PerformClick()
+                         f.MnuFichier.PerformSelect()
+                         Assert.False(f.MnuFichierRécents.Enabled)
+                     End Sub)
+        Assert.Equal("0", GetSetting(Appli, "Récents", "Liste"))
+    End Sub
+
+    <Fact>
+    Public Sub UnFichierQuiNestPasUnDessinEstSignaleEtRienNeChange()
+        Dim autre = Path.Combine(Dossier, "notes.cao")
+        File.WriteAllText(autre, "Liste de courses" & vbCrLf)
+        Dim message As String = Nothing
+        Ui.StartMain(Sub(f)
+                         Géométrie = New Collection From {New Point3D(1, 2, 3)}
+                         Ui.OnNextModal(Sub(d) Choisir(d, autre))
+                         Ui.OnNextModal(Sub(d)
+                                            message = CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
+                                            Ui.ClickButton(d, "OK")
+                                        End Sub)
+                         Ui.ClickMenu(f, "Fichier", "Ouvrir")
+                         Assert.Equal(1, Géométrie.Count)
+                         Assert.Equal("", f.Text)
+                         Assert.DoesNotContain(autre, FichiersRécents.Cast(Of String)())
+                     End Sub)
+        Assert.Contains("n' est pas compatible", message)
+    End Sub
+
+    <Fact>
+    Public Sub LeBoutonModele3DDuNouveauProjetOuvreLaFenetre3DAvecLEspaceChoisi()
+        Dim fenêtres As String() = Nothing
+        Ui.StartMain(Sub(f)
+                         Ui.OnNextModal(Sub(d)
+                                            Activer(d)
+                                            Onglet(d, "Unité")
+                                            Ui.ClickButton(d, "Centimètre")
+                                            Onglet(d, "Projet 3D")
+                                            Ui.ClickButton(d, "Modèle 3D")
+                                        End Sub)
+                         Ui.ClickMenu(f, "Fichier", "Nouveau")
+                         fenêtres = f.MdiChildren.Select(Function(w) w.GetType().Name).ToArray()
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
+                     End Sub)
+        Assert.Equal({"QuatreVues"}, fenêtres)
+        Assert.Equal(10, Unité)
+    End Sub
 End Class
