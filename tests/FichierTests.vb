@@ -10,6 +10,8 @@ Public Class FichierTests
         Directory.CreateDirectory(Dossier)
         SaveSetting(Appli, "Option", "OCIA", "False")
         SaveSetting(Appli, "Récents", "Liste", "0")
+        ' Main builds the recent list on the one it finds in memory, empty at a real start.
+        FichiersRécents = New Collection
     End Sub
 
     ''' <summary>Raises Activated, as a window manager would when the form gets the focus (Xvfb has none).</summary>
