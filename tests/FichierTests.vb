@@ -14,22 +14,10 @@ Public Class FichierTests
         FichiersRécents = New Collection
     End Sub
 
-    ''' <summary>Raises Activated, as a window manager would when the form gets the focus (Xvfb has none).</summary>
-    Private Shared Sub Activer(f As Form)
-        GetType(Form).GetMethod("OnActivated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
-    End Sub
-
     ''' <summary>Shows the tab page of the project wizard that holds a button, as a user clicks it first.</summary>
     Private Shared Sub Onglet(d As Form, texte As String)
         Dim t = Ui.Find(Of TabControl)(d, "TabControl1")
         t.SelectedTab = t.TabPages.Cast(Of TabPage)().First(Function(p) p.Text = texte)
-    End Sub
-
-    ''' <summary>Types a path into a file dialog (Open or Save) and confirms it.</summary>
-    Private Shared Sub Choisir(d As Form, chemin As String)
-        Dim nom = Ui.AllControls(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType() Is GetType(ComboBox))
-        nom.Text = chemin
-        Ui.ClickButton(d, If(d.Text = "OUVRIR", "Open", "Save"))
     End Sub
 
     ''' <summary>Text of a value and of all its fields, nested ones included.</summary>
@@ -110,7 +98,7 @@ Public Class FichierTests
         Dim avant As List(Of String) = Nothing, après As List(Of String) = Nothing
         Ui.StartMain(Sub(f)
                          Ui.OnNextModal(Sub(d)
-                                            Activer(d)
+                                            Appeler(d, "OnActivated", EventArgs.Empty) ' as a window manager would when it gets the focus (Xvfb has none)
                                             Onglet(d, "Dessin")
                                             Ui.ClickButton(d, "Nouveau dessin")
                                         End Sub)
@@ -121,7 +109,7 @@ Public Class FichierTests
                          Espace = New StructureEspace(-10, 300, -20, 200, -30, 100)
                          Unité = 10 : CouleurDroites = Color.Orange : CouleurParDéfaut = Color.Navy
                          Police = New Font("Arial", 14, FontStyle.Italic) : StylePointillé = {3, 2} : EpaisseurTraitFin = 0.5
-                         Ui.OnNextModal(Sub(d) Choisir(d, chemin))
+                         Ui.OnNextModal(Sub(d) ChoisirFichier(d, chemin))
                          Ui.ClickMenu(f, "Fichier", "Enregistrer")
                          avant = Projet(f)
                          Assert.StartsWith("essai", f.Text)
@@ -129,7 +117,7 @@ Public Class FichierTests
                          Géométrie = New Collection : Espace = New StructureEspace(0, 1, 0, 1, 0, 1) : Unité = 1 : NuméroPlanche = 0
                          CouleurDroites = Color.Black : Police = New Font("Arial", 8) : StylePointillé = {1, 1} : EpaisseurTraitFin = 1
                          Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
-                         Ui.OnNextModal(Sub(d) Choisir(d, chemin))
+                         Ui.OnNextModal(Sub(d) ChoisirFichier(d, chemin))
                          Ui.ClickMenu(f, "Fichier", "Ouvrir")
                          après = Projet(f)
                          ' Colours are compared by value; a symbol without a colour of its own draws its shapes in theirs.
@@ -148,7 +136,7 @@ Public Class FichierTests
         SaveSetting(Appli, "Récents", "Liste", "2") : SaveSetting(Appli, "Récents", "Fichier1", a) : SaveSetting(Appli, "Récents", "Fichier2", b)
         Ui.StartMain(Sub(f)
                          File.Delete(b)
-                         Ui.OnNextModal(Sub(d) Choisir(d, c))
+                         Ui.OnNextModal(Sub(d) ChoisirFichier(d, c))
                          Ui.ClickMenu(f, "Fichier", "Enregistrer")
                          f.MnuFichier.PerformSelect()
                          Dim r = f.MnuFichierRécents.MenuItems
@@ -169,7 +157,7 @@ Public Class FichierTests
         Dim message As String = Nothing
         Ui.StartMain(Sub(f)
                          Géométrie = New Collection From {New Point3D(1, 2, 3)}
-                         Ui.OnNextModal(Sub(d) Choisir(d, autre))
+                         Ui.OnNextModal(Sub(d) ChoisirFichier(d, autre))
                          Ui.OnNextModal(Sub(d)
                                             message = CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
                                             Ui.ClickButton(d, "OK")
@@ -187,7 +175,7 @@ Public Class FichierTests
         Dim fenêtres As String() = Nothing
         Ui.StartMain(Sub(f)
                          Ui.OnNextModal(Sub(d)
-                                            Activer(d)
+                                            Appeler(d, "OnActivated", EventArgs.Empty)
                                             Onglet(d, "Unité")
                                             Ui.ClickButton(d, "Centimètre")
                                             Onglet(d, "Projet 3D")

@@ -85,6 +85,13 @@ Friend Module Gestes
 
     ' ---- dialogs ----
 
+    ''' <summary>Answers an Open or Save file dialog: types the full path chemin and confirms (Open for the program's "OUVRIR" dialog).</summary>
+    Public Sub ChoisirFichier(d As Form, chemin As String)
+        Dim nom = Ui.AllControls(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType() Is GetType(ComboBox))
+        nom.Text = chemin
+        Ui.ClickButton(d, If(d.Text = "OUVRIR", "Open", "Save"))
+    End Sub
+
     ''' <summary>
     ''' Types texte into a text box of dialog d as a user would: the text, the box marked as
     ''' modified, its TextChanged. nom names the box; by default it is the dialog's first one.

@@ -11,12 +11,6 @@ Public Class SortieTests
                            End Sub, test)
     End Sub
 
-    ' Answers a SaveFileDialog with the full path fichier.
-    Private Shared Sub Enregistrer(d As Form, fichier As String)
-        Ui.AllControls(d).OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = fichier
-        Ui.ClickButton(d, "Save")
-    End Sub
-
     ' A black line 0.5 mm wide on the sheet p, between points given in mm from the sheet's top left corner.
     Private Shared Sub Trait(p As Planche, x0 As Double, y0 As Double, x1 As Double, y1 As Double)
         Dim d = p.Dessin1
@@ -71,7 +65,7 @@ Public Class SortieTests
     ' Runs action, which shows a SaveFileDialog for a .bmp, answers it and returns the saved picture.
     Private Shared Function ImageEnregistrée(action As Action) As Bitmap
         Dim fichier = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString() & ".bmp")
-        Ui.OnNextModal(Sub(d) Enregistrer(d, fichier))
+        Ui.OnNextModal(Sub(d) ChoisirFichier(d, fichier))
         action()
         Using b As New Bitmap(fichier)
             ImageEnregistrée = New Bitmap(b)
