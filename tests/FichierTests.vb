@@ -129,6 +129,23 @@ Public Class FichierTests
         Assert.Equal(avant, après)
     End Sub
 
+    ' J12: with a window open, Quitter asks to save the project: Cancel stays, Yes saves and quits.
+    <Fact>
+    Public Sub QuitterAnnuleResteOuvertOuiEnregistreLeProjet()
+        Dim chemin = Path.Combine(Dossier, "quitter.cao")
+        Ui.StartMain(Sub(f)
+                         Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Cancel"))
+                         Ui.ClickMenu(f, "Fichier", "Quitter")
+                         Assert.True(f.Visible)
+                         f.Racine = "quitter" : f.DernierChemin = Dossier & Path.DirectorySeparatorChar
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Yes"))
+                         Ui.ClickMenu(f, "Fichier", "Quitter")
+                         Assert.False(f.Visible)
+                     End Sub)
+        Assert.True(File.Exists(chemin))
+    End Sub
+
     <Fact>
     Public Sub RecentsLePlusRecentEnTeteLesAbsentsCachesEtLaListeEffacee()
         Dim a = Path.Combine(Dossier, "a.cao"), b = Path.Combine(Dossier, "b.cao"), c = Path.Combine(Dossier, "c.cao")
