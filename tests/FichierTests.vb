@@ -160,6 +160,11 @@ Public Class FichierTests
                          Assert.Equal({"c", "a"}, {r(0).Text, r(1).Text})
                          Assert.Equal({True, True, False, False}, {r(0).Visible, r(1).Visible, r(2).Visible, r(3).Visible})
                          Assert.Equal(c, GetSetting(Appli, "Récents", "Fichier1"))
+                         ' With a window of the project open, its own entry cannot be opened again.
+                         Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
+                         f.MnuFichier.PerformSelect()
+                         Assert.Equal({False, True}, {r(0).Enabled, r(1).Enabled})
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
                          f.MenuItem1.PerformClick()
                          f.MnuFichier.PerformSelect()
                          Assert.False(f.MnuFichierRécents.Enabled)
