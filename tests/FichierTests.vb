@@ -4,7 +4,14 @@ Imports System.Reflection
 
 ''' <summary>The main window's file jobs: new project, save, open, recent files, quit.</summary>
 Public Class FichierTests
+    Implements IDisposable
     Private ReadOnly Dossier As String = Path.Combine(Path.GetTempPath(), "FichierTests" & Guid.NewGuid().ToString("N"))
+    ' The settings the round trip changes in memory, put back for the tests that follow.
+    Private ReadOnly Réglages() As Object = {Unité, CouleurDroites, CouleurParDéfaut, Police, EpaisseurTraitFin}
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Unité = Réglages(0) : CouleurDroites = Réglages(1) : CouleurParDéfaut = Réglages(2) : Police = Réglages(3) : EpaisseurTraitFin = Réglages(4)
+    End Sub
 
     Public Sub New()
         Directory.CreateDirectory(Dossier)

@@ -12,7 +12,7 @@ Public Class PlancheTravauxTests
     Private Shared Sub SurPlanche(test As Action(Of Planche))
         SurNouvellePlanche(Sub()
                                Géométrie = New Collection : Traçabilité = New Collection : PetitPoucet()
-                               Déplacements = New Collection : Copie = True : Unité = 1
+                               Déplacements = New Collection : Copie = True
                            End Sub,
                            Sub(f, p) test(p))
     End Sub
