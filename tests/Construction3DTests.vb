@@ -61,7 +61,12 @@ Public Class Construction3DTests
                    Choisir(q.MnuPointPointage)
                    Clic(q.VueD, 20, 30, 0)
                    Assert.Equal(0, Géométrie.Count)
+                   ' The other views repaint with the new point, none of them being uncovered.
+                   Dim peint = False
+                   Application.DoEvents()
+                   AddHandler q.VueG.PictureBox1.Paint, Sub() peint = True
                    Clic(q.VueF, 20, 0, 40)
+                   Ui.WaitUntil(Function() peint, 2000)
                    Assert.Equal(1, Géométrie.Count)
                    AssertPoint(20, 30, 40, Dernier().Coor, 0.5 / Echelle)
                End Sub)
