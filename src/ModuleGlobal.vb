@@ -132,6 +132,9 @@ Module ModuleGlobal
         'Paramètrage de l'espace initial :
         Espace = New StructureEspace(-4, 160, -4, 160, -4, 160)
 
+        'Longueur des axes X,Y,Z en pixels :
+        AxeX = New Coordonnées(50, 0, 0) : AxeY = New Coordonnées(0, 50, 0) : AxeZ = New Coordonnées(0, 0, 50)
+
         'Chargement des fichiers récents.
         Dim i As Integer, n As Short, NomFichier As String
         ' GetSetting returns an empty string when the key is missing, and Val of that is 0, so a

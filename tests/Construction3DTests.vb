@@ -155,6 +155,10 @@ Public Class Construction3DTests
                    Clic(q.VueD, 40, 20, 0) : Clic(q.VueD, 30, 60, 0)
                    Dim d As Droite = Dernier()
                    AssertPoint(10, 60, 40, d.Pt0) : AssertPoint(50, 60, 40, d.Pt1)
+                   ' The y axis picked at its letter.
+                   Clic(q.VueD, 0, AxeY.Y / Echelle, 0) : Clic(q.VueD, 30, 60, 0)
+                   d = Dernier()
+                   Assert.Equal(30, d.Pt1.X, 6)
                    Choisir(q.mnuCréationDroitePerpendiculaire)
                    Clic(q.VueD, 40, 20, 0) : Clic(q.VueD, 30, 60, 0)
                    d = Dernier()
