@@ -33,7 +33,7 @@ Partial Public Class QuatreVues
                 Point1 = Nothing
                 Point2 = Nothing
                 Point3 = Nothing
-                Droite1 = New Droite
+                Droite1 = New Droite(0, 1)
                 Cercle1 = New Cercle
                 Bézier1 = New Bézier
                 SurfaceBézier1 = New SurfaceBézier(New Collection)

@@ -123,7 +123,7 @@ Partial Public Class QuatreVues
             End If
             ' Sauf and Droite1 are reset in both outcomes, so the next pick starts a new line.
             Sauf = New Collection
-            Droite1 = New Droite
+            Droite1 = New Droite(0, 1)
             Me.Refresh()
         Else
             EntitésSélectionnées = New Collection
@@ -183,7 +183,7 @@ Partial Public Class QuatreVues
             Droite1.Visible = True : Droite1.Couleur = CouleurParDéfaut : Droite1.Style = StyleContinu
             Géométrie.Add(Droite1)
             PetitPoucet()
-            Point1 = Nothing : Droite1 = New Droite
+            Point1 = Nothing : Droite1 = New Droite(0, 1)
             Sauf = New Collection
             Me.Refresh()
         End If
@@ -233,7 +233,7 @@ Partial Public Class QuatreVues
                 End If
         End Select
         If Point1.Visible And Droite1.Visible Then
-            Dim Perp As New Droite
+            Dim Perp As New Droite(0, 1)
             Perp.Pt0 = Point1.Coor
             Perp.Pt1 = ProjectPtDrt(Point1.Coor, Droite1)
             ' A foot closer than 1 unit counts as the point lying on the line. The plane and
@@ -259,7 +259,7 @@ Partial Public Class QuatreVues
             Me.Refresh()
         End If
         If Point1.Visible And Plan1.Visible Then
-            Droite1 = New Droite
+            Droite1 = New Droite(0, 1)
             Droite1.Pt0 = Point1.Coor
             Droite1.Pt1 = ProjectPtPln(Point1.Coor, Plan1)
             ' When the point lies on the plane, the projection gives no direction. The third row
@@ -282,7 +282,7 @@ Partial Public Class QuatreVues
             Me.Refresh()
         End If
         If Point1.Visible And Cercle1.Visible Then
-            Droite1 = New Droite
+            Droite1 = New Droite(0, 1)
             Droite1.Pt0 = Point1.Coor
             Droite1.Pt1 = ProjectPtCrcl(Point1.Coor, Cercle1)
             ' Same fallback for a point on the circle, using the third row of Cercle1.Matrice. The

@@ -144,6 +144,12 @@ Public Class Construction3DTests
                    Clic(q.VueD, 10, 10, 0) : Clic(q.VueD, 10, 10, 0)
                    Assert.Contains("Points confondus", Message)
                    Assert.Equal(3, Géométrie.Count)
+                   ' The next line of the session, and the one after Escape, are drawn from Pt0 to Pt1.
+                   Clic(q.VueD, 50, 30, 0) : Clic(q.VueD, 10, 10, 0)
+                   Assert.Equal(1, CType(Dernier(), Droite).u1, 6)
+                   Touche(q, Keys.Escape)
+                   Clic(q.VueD, 50, 30, 0) : Clic(q.VueD, 10, 10, 0)
+                   Assert.Equal(1, CType(Dernier(), Droite).u1, 6)
                End Sub)
     End Sub
 
@@ -158,11 +164,18 @@ Public Class Construction3DTests
                    ' The y axis picked at its letter.
                    Clic(q.VueD, 0, AxeY.Y / Echelle, 0) : Clic(q.VueD, 30, 60, 0)
                    d = Dernier()
-                   Assert.Equal(30, d.Pt1.X, 6)
+                   Assert.Equal(30, d.Pt1.X, 6) : Assert.Equal(1, d.u1, 6)
                    Choisir(q.mnuCréationDroitePerpendiculaire)
                    Clic(q.VueD, 40, 20, 0) : Clic(q.VueD, 30, 60, 0)
                    d = Dernier()
-                   AssertPoint(30, 60, 40, d.Pt0) : AssertPoint(30, 20, 30, d.Pt1)
+                   AssertPoint(30, 60, 40, d.Pt0) : AssertPoint(30, 20, 30, d.Pt1) : Assert.Equal(1, d.u1, 6)
+                   Dim pl As New Plan(New Coordonnées(-50, -50, 10), New Vecteur(0, 0, 1))
+                   Géométrie.Add(pl) : Géométrie.Add(CercleXY(-40, 40, 10, 20))
+                   ClicPlan(q.VueD, pl) : Clic(q.VueD, 30, 60, 0)
+                   d = Dernier()
+                   AssertPoint(30, 60, 10, d.Pt1) : Assert.Equal(1, d.u1, 6)
+                   Clic(q.VueD, -20, 40, 0) : Clic(q.VueD, 30, 60, 0)
+                   Assert.Equal(1, CType(Dernier(), Droite).u1, 6)
                End Sub)
     End Sub
 
