@@ -372,9 +372,6 @@ Partial Public Class FeuilleMère
             FINU = Dir(Fichier)
             ' A file that cannot be found leaves the window empty without any message.
             If FINU = "" Then Exit Sub
-            ' Racine is the file name before its first dot, and it becomes the window title.
-            Racine = VB.Left(FINU, InStr(FINU, ".") - 1)
-            Me.Text = Racine
             Lecture(Fichier)
         End If
     End Sub

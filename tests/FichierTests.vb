@@ -184,18 +184,36 @@ Public Class FichierTests
         Dim autre = Path.Combine(Dossier, "notes.cao")
         File.WriteAllText(autre, "Liste de courses" & vbCrLf)
         Dim message As String = Nothing
+        Dim signalé As Action(Of Form) = Sub(d)
+                                             message = CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
+                                             Ui.ClickButton(d, "OK")
+                                         End Sub
         Ui.StartMain(Sub(f)
                          Géométrie = New Collection From {New Point3D(1, 2, 3)}
                          Ui.OnNextModal(Sub(d) ChoisirFichier(d, autre))
-                         Ui.OnNextModal(Sub(d)
-                                            message = CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
-                                            Ui.ClickButton(d, "OK")
-                                        End Sub)
+                         Ui.OnNextModal(signalé)
                          Ui.ClickMenu(f, "Fichier", "Ouvrir")
                          Assert.Equal(1, Géométrie.Count)
                          Assert.Equal("", f.Text)
                          Assert.DoesNotContain(autre, FichiersRécents.Cast(Of String)())
                      End Sub)
+        Assert.Contains("n' est pas compatible", message)
+
+        ' At start the program opens the file its command line names: here the runner's own
+        ' arguments, made a file of the test's folder, which becomes the current one.
+        Dim auDépart = Path.Combine(Dossier, Command())
+        Directory.CreateDirectory(Path.GetDirectoryName(auDépart))
+        File.Copy(autre, auDépart)
+        Dim ici = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Dossier
+        message = Nothing
+        Try
+            Ui.OnNextModal(signalé)
+            Ui.StartMain(Sub(f) Assert.Equal({"", "Nouveau"}, {f.Text, f.Racine}))
+        Finally
+            Environment.CurrentDirectory = ici
+            File.Delete(auDépart)
+        End Try
         Assert.Contains("n' est pas compatible", message)
     End Sub
 
