@@ -375,6 +375,17 @@ Partial Public Class FeuilleMère
             Lecture(Fichier)
         End If
     End Sub
+    Private Sub FeuilleMère_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
+        ' Under Mono the window manager maximizes this window only once it is shown, after a
+        ' project opened at start has laid out its windows: each is laid out again at the new
+        ' size, active in its turn as in Lecture.
+        Dim Active As Form = ActiveMdiChild
+        For Each F As Form In Me.MdiChildren
+            F.Activate()
+            If TypeOf F Is Planche Then CType(F, Planche).AdaptEcran() Else CType(F, QuatreVues).Cadrage()
+        Next
+        If Not Active Is Nothing Then Active.Activate()
+    End Sub
     Private Sub MenuContextuel_Popup(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuContextuel.Popup
         If OptionChargementInitialAutomatique Then
             ' The text offers the opposite of the current setting, because a click toggles it.

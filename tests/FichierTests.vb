@@ -217,6 +217,21 @@ Public Class FichierTests
         Assert.Contains("n' est pas compatible", message)
     End Sub
 
+    ' Under Mono the window manager maximizes the main window only after a project opened at start
+    ' has laid out its windows: they follow the main window's new size.
+    <Fact>
+    Public Sub LesFenetresDuProjetSuiventLaTailleDeLaFenetrePrincipale()
+        Ui.StartMain(Sub(f)
+                         Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
+                         Ui.ClickMenu(f, "Fenêtres", "Espace 3D")
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
+                         Dim p = CType(f.MdiChildren(0), Planche), avant = p.Dessin1.Width
+                         f.Size += New Size(300, 200)
+                         Assert.InRange(Vues4.VueF.Width + Vues4.VueG.Width, Vues4.ClientSize.Width - 1, Vues4.ClientSize.Width + 1)
+                         Assert.True(p.Dessin1.Width > avant)
+                     End Sub)
+    End Sub
+
     <Fact>
     Public Sub LeBoutonModele3DDuNouveauProjetOuvreLaFenetre3DAvecLEspaceChoisi()
         Dim fenêtres As String() = Nothing
