@@ -372,11 +372,19 @@ Partial Public Class FeuilleMère
             FINU = Dir(Fichier)
             ' A file that cannot be found leaves the window empty without any message.
             If FINU = "" Then Exit Sub
-            ' Racine is the file name before its first dot, and it becomes the window title.
-            Racine = VB.Left(FINU, InStr(FINU, ".") - 1)
-            Me.Text = Racine
             Lecture(Fichier)
         End If
+    End Sub
+    Private Sub FeuilleMère_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
+        ' Under Mono the window manager maximizes this window only once it is shown, after a
+        ' project opened at start has laid out its windows: each is laid out again at the new
+        ' size, active in its turn as in Lecture.
+        Dim Active As Form = ActiveMdiChild
+        For Each F As Form In Me.MdiChildren
+            F.Activate()
+            If TypeOf F Is Planche Then CType(F, Planche).AdaptEcran() Else CType(F, QuatreVues).Cadrage()
+        Next
+        If Not Active Is Nothing Then Active.Activate()
     End Sub
     Private Sub MenuContextuel_Popup(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuContextuel.Popup
         If OptionChargementInitialAutomatique Then

@@ -184,19 +184,52 @@ Public Class FichierTests
         Dim autre = Path.Combine(Dossier, "notes.cao")
         File.WriteAllText(autre, "Liste de courses" & vbCrLf)
         Dim message As String = Nothing
+        Dim signalé As Action(Of Form) = Sub(d)
+                                             message = CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
+                                             Ui.ClickButton(d, "OK")
+                                         End Sub
         Ui.StartMain(Sub(f)
                          Géométrie = New Collection From {New Point3D(1, 2, 3)}
                          Ui.OnNextModal(Sub(d) ChoisirFichier(d, autre))
-                         Ui.OnNextModal(Sub(d)
-                                            message = CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
-                                            Ui.ClickButton(d, "OK")
-                                        End Sub)
+                         Ui.OnNextModal(signalé)
                          Ui.ClickMenu(f, "Fichier", "Ouvrir")
                          Assert.Equal(1, Géométrie.Count)
                          Assert.Equal("", f.Text)
                          Assert.DoesNotContain(autre, FichiersRécents.Cast(Of String)())
                      End Sub)
         Assert.Contains("n' est pas compatible", message)
+
+        ' At start the program opens the file its command line names: here the runner's own
+        ' arguments, made a file of the test's folder, which becomes the current one.
+        Dim auDépart = Path.Combine(Dossier, Command())
+        Directory.CreateDirectory(Path.GetDirectoryName(auDépart))
+        File.Copy(autre, auDépart)
+        Dim ici = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Dossier
+        message = Nothing
+        Try
+            Ui.OnNextModal(signalé)
+            Ui.StartMain(Sub(f) Assert.Equal({"", "Nouveau"}, {f.Text, f.Racine}))
+        Finally
+            Environment.CurrentDirectory = ici
+            File.Delete(auDépart)
+        End Try
+        Assert.Contains("n' est pas compatible", message)
+    End Sub
+
+    ' Under Mono the window manager maximizes the main window only after a project opened at start
+    ' has laid out its windows: they follow the main window's new size.
+    <Fact>
+    Public Sub LesFenetresDuProjetSuiventLaTailleDeLaFenetrePrincipale()
+        Ui.StartMain(Sub(f)
+                         Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
+                         Ui.ClickMenu(f, "Fenêtres", "Espace 3D")
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
+                         Dim p = CType(f.MdiChildren(0), Planche), avant = p.Dessin1.Width
+                         f.Size += New Size(300, 200)
+                         Assert.InRange(Vues4.VueF.Width + Vues4.VueG.Width, Vues4.ClientSize.Width - 1, Vues4.ClientSize.Width + 1)
+                         Assert.True(p.Dessin1.Width > avant)
+                     End Sub)
     End Sub
 
     <Fact>
