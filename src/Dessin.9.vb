@@ -95,7 +95,16 @@ Partial Public Class Dessin
             Stylo.Width = 0.2 * Zoom * EchEcran
             Graphique.DrawRectangle(Stylo, x0, y0, TailleTexte.Width, TailleTexte.Height)
         End If
-        Graphique.DrawString(Texte, PoliceEchelle, New SolidBrush(Couleur), x0, y0, Format)
+        If Vertical Then
+            ' libgdiplus ne dessine pas DirectionVertical : texte horizontal tourné d'un quart de tour dans son cadre.
+            Dim Etat As GraphicsState = Graphique.Save()
+            Graphique.TranslateTransform(x0 + TailleTexte.Width, y0)
+            Graphique.RotateTransform(90)
+            Graphique.DrawString(Texte, PoliceEchelle, New SolidBrush(Couleur), 0, 0)
+            Graphique.Restore(Etat)
+        Else
+            Graphique.DrawString(Texte, PoliceEchelle, New SolidBrush(Couleur), x0, y0, Format)
+        End If
     End Sub
 
     Private Sub DessineFlèche(ByVal Support As Object, ByVal Graphique As Graphics, ByVal Couleur As Color, ByVal Tdf As Byte, Optional ByVal Nombre As Byte = 2)
