@@ -480,4 +480,10 @@ Partial Public Class Planche
         Shift = e.Shift
     End Sub
 
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+        ' Les flèches déplacent le dessin (Planche_KeyDown) au lieu de passer au contrôle suivant.
+        If (keyData And Keys.KeyCode) >= Keys.Left And (keyData And Keys.KeyCode) <= Keys.Down Then Return False
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
 End Class

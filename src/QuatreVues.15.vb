@@ -602,6 +602,12 @@ Partial Public Class QuatreVues
         Next i
     End Sub
 
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+        ' Les flèches (codes 37 à 40) déplacent les vues (QuatreVues_KeyDown) au lieu de passer au contrôle suivant.
+        If (keyData And Keys.KeyCode) >= Keys.Left And (keyData And Keys.KeyCode) <= Keys.Down Then Return False
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
 #End Region
 
 End Class

@@ -155,6 +155,12 @@ Public Class Vue
         PictureBox1.Refresh()
     End Sub
 
+    ' The 3D window's Refresh (Invalidate of its children) reaches only this control under Mono:
+    ' the picture box that draws everything is invalidated with it.
+    Private Sub Vue_Invalidated(ByVal sender As Object, ByVal e As InvalidateEventArgs) Handles Me.Invalidated
+        PictureBox1.Invalidate()
+    End Sub
+
     Private Sub PictureBox1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseDown
         Dim Coor As New Coordonnées
         Dim X2 As Double 'X2 et Y2 sont utilisés pour calculer X et Y 

@@ -349,6 +349,19 @@ Public Class Autres3DTests
                End Sub)
     End Sub
 
+    ' The arrow keys typed in the 3D window reach its KeyDown and pan the views.
+    <Fact>
+    Public Sub FlèchesTapéesDéplacentLesVues()
+        Dans3D(Sub(f, q)
+                   Dim h0 = q.VueF.H0, v0 = q.VueF.V0
+                   For Each k In {Keys.Right, Keys.Right, Keys.Left, Keys.Up, Keys.Up, Keys.Down}
+                       Taper(q.ActiveControl, k)
+                   Next
+                   Assert.Equal(h0 + 10, q.VueF.H0, 6)
+                   Assert.Equal(v0 + 10, q.VueF.V0, 6)
+               End Sub)
+    End Sub
+
     ' Recadrer: the next click puts the views' crossing under the pointer, the views filling the
     ' window below the toolbar.
     <Fact>

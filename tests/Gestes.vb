@@ -24,6 +24,18 @@ Friend Module Gestes
         Appeler(c, "OnKeyDown", New KeyEventArgs(k))
     End Sub
 
+    ''' <summary>
+    ''' A key typed while c has the focus, handed over as Mono's message loop does: offered first
+    ''' to c and its parents (PreProcessControlMessage, where a dialog key may be taken), then, if
+    ''' left, given to c, whose form sees it first (KeyPreview).
+    ''' </summary>
+    Public Sub Taper(c As Control, k As Keys)
+        Dim m = Message.Create(c.Handle, &H100, New IntPtr(k), IntPtr.Zero) ' WM_KEYDOWN
+        If c.PreProcessControlMessage(m) <> PreProcessControlState.MessageProcessed Then
+            c.GetType().GetMethod("WndProc", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, {m})
+        End If
+    End Sub
+
     ' ---- menus ----
 
     ''' <summary>Opens the top menu at chemin's first caption (its Select event) and clicks the item of form's main menu at chemin.</summary>

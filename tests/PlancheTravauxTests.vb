@@ -400,6 +400,17 @@ Public Class PlancheTravauxTests
                    End Sub)
     End Sub
 
+    ' The arrow keys typed on the sheet reach its KeyDown and pan it.
+    <Fact>
+    Public Sub FlèchesTapéesDéplacentLaPlanche()
+        SurPlanche(Sub(p)
+                       For Each k In {Keys.Right, Keys.Right, Keys.Left, Keys.Up, Keys.Up, Keys.Down}
+                           Taper(p.ActiveControl, k)
+                       Next
+                       Assert.Equal({10.0, 10.0}, {p.Dessin1.dH, p.Dessin1.dV})
+                   End Sub)
+    End Sub
+
     ' ---- J51 ----
 
     <Fact>
