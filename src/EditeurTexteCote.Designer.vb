@@ -95,7 +95,7 @@ Partial Class EditeurTexteCote
         '
         Me.BoutonPLusMoins.Location = New System.Drawing.Point(88, 24)
         Me.BoutonPLusMoins.Name = "BoutonPLusMoins"
-        Me.BoutonPLusMoins.Size = New System.Drawing.Size(24, 24)
+        Me.BoutonPLusMoins.Size = New System.Drawing.Size(24, 26)
         Me.BoutonPLusMoins.TabIndex = 1
         Me.BoutonPLusMoins.Text = "+"
         '
@@ -103,7 +103,7 @@ Partial Class EditeurTexteCote
         '
         Me.BoutonPhi.Location = New System.Drawing.Point(40, 24)
         Me.BoutonPhi.Name = "BoutonPhi"
-        Me.BoutonPhi.Size = New System.Drawing.Size(24, 24)
+        Me.BoutonPhi.Size = New System.Drawing.Size(24, 26)
         Me.BoutonPhi.TabIndex = 0
         Me.BoutonPhi.Text = "F"
         '

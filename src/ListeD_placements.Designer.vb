@@ -42,7 +42,7 @@ Partial Class ListeDéplacements
         Me.Button1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button1.Location = New System.Drawing.Point(200, 40)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(88, 24)
+        Me.Button1.Size = New System.Drawing.Size(88, 26)
         Me.Button1.TabIndex = 1
         Me.Button1.Text = "VALIDER"
         '

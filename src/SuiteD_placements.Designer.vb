@@ -81,7 +81,7 @@ Partial Class SuiteDéplacements
         Me.Button1.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button1.Location = New System.Drawing.Point(296, 184)
         Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(96, 24)
+        Me.Button1.Size = New System.Drawing.Size(96, 26)
         Me.Button1.TabIndex = 6
         Me.Button1.Text = "ANNULER"
         '
@@ -90,7 +90,7 @@ Partial Class SuiteDéplacements
         Me.Button2.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button2.Location = New System.Drawing.Point(400, 184)
         Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(88, 24)
+        Me.Button2.Size = New System.Drawing.Size(88, 26)
         Me.Button2.TabIndex = 7
         Me.Button2.Text = "VALIDER"
         '
