@@ -602,6 +602,12 @@ Partial Public Class QuatreVues
         Next i
     End Sub
 
+    Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+        ' The arrows (codes 37 to 40) pan the views (QuatreVues_KeyDown) instead of moving the focus to the next control.
+        If (keyData And Keys.KeyCode) >= Keys.Left And (keyData And Keys.KeyCode) <= Keys.Down Then Return False
+        Return MyBase.ProcessDialogKey(keyData)
+    End Function
+
 #End Region
 
 End Class
