@@ -383,6 +383,7 @@ Partial Public Class FeuilleMère
         Elément1 = New Object
         Elément2 = New Object
         EntitésSélectionnées = New Collection
+        RecopierMenu(sender, MnuFenêtres)
     End Sub
 
     Private Sub MnuFenêtreEspace3D_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFenêtreEspace3D.Click

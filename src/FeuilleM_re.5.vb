@@ -149,6 +149,7 @@ Partial Public Class FeuilleMère
             End If
             HelpProvider1.SetHelpKeyword(Me, "Fichiers") 'Aide contextuelle
         End If
+        RecopierMenu(sender, MnuFichier)
     End Sub
     Private Sub MnuFichierDernier_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFichierDernier.Click
         Fichier = FichiersRécents.Item(1)

@@ -264,6 +264,28 @@ Module ModuleGlobal
         Next j
     End Sub
 
+    Sub RecopierMenu(ByVal Copie As Menu, ByVal Original As Menu)
+        'Reporte l'état des menus d'origine sur la copie affichée.
+        ' While a child window is open, the menu bar Mono shows holds copies of the menus, cloned
+        ' with their state of that moment and sharing their handlers, so a Select handler, whose
+        ' sender is the copy, sets the originals. Their Text, Enabled, Visible and Checked are
+        ' copied onto the sender's items, each item before its submenu (Mono's Visible also sets
+        ' the submenu). The child window's own items merged in stand before an item of greater
+        ' MergeOrder, so the copies whose MergeOrder differs are passed over.
+        Dim j As Integer
+        For Each Item As MenuItem In Original.MenuItems
+            Do While j < Copie.MenuItems.Count AndAlso Copie.MenuItems(j).MergeOrder <> Item.MergeOrder
+                j = j + 1
+            Loop
+            If j = Copie.MenuItems.Count Then Exit Sub
+            With Copie.MenuItems(j)
+                .Text = Item.Text : .Enabled = Item.Enabled : .Visible = Item.Visible : .Checked = Item.Checked
+            End With
+            RecopierMenu(Copie.MenuItems(j), Item)
+            j = j + 1
+        Next
+    End Sub
+
     ''' <summary>
     ''' Code is untyped, so the comparisons below are late-bound. An empty code clears PRO without
     ''' checking the list.

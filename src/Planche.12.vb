@@ -163,6 +163,7 @@ Partial Public Class Planche
         If InfoBulle = True Then MnuAffichageInfoBulle.Checked = True Else MnuAffichageInfoBulle.Checked = False
         If Dessin1.VoirBordure = True Then MnuAffichageCartouche.Checked = True Else MnuAffichageCartouche.Checked = False
         If Dessin1.CadrillageActif = True Then MnuAffichageCadrillage.Checked = True Else MnuAffichageCadrillage.Checked = False
+        RecopierMenu(sender, MnuAffichage)
     End Sub
 
     Private Sub MnuAffichageEffacer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuAffichageEffacer.Click

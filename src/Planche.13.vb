@@ -49,6 +49,7 @@ Partial Public Class Planche
         End If
         AfficheInfoBulle("Définition de la vue" & Chr(13) & "et du format de dessin")
         HelpProvider1.SetHelpKeyword(Me, "Planche")
+        RecopierMenu(sender, MnuPlanche)
     End Sub
 
 
@@ -263,6 +264,7 @@ Partial Public Class Planche
                 AfficheInfoBulle("Sélectionner l'élément à déplacer" & Chr(13) & Déplacement1.Nom & Chr(13) & "Sans copie")
             End If
         End If
+        RecopierMenu(sender, MnuDéplacement)
 
     End Sub
 

@@ -45,6 +45,7 @@ Partial Public Class QuatreVues
             MnuAffichageSupprimer.Enabled = True
         End If
         If InfoBulle = True Then MnuAffichageInfoBulle.Checked = True Else MnuAffichageInfoBulle.Checked = False
+        RecopierMenu(sender, MnuAffichage)
     End Sub
     Private Sub MnuAffichageEffacer_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MnuAffichageEffacer.Click
         Mode = "Effacer"
@@ -387,6 +388,7 @@ Partial Public Class QuatreVues
         Else
             AfficheInfoBulle("Sélectionner l'élément à déplacer" & Chr(13) & Déplacement1.Nom)
         End If
+        RecopierMenu(sender, MnuDep)
     End Sub
 #End Region
 #Region "init Editer"
