@@ -179,6 +179,31 @@ Public Class FichierTests
         Assert.Equal("0", GetSetting(Appli, "Récents", "Liste"))
     End Sub
 
+    ' With a sheet open, the menu bar the main window draws (its ActiveMenu) is Mono's merged copy of the menus.
+    <Fact>
+    Public Sub RecentsDuMenuFusionneAffichesEtOuvrantLeFichierNomme()
+        Dim c = Path.Combine(Dossier, "c.cao"), d = Path.Combine(Dossier, "d.cao")
+        Dim vus As Object() = Nothing, titre = ""
+        Ui.StartMain(Sub(f)
+                         Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
+                         Dim barre = CType(GetType(Form).GetProperty("ActiveMenu", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Menu)
+                         Dim fichier = barre.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Fichier")
+                         For Each nom In {c, d}
+                             Ui.OnNextModal(Sub(x) ChoisirFichier(x, nom))
+                             Ui.ClickMenu(f, "Fichier", "Enregistrer")
+                         Next
+                         fichier.PerformSelect()
+                         Dim r = fichier.MenuItems.Cast(Of MenuItem)().First(Function(m) m.Text = "Récents").MenuItems
+                         vus = {r(0).Text, r(1).Text, r(0).Enabled, r(1).Visible, r(2).Visible}
+                         Ui.OnNextModal(Sub(x) Ui.ClickButton(x, "No"))
+                         r(1).PerformClick()
+                         titre = f.Text
+                         Ui.OnNextModal(Sub(x) Ui.ClickButton(x, "No"))
+                     End Sub)
+        Assert.Equal({"d", "c", False, True, False}, vus)
+        Assert.StartsWith("c", titre)
+    End Sub
+
     <Fact>
     Public Sub UnFichierQuiNestPasUnDessinEstSignaleEtRienNeChange()
         Dim autre = Path.Combine(Dossier, "notes.cao")
