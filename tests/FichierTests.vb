@@ -210,7 +210,7 @@ Public Class FichierTests
         File.WriteAllText(autre, "Liste de courses" & vbCrLf)
         Dim message As String = Nothing
         Dim signalé As Action(Of Form) = Sub(d)
-                                             message = CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d))
+                                             message = TexteDuMessage(d)
                                              Ui.ClickButton(d, "OK")
                                          End Sub
         Ui.StartMain(Sub(f)
