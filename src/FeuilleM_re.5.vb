@@ -374,12 +374,14 @@ Partial Public Class FeuilleMère
             ' A file that cannot be found leaves the window empty without any message.
             If FINU = "" Then Exit Sub
             Lecture(Fichier)
+            AddHandler SizeChanged, AddressOf FeuilleMère_SizeChanged
         End If
     End Sub
-    Private Sub FeuilleMère_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
+    Private Sub FeuilleMère_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Under Mono the window manager maximizes this window only once it is shown, after a
         ' project opened at start has laid out its windows: each is laid out again at the new
-        ' size, active in its turn as in Lecture.
+        ' size, once, active in its turn as in Lecture.
+        RemoveHandler SizeChanged, AddressOf FeuilleMère_SizeChanged
         Dim Active As Form = ActiveMdiChild
         For Each F As Form In Me.MdiChildren
             F.Activate()

@@ -224,37 +224,52 @@ Public Class FichierTests
                      End Sub)
         Assert.Contains("n' est pas compatible", message)
 
-        ' At start the program opens the file its command line names: here the runner's own
-        ' arguments, made a file of the test's folder, which becomes the current one.
+        message = Nothing
+        OuvertAuDépart(autre, Sub(f) Assert.Equal({"", "Nouveau"}, {f.Text, f.Racine}), signalé)
+        Assert.Contains("n' est pas compatible", message)
+    End Sub
+
+    ''' <summary>
+    ''' Starts the program on a copy of a file, as its command line names it: here the runner's own
+    ''' arguments, made a file of the test's folder, which becomes the current one.
+    ''' </summary>
+    Private Sub OuvertAuDépart(fichier As String, test As Action(Of FeuilleMère), Optional message As Action(Of Form) = Nothing)
         Dim auDépart = Path.Combine(Dossier, Command())
         Directory.CreateDirectory(Path.GetDirectoryName(auDépart))
-        File.Copy(autre, auDépart)
+        File.Copy(fichier, auDépart)
         Dim ici = Environment.CurrentDirectory
         Environment.CurrentDirectory = Dossier
-        message = Nothing
         Try
-            Ui.OnNextModal(signalé)
-            Ui.StartMain(Sub(f) Assert.Equal({"", "Nouveau"}, {f.Text, f.Racine}))
+            If message IsNot Nothing Then Ui.OnNextModal(message)
+            Ui.StartMain(test)
         Finally
             Environment.CurrentDirectory = ici
             File.Delete(auDépart)
         End Try
-        Assert.Contains("n' est pas compatible", message)
     End Sub
 
     ' Under Mono the window manager maximizes the main window only after a project opened at start
-    ' has laid out its windows: they follow the main window's new size.
+    ' has laid out its windows: they follow that change of size, and keep their zoom at the next.
     <Fact>
-    Public Sub LesFenetresDuProjetSuiventLaTailleDeLaFenetrePrincipale()
+    Public Sub LesFenetresDuProjetOuvertAuDepartSuiventLaTailleDeLaFenetrePrincipale()
+        Dim chemin = Path.Combine(Dossier, "départ.cao")
         Ui.StartMain(Sub(f)
                          Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
                          Ui.ClickMenu(f, "Fenêtres", "Espace 3D")
+                         Ui.OnNextModal(Sub(d) ChoisirFichier(d, chemin))
+                         Ui.ClickMenu(f, "Fichier", "Enregistrer")
                          Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
-                         Dim p = CType(f.MdiChildren(0), Planche), avant = p.Dessin1.Width
-                         f.Size += New Size(300, 200)
-                         Assert.InRange(Vues4.VueF.Width + Vues4.VueG.Width, Vues4.ClientSize.Width - 1, Vues4.ClientSize.Width + 1)
-                         Assert.True(p.Dessin1.Width > avant)
                      End Sub)
+        OuvertAuDépart(chemin, Sub(f)
+                                   Dim p = f.MdiChildren.OfType(Of Planche)().Single(), avant = p.Dessin1.Width
+                                   f.Size += New Size(300, 200)
+                                   Assert.InRange(Vues4.VueF.Width + Vues4.VueG.Width, Vues4.ClientSize.Width - 1, Vues4.ClientSize.Width + 1)
+                                   Assert.True(p.Dessin1.Width > avant)
+                                   p.Dessin1.Zoom = 4
+                                   f.Size -= New Size(300, 200)
+                                   Assert.Equal(4, p.Dessin1.Zoom)
+                                   Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
+                               End Sub)
     End Sub
 
     <Fact>
