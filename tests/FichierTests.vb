@@ -261,14 +261,14 @@ Public Class FichierTests
                          Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
                      End Sub)
         OuvertAuDépart(chemin, Sub(f)
+                                   Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
                                    Dim p = f.MdiChildren.OfType(Of Planche)().Single(), avant = p.Dessin1.Width
                                    f.Size += New Size(300, 200)
                                    Assert.InRange(Vues4.VueF.Width + Vues4.VueG.Width, Vues4.ClientSize.Width - 1, Vues4.ClientSize.Width + 1)
                                    Assert.True(p.Dessin1.Width > avant)
                                    p.Dessin1.Zoom = 4
                                    f.Size -= New Size(300, 200)
-                                   Assert.Equal(4, p.Dessin1.Zoom)
-                                   Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
+                                   Assert.Equal(4.0, p.Dessin1.Zoom)
                                End Sub)
     End Sub
 
