@@ -29,6 +29,9 @@ Partial Public Class QuatreVues
         AfficheInfoBulle("")
         HelpProvider1.SetHelpKeyword(Me, "Affichage 3D")
         ContextMenu = Nothing
+        ' Dans and Effacés must be rebuilt before their Count decides the items' state: under Mono
+        ' the window is not activated again when a dialog that built an element closes.
+        QuatreVues_Activated(Me, EventArgs.Empty)
         ' Erasing needs at least one visible element to pick from.
         If Dans.Count = 0 Then
             MnuAffichageEffacer.Enabled = False

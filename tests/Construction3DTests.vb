@@ -91,6 +91,24 @@ Public Class Construction3DTests
                End Sub)
     End Sub
 
+    ' Affichage decides from what is built, also through a dialog, after which Mono does not
+    ' activate the window again.
+    <Fact>
+    Public Sub AffichageSuitLesPointsConstruitsParDialogue()
+        With3D(Sub(q)
+                   For Each c In {20, 80}
+                       TaperPoint(c, c, c)
+                       Choisir(q.MnuCréationPointCoordonnées)
+                   Next
+                   q.MnuAffichage.PerformSelect()
+                   Assert.Equal({True, False, False}, {q.MnuAffichageEffacer.Enabled, q.MnuAffichageRappeler.Enabled, q.MnuAffichageSupprimer.Enabled})
+                   Choisir(q.MnuAffichageEffacer)
+                   Clic(q.VueD, 20, 20, 20)
+                   q.MnuAffichage.PerformSelect()
+                   Assert.Equal({True, True}, {q.MnuAffichageRappeler.Enabled, q.MnuAffichageSupprimer.Enabled})
+               End Sub)
+    End Sub
+
     <Fact>
     Public Sub PointMilieuEtExtrémité()
         With3D(Sub(q)
