@@ -17,7 +17,6 @@ Partial Public Class Dessin
 		
 		Dim IndiceEcran, IndiceZone As Integer
         Dim Trait As New System.Drawing.Pen(Color.Black)
-        Dim p As New System.Drawing.SolidBrush(Color.White)
 		Dim Cadre As System.Drawing.SizeF
 		Dim A As Vallevo.ModuleGéométrie.Cote
 		Dim Txt As System.Drawing.Font
@@ -29,7 +28,7 @@ Partial Public Class Dessin
 		
 		' With both H0 and V0 at zero nothing is drawn, and Dans and Hors keep the lists from the
 		' previous pass.
-		If (H0 = 0) And (V0 = 0) Then Exit Sub
+		If (H0 = 0) And (V0 = 0) Then Trait.Dispose() : Exit Sub
 		
 		' Zero is replaced by 1 so the divisions by EchDessin below never divide by zero.
 		If FacteurEcran = 0 Then FacteurEcran = 1
@@ -189,6 +188,8 @@ Partial Public Class Dessin
 				End Select
 			End If
 		Next IndiceEcran
+		
+		Trait.Dispose()
 		
 	End Sub
 	
