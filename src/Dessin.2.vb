@@ -13,10 +13,11 @@ Partial Public Class Dessin
             DessineCourbeBézier = False
             ' Hidden curves are never printed; on screen they are drawn dimmed only when
             ' VoirEffacés is set.
-            If graphique.PageUnit = GraphicsUnit.Millimeter Then Exit Function
+            If graphique.PageUnit = GraphicsUnit.Millimeter Then Pinceau.Dispose() : Exit Function
             If VoirEffacés Then ' est ce vraiment utile ???
                 Pinceau.Color = CouleurEffacé
             Else
+                Pinceau.Dispose()
                 Exit Function
             End If
         End If
@@ -50,7 +51,7 @@ Partial Public Class Dessin
                 DessineCourbeBézier = False
                 ' On paper an off-plane curve is never drawn; on screen it is drawn only when
                 ' Voir3D is set.
-                If graphique.PageUnit = GraphicsUnit.Millimeter Or Not Voir3D Then Exit Function
+                If graphique.PageUnit = GraphicsUnit.Millimeter Or Not Voir3D Then Pinceau.Dispose() : Exit Function
                 Pinceau.Color = CouleurEffacé
                 Pinceau.Width = Zoom
                 Dim Style2(1) As Single
@@ -116,16 +117,17 @@ Partial Public Class Dessin
         Dim Pinceau As New Pen(CLT.Couleur)
         ' The segment loop below reads Lieu(i+1), Tangentes0(i) and Tangentes1(i), so at least two
         ' places and one tangent of each kind are needed.
-        If CLT.Lieu.Count < 2 Then Exit Function ' permet de créer une courbe dans son jus avec un seul lieu (point 3D)
-        If CLT.Tangentes0.Count = 0 Then Exit Function ' encore 2 précautions ...
-        If CLT.Tangentes1.Count = 0 Then Exit Function
-        If CLT.Points.Count < 2 Then Exit Function ' précaution inutile car normalement vérifiée à la construction 
+        If CLT.Lieu.Count < 2 Then Pinceau.Dispose() : Exit Function ' permet de créer une courbe dans son jus avec un seul lieu (point 3D)
+        If CLT.Tangentes0.Count = 0 Then Pinceau.Dispose() : Exit Function ' encore 2 précautions ...
+        If CLT.Tangentes1.Count = 0 Then Pinceau.Dispose() : Exit Function
+        If CLT.Points.Count < 2 Then Pinceau.Dispose() : Exit Function ' précaution inutile car normalement vérifiée à la construction 
         If CLT.Visible = False Then
             dessineCourbeLT = False
-            If graphique.PageUnit = GraphicsUnit.Millimeter Then Exit Function
+            If graphique.PageUnit = GraphicsUnit.Millimeter Then Pinceau.Dispose() : Exit Function
             If VoirEffacés Then
                 Pinceau.Color = CouleurEffacé
             Else
+                Pinceau.Dispose()
                 Exit Function
             End If
         End If
@@ -150,7 +152,7 @@ Partial Public Class Dessin
             Pos = Déplace(CLT.Points(i + 1), Matrice, Nothing)
             If Math.Abs(Pos.Z - Profondeur) > 0.000001 Then
                 dessineCourbeLT = False
-                If graphique.PageUnit = GraphicsUnit.Millimeter Or Not Voir3D Then Exit Function
+                If graphique.PageUnit = GraphicsUnit.Millimeter Or Not Voir3D Then Pinceau.Dispose() : Exit Function
                 Pinceau.Color = CouleurEffacé
                 Pinceau.Width = Zoom
                 Dim Style2(1) As Single
@@ -247,6 +249,8 @@ Partial Public Class Dessin
             If VoirEffacés Then
                 Pinceau.Color = CouleurEffacé
             Else
+                DessineCercle2 = False
+                Pinceau.Dispose()
                 Exit Function
             End If
         End If
@@ -268,13 +272,14 @@ Partial Public Class Dessin
         End If
         If Graphique.PageUnit = GraphicsUnit.Millimeter Then ' impression
             ' Hidden circles are never printed.
-            If Not Crc.Visible Then Exit Function ' on n'imprime pas les entités masquées
+            If Not Crc.Visible Then Pinceau.Dispose() : Exit Function ' on n'imprime pas les entités masquées
             Dim Arc As Cercle = Crc.MontageRapide(Matrice, Nothing)
             With Arc.Centre
                 ' The arc is left out of the print entirely if its centre or either end point is
                 ' off the depth plane.
                 If Math.Abs(.Z - Profondeur) > 0.000001 Or Math.Abs(Arc.Points(1).Z - Profondeur) > 0.000001 Or Math.Abs(Arc.Points(2).Z - Profondeur) > 0.000001 Then
                     DessineCercle2 = False
+                    Pinceau.Dispose()
                     Exit Function
                 End If
             End With
@@ -292,7 +297,7 @@ Partial Public Class Dessin
             If Math.Abs(Arc2.Alpha1 - Arc2.Alpha0) < 0.000001 Then Arc2.Alpha1 = Arc2.Alpha0 + 2 * Math.PI
             DessineArc(Arc2, Graphique, Pinceau)
         Else
-            If Crc.Points.Count < 2 Then Exit Function
+            If Crc.Points.Count < 2 Then Pinceau.Dispose() : Exit Function
             If Sélection Then Pinceau.Color = Color.Red
 
             ReDim Points(Crc.Points.Count - 1)
