@@ -90,7 +90,7 @@ Partial Public Class Dessin
 		'DESSIN DE TOUS LES ELEMENTS GEOMETRIQUES
 		For IndiceEcran = 1 To Géométrie.Count
 			' Erased elements are drawn only when VoirEffacés is set. An erased point, line,
-			' circle or curve that is drawn in view still goes into Dans, but never into Hors.
+			' circle or curve goes into neither Dans nor Hors.
 			If (Géométrie.Item(IndiceEcran).Visible Or VoirEffacés) Then
 				' Matching uses the full type name, with "+" for a nested type. There is no Case
 				' Else, so a renamed type is skipped without any error.

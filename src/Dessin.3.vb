@@ -12,6 +12,7 @@ Partial Public Class Dessin
             If VoirEffacés Then
                 Pn.Color = CouleurEffacé
             Else
+                Pn.Dispose()
                 Exit Function
             End If
         End If
@@ -39,14 +40,15 @@ Partial Public Class Dessin
             ' In pixel units, circles off the drawing plane are not drawn at all.
             If Graphique.PageUnit = GraphicsUnit.Pixel Then
                 DessineCercle3 = False
+                Pn.Dispose()
                 Exit Function
             End If
             ' False tells the caller that the circle was not drawn in true size.
             DessineCercle3 = False
-            If Voir3D = False Then Exit Function
+            If Voir3D = False Then Pn.Dispose() : Exit Function
             C.Valider(36)
-            If Crc.Points.Count < 2 Then Exit Function
-            Dim Pts(Crc.Points.Count - 1) As PointF
+            If C.Points.Count < 2 Then Pn.Dispose() : Exit Function
+            Dim Pts(C.Points.Count - 1) As PointF
             For i As Integer = 0 To UBound(Pts)
                 Pts(i) = New PointF(H0 + dH + C.Points(i + 1).X * RapportGlobal, V0 - (dV + C.Points(i + 1).Y * RapportGlobal))
             Next
@@ -57,6 +59,7 @@ Partial Public Class Dessin
             Py(1) = CSng(EchEcran * StylePointillé(1))
             Pn.DashPattern = Py
             Graphique.DrawLines(Pn, Pts)
+            Pn.Dispose()
             Exit Function
         End If
         'ok: dessin du cercle en vraie grandeur : On dessine l'arc correspondant à C :
@@ -105,8 +108,8 @@ Partial Public Class Dessin
         End If
 
         ' A hidden circle drawn in the erased colour still returns False.
-        If Crc.Visible = False Then DessineCercle3 = False
 Terminé:
+        If Crc.Visible = False Then DessineCercle3 = False
         Pn.Dispose()
     End Function
 
