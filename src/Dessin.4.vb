@@ -60,7 +60,7 @@ Partial Public Class Dessin
                                                V0 - (Drte.Pt0.Y * RapportGlobal + dV))
                         PointedeStylo = New PointF(Drte.Pt1.X * RapportGlobal + H0 + dH, _
                                                    V0 - (Drte.Pt1.Y * RapportGlobal + dV))
-                        Pt = New Point3D(Drte.Pt1)
+                        Pt = New Point3D(Drte.Pt0)
                     End If
                     Graph.AddLine(PointedeStylo, PointHaut)
 
@@ -84,7 +84,7 @@ Partial Public Class Dessin
                                                    V0 - (Cerc.Points(i - 1).Y * RapportGlobal + dV))
                             Graph.AddLine(PointedeStylo, PointHaut)
                         Next
-                        Pt = New Point3D(Cerc.Points(Cerc.Points.Count))
+                        Pt = New Point3D(Cerc.Points(1))
                     End If
 
                 Case "Vallevo.ModuleGéométrie+Bézier"
@@ -106,7 +106,7 @@ Partial Public Class Dessin
                                                    V0 - (Bez.Lieu(i - 1).Y * RapportGlobal + dV))
                             Graph.AddLine(PointedeStylo, PointHaut)
                         Next
-                        Pt = New Point3D(Bez.Lieu(Bez.Lieu.Count))
+                        Pt = New Point3D(Bez.Lieu(1))
                     End If
 
                 Case "Vallevo.ModuleGéométrie+CourbeLT"
@@ -128,7 +128,7 @@ Partial Public Class Dessin
                                                    V0 - (CrbLT.Points(i - 1).Y * RapportGlobal + dV))
                             Graph.AddLine(PointedeStylo, PointHaut)
                         Next
-                        Pt = New Point3D(CrbLT.Points(CrbLT.Points.Count))
+                        Pt = New Point3D(CrbLT.Points(1))
                     End If
 
             End Select
@@ -145,9 +145,12 @@ Partial Public Class Dessin
             Dim Stylo As New Pen(Color.Red)
             Stylo.Width = 2
             Graphique.DrawPath(Stylo, Graph)
+            Stylo.Dispose()
         Else
             Graphique.FillPath(BrosseZone, Graph)
         End If
+        BrosseZone.Dispose()
+        Graph.Dispose()
 
     End Sub
 
@@ -191,9 +194,12 @@ Partial Public Class Dessin
             Dim Stylo As New Pen(Color.Red)
             Stylo.Width = 2
             Graphique.DrawPath(Stylo, Graph)
+            Stylo.Dispose()
         Else
             Graphique.FillPath(BrosseZone, Graph)
         End If
+        BrosseZone.Dispose()
+        Graph.Dispose()
 
     End Sub
 
