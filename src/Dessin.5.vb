@@ -63,7 +63,7 @@ Partial Public Class Dessin
                         Pt2DB = New System.Drawing.PointF(CSng(H0 + dH + DDroite.Pt1.X * RapportGlobal), _
                                                              CSng(V0 - DDroite.Pt1.Y * RapportGlobal - dV))
                         Pt1Dep = Pt2DB
-                        Pt3DA = New Vallevo.ModuleGéométrie.Point3D(DDroite.Pt1)
+                        Pt3DA = New Vallevo.ModuleGéométrie.Point3D(DDroite.Pt0)
                     End If
                     ' AddLine joins each segment to the end of the open figure, so the order of
                     ' pieces in Contour decides the shape of the outline.
@@ -103,7 +103,7 @@ Partial Public Class Dessin
                             Pt2Ari = Pt2DB
                             MyGraphicsPath.AddLine(Pt1Dep, Pt2Ari)
                         Next j
-                        Pt3DA = New Vallevo.ModuleGéométrie.Point3D(Cercle.Points.Item(Cercle.Points.Count))
+                        Pt3DA = New Vallevo.ModuleGéométrie.Point3D(Cercle.Points.Item(1))
                     End If
                 Case "Vallevo.ModuleGéométrie+Bézier"
                     DBezier = CType(Element, Vallevo.ModuleGéométrie.Bézier)
@@ -134,7 +134,7 @@ Partial Public Class Dessin
                             Pt2Ari = Pt2DB
                             MyGraphicsPath.AddLine(Pt1Dep, Pt2Ari)
                         Next j
-                        Pt3DA = New Vallevo.ModuleGéométrie.Point3D(DBezier.Lieu.Item(DBezier.Lieu.Count))
+                        Pt3DA = New Vallevo.ModuleGéométrie.Point3D(DBezier.Lieu.Item(1))
                     End If
                 Case "Vallevo.ModuleGéométrie+CourbeLT"
                     DCourbeLT = CType(Element, Vallevo.ModuleGéométrie.CourbeLT)
@@ -164,13 +164,15 @@ Partial Public Class Dessin
                             Pt2Ari = Pt2DB
                             MyGraphicsPath.AddLine(Pt1Dep, Pt2Ari)
                         Next j
-                        Pt3DA = New Vallevo.ModuleGéométrie.Point3D(DCourbeLT.Points.Item(DCourbeLT.Points.Count))
+                        Pt3DA = New Vallevo.ModuleGéométrie.Point3D(DCourbeLT.Points.Item(1))
                     End If
             End Select
         Next
         ' FillPath closes the open figure from its last point back to its first, so the zone is
         ' filled even when the contour's ends do not meet exactly.
         Graphique.FillPath(myBrush, MyGraphicsPath)
+        MyGraphicsPath.Dispose()
+        myBrush.Dispose()
     End Sub
 
 End Class
