@@ -265,7 +265,7 @@ Partial Public Class Dessin
             Next Forme
             ' Lines, arcs, curves and zones are already drawn by this point, so a symbol without
             ' labels ends here.
-            If Smb.Ecritures Is Nothing Then Exit Sub
+            If Smb.Ecritures Is Nothing Then Col.Dispose() : Exit Sub
             ' Orientations within 1e-6 of ±π/2 or ±π are snapped to the exact value, because the
             ' label branches below compare with "=". Without this snap, a near-right angle falls
             ' into the general matrix branch.
@@ -311,6 +311,7 @@ Partial Public Class Dessin
 
             Next E
         End If
+        Col.Dispose()
     End Sub
 
 
@@ -330,7 +331,7 @@ Partial Public Class Dessin
                 ' A cancelled dialog saves nothing, but the bitmap is still disposed below.
                 If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then
                 Else
-                    Bmp.Save(SaveFileDialog1.FileName)
+                    Bmp.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
                 End If
                 Bmp.Dispose() : SaveFileDialog1.Dispose() : ScreenShoter = Nothing
                 PictureBox1.Refresh()

@@ -363,7 +363,7 @@ Partial Public Class Planche
                         'While consulting file options.
                         Dim sfd As New SaveFileDialog
                         sfd.Filter = "Fichier image (Bitmap) (*.bmp)|*.bmp"
-                        If sfd.ShowDialog = DialogResult.OK Then Bmp.Save(sfd.FileName)
+                        If sfd.ShowDialog = DialogResult.OK Then Bmp.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
                         'Disposing both Bitmap And SaveFileDialog (clear memory)
                         Bmp.Dispose()
                         sfd.Dispose()
@@ -469,7 +469,7 @@ Partial Public Class Planche
                 'While consulting file options.
                 Dim sfd As New SaveFileDialog
                 sfd.Filter = "Fichier image (Bitmap) (*.bmp)|*.bmp"
-                If sfd.ShowDialog = DialogResult.OK Then Bmp.Save(sfd.FileName)
+                If sfd.ShowDialog = DialogResult.OK Then Bmp.Save(sfd.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
                 'Disposing both Bitmap And SaveFileDialog (clear memory)
                 Bmp.Dispose()
                 sfd.Dispose()
