@@ -20,6 +20,8 @@ Partial Public Class Dessin
         '-------
         If (Hmax - Hmin) Then Vh = LargeurPapier / (Hmax - Hmin)
         If (Vmax - Vmin) Then Vv = HauteurPapier / (Vmax - Vmin)
+        If Vh = 0.0# Then Vh = Vv
+        If Vv = 0.0# Then Vv = Vh
         ' The smaller ratio is used so both directions fit on the paper.
         If Vh < Vv Then
             Ech = Vh
