@@ -610,6 +610,7 @@ Partial Public Class Dessin
                     DessineTexte("R=", Format(Cte.Valeur / Unité, Cte.Format), Cte.PointTexte.Coor, Cte.Police, Graphique, Cte.Couleur, 0, False, False)
                 End If
         End Select
+        Crayon.Dispose()
     End Sub
 
 
