@@ -112,13 +112,17 @@ Partial Public Class Dessin
         Dim Police As Font = New Font("Arial", 8)
         Dim XO, YO, XI, YI As Single
         ' Nothing is drawn until an origin has been set.
-        If H0 = 0 And V0 = 0 Then Exit Sub
+        If H0 = 0 And V0 = 0 Then Pen.Dispose() : Brush.Dispose() : Police.Dispose() : Exit Sub
+        Dim BrushTexte As New SolidBrush(CouleurRéférentiels)
         If CadrillageActif Then
             ' The grid is built lazily the first time it is needed.
             If Grille.Count = 0 Then Grillager()
             Dim DrtGrille As Droite
+            Dim PenGrille As Pen
             For Each DrtGrille In Grille
-                DessineSegment(DrtGrille, e.Graphics, New Pen(CouleurLigneRappel))
+                PenGrille = New Pen(CouleurLigneRappel)
+                DessineSegment(DrtGrille, e.Graphics, PenGrille)
+                PenGrille.Dispose()
             Next
         End If
         XO = H0 + dH
@@ -129,13 +133,13 @@ Partial Public Class Dessin
         TailleLabel = e.Graphics.MeasureString("H", Police, New SizeF(500, 500), New StringFormat, LargeurCaract, HauteurCaract)
         e.Graphics.DrawLine(Pen, XO, YI, XI, YO)
         e.Graphics.FillRectangle(Brush, XI - TailleLabel.Width / 2, YO - TailleLabel.Height / 2, TailleLabel.Width, TailleLabel.Height)
-        e.Graphics.DrawString("H", Police, New SolidBrush(CouleurRéférentiels), XI - TailleLabel.Width / 2, YO - TailleLabel.Height / 2)
+        e.Graphics.DrawString("H", Police, BrushTexte, XI - TailleLabel.Width / 2, YO - TailleLabel.Height / 2)
         XI = XO
         YO = YI - AxeY.Y
         TailleLabel = e.Graphics.MeasureString("V", Police, New SizeF(500, 500), New StringFormat, LargeurCaract, HauteurCaract)
         e.Graphics.DrawLine(Pen, XO, YI, XI, YO)
         e.Graphics.FillRectangle(Brush, XI - TailleLabel.Width / 2, YO - TailleLabel.Height / 2, TailleLabel.Width, TailleLabel.Height)
-        e.Graphics.DrawString("V", Police, New SolidBrush(CouleurRéférentiels), XI - TailleLabel.Width / 2, YO - TailleLabel.Height / 2)
+        e.Graphics.DrawString("V", Police, BrushTexte, XI - TailleLabel.Width / 2, YO - TailleLabel.Height / 2)
         DessineTout(e.Graphics)
         Dim EntitCouranteOBJ As Object
         For Each EntitCouranteOBJ In EntitésSélectionnées
@@ -174,6 +178,10 @@ Partial Public Class Dessin
                     DessineSymbole(EntitCourante, e.Graphics, True)
             End Select
         Next EntitCouranteOBJ
+        Pen.Dispose()
+        Brush.Dispose()
+        BrushTexte.Dispose()
+        Police.Dispose()
     End Sub
 
     ''' <summary>
@@ -270,6 +278,7 @@ Partial Public Class Dessin
             PictureBox1.Refresh()
             Cr.DrawRectangle(StylCarré, P)
             Cr.Dispose()
+            StylCarré.Dispose()
         Else
             XPlan = (e.X - (H0 + dH)) / RapportGlobal
             YPlan = (V0 - (e.Y + dV)) / RapportGlobal
@@ -349,7 +358,7 @@ Partial Public Class Dessin
         ' CouleurEffacé when not.
         If Abs(Coor0.Z - Profondeur) > 0.000001 Or Abs(Coor1.Z - Profondeur) > 0.000001 Then
             AVoir = False
-            If Graphique.PageUnit = GraphicsUnit.Millimeter Or Not Voir3D Then Exit Function
+            If Graphique.PageUnit = GraphicsUnit.Millimeter Or Not Voir3D Then Pen.Dispose() : Exit Function
             Pen.Color = CouleurEffacé
             Pen.Width = Zoom
             Dim Style2(1) As Single
@@ -361,10 +370,11 @@ Partial Public Class Dessin
         End If
         If Not Drt.Visible Then
             AVoir = False
-            If Graphique.PageUnit = GraphicsUnit.Millimeter Then Exit Function
+            If Graphique.PageUnit = GraphicsUnit.Millimeter Then Pen.Dispose() : Exit Function
             If VoirEffacés Then
                 Pen.Color = CouleurEffacé
             Else
+                Pen.Dispose()
                 Exit Function
             End If
         End If
@@ -409,17 +419,18 @@ Partial Public Class Dessin
         ' returned value.
         If Abs(Coor0.Z - Profondeur) > 0.000001 Then
             DessinePoint = False
-            If Graphique.PageUnit = GraphicsUnit.Millimeter Or Not Voir3D Then Exit Function
+            If Graphique.PageUnit = GraphicsUnit.Millimeter Or Not Voir3D Then Pen.Dispose() : Exit Function
             Pen.Color = CouleurEffacé
         Else
             DessinePoint = True
         End If
         If Not Pt.Visible Then
             DessinePoint = False
-            If Graphique.PageUnit = GraphicsUnit.Millimeter Then Exit Function
+            If Graphique.PageUnit = GraphicsUnit.Millimeter Then Pen.Dispose() : Exit Function
             If VoirEffacés Then
                 Pen.Color = CouleurEffacé
             Else
+                Pen.Dispose()
                 Exit Function
             End If
         End If
