@@ -131,7 +131,7 @@ Public Class EditeurHV
 
     Private Sub EditeurHV_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         HelpProvider1.HelpNamespace = ChmPath & "\Vallevo.chm"
-        HelpProvider1.SetHelpNavigator(Me, Windows.Forms.HelpNavigator.TopicId)
+        HelpProvider1.SetHelpNavigator(Me, Windows.Forms.HelpNavigator.KeywordIndex)
     End Sub
 
     Sub Aide(ByVal Cléf As String)
@@ -139,7 +139,7 @@ Public Class EditeurHV
     End Sub
 
     Private Sub MnuAide_Click(ByVal sender As Object, ByVal e As EventArgs) Handles MnuAide.Click
-        Help.ShowHelp(Me, ChmPath & "\Vallevo.chm", HelpNavigator.TopicId, "Coordonnées horizontale et verticale")
+        Help.ShowHelp(Me, ChmPath & "\Vallevo.chm", HelpNavigator.KeywordIndex, "Coordonnées horizontale et verticale")
     End Sub
 
 End Class
