@@ -496,7 +496,7 @@ Partial Public Class FeuilleMère
                 ' A root of "Nouveau" marks a project that was never named, so the save dialog is
                 ' shown to let the user choose a name.
                 If Racine = "Nouveau" Then
-                    MnuFichierEnregistrer.PerformClick()
+                    If Not EnregistrerSous() Then Exit Sub
                 Else
                     Sauvegarde(DernierChemin & Racine & ".cao")
                 End If
@@ -532,6 +532,16 @@ Partial Public Class FeuilleMère
         FenêtreProjet.Dispose()
 
     End Sub
+
+    ' Saves a project never named through the Save menu item; False when its dialog is cancelled.
+    Private Function EnregistrerSous() As Boolean
+        Dim AncienFichier As String = Fichier
+        Fichier = ""
+        MnuFichierEnregistrer.PerformClick()
+        If Fichier <> "" Then Return True
+        Fichier = AncienFichier
+        Return False
+    End Function
 
     Private Sub MnuFichierEnregistrer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuFichierEnregistrer.Click
         HelpProvider1.SetHelpKeyword(Me, "Enregistrer")

@@ -76,7 +76,7 @@ Partial Public Class FeuilleMère
                 ' A project still named "Nouveau" is saved through the Save menu item. Any other
                 ' project is written straight to DernierChemin & Racine & ".cao".
                 If Racine = "Nouveau" Then
-                    MnuFichierEnregistrer.PerformClick()
+                    If Not EnregistrerSous() Then Exit Sub
                 Else
                     Sauvegarde(DernierChemin & Racine & ".cao")
                 End If
@@ -167,7 +167,7 @@ Partial Public Class FeuilleMère
             b = MsgBox("Enregistrer le projet en cours", vbYesNoCancel + vbQuestion, "Nouveau projet")
             If b = MsgBoxResult.Yes Then
                 If Racine = "Nouveau" Then
-                    MnuFichierEnregistrer.PerformClick()
+                    If Not EnregistrerSous() Then Exit Sub
                 Else
                     Sauvegarde(DernierChemin & Racine & ".cao")
                 End If
@@ -189,7 +189,7 @@ Partial Public Class FeuilleMère
             b = MsgBox("Enregistrer le projet en cours", vbYesNoCancel + vbQuestion, "Nouveau projet")
             If b = MsgBoxResult.Yes Then
                 If Racine = "Nouveau" Then
-                    MnuFichierEnregistrer.PerformClick()
+                    If Not EnregistrerSous() Then Exit Sub
                 Else
                     Sauvegarde(DernierChemin & Racine & ".cao")
                 End If
@@ -211,7 +211,7 @@ Partial Public Class FeuilleMère
             b = MsgBox("Enregistrer le projet en cours", vbYesNoCancel + vbQuestion, "Nouveau projet")
             If b = MsgBoxResult.Yes Then
                 If Racine = "Nouveau" Then
-                    MnuFichierEnregistrer.PerformClick()
+                    If Not EnregistrerSous() Then Exit Sub
                 Else
                     Sauvegarde(DernierChemin & Racine & ".cao")
                 End If
@@ -233,7 +233,7 @@ Partial Public Class FeuilleMère
             b = MsgBox("Enregistrer le projet en cours", vbYesNoCancel + vbQuestion, "Nouveau projet")
             If b = MsgBoxResult.Yes Then
                 If Racine = "Nouveau" Then
-                    MnuFichierEnregistrer.PerformClick()
+                    If Not EnregistrerSous() Then Exit Sub
                 Else
                     Sauvegarde(DernierChemin & Racine & ".cao")
                 End If
@@ -255,7 +255,7 @@ Partial Public Class FeuilleMère
             b = MsgBox("Enregistrer le projet en cours", vbYesNoCancel + vbQuestion, "Nouveau projet")
             If b = MsgBoxResult.Yes Then
                 If Racine = "Nouveau" Then
-                    MnuFichierEnregistrer.PerformClick()
+                    If Not EnregistrerSous() Then Exit Sub
                 Else
                     Sauvegarde(DernierChemin & Racine & ".cao")
                 End If
@@ -277,7 +277,7 @@ Partial Public Class FeuilleMère
             b = MsgBox("Enregistrer le projet en cours", vbYesNoCancel + vbQuestion, "Nouveau projet")
             If b = MsgBoxResult.Yes Then
                 If Racine = "Nouveau" Then
-                    MnuFichierEnregistrer.PerformClick()
+                    If Not EnregistrerSous() Then Exit Sub
                 Else
                     Sauvegarde(DernierChemin & Racine & ".cao")
                 End If
@@ -299,7 +299,7 @@ Partial Public Class FeuilleMère
             b = MsgBox("Enregistrer le projet en cours", vbYesNoCancel + vbQuestion, "Nouveau projet")
             If b = MsgBoxResult.Yes Then
                 If Racine = "Nouveau" Then
-                    MnuFichierEnregistrer.PerformClick()
+                    If Not EnregistrerSous() Then Exit Sub
                 Else
                     Sauvegarde(DernierChemin & Racine & ".cao")
                 End If
@@ -321,7 +321,7 @@ Partial Public Class FeuilleMère
             b = MsgBox("Enregistrer le projet en cours", vbYesNoCancel + vbQuestion, "Nouveau projet")
             If b = MsgBoxResult.Yes Then
                 If Racine = "Nouveau" Then
-                    MnuFichierEnregistrer.PerformClick()
+                    If Not EnregistrerSous() Then Exit Sub
                 Else
                     Sauvegarde(DernierChemin & Racine & ".cao")
                 End If
@@ -424,7 +424,7 @@ Partial Public Class FeuilleMère
             Select Case Réponse
                 Case MsgBoxResult.Yes
                     If Racine = "Nouveau" Then
-                        MnuFichierEnregistrer.PerformClick()
+                        If Not EnregistrerSous() Then e.Cancel = True
                     Else
                         Sauvegarde(DernierChemin & Racine & ".cao")
                     End If
