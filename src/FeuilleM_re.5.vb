@@ -480,7 +480,7 @@ Partial Public Class FeuilleMère
                 s = New SaveFileDialog
                 s.Filter = "Fichier image (Bitmap) (*.bmp)|*.bmp"
                 If s.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                    theBitmap.Save(s.FileName)
+                    theBitmap.Save(s.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
                 End If
                 ' The bitmap is disposed whether or not it was saved.
                 theBitmap.Dispose()
