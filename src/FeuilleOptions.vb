@@ -183,8 +183,8 @@ Public Class FeuilleOptions
 		TextBox4.Text = Caranum(OptionYmaxi / OptionUnité, "0.###")
 		TextBox5.Text = Caranum(OptionZmini / OptionUnité, "0.###")
 		TextBox6.Text = Caranum(OptionZmaxi / OptionUnité, "0.###")
-		' Only the four exact factors select a radio button. Any other value leaves the designer
-		' default, Millimètre, checked.
+		' The four exact factors select their radio button. Any other value selects UnitéAutre
+		' with the factor shown in mmUnité.
 		If OptionUnité = 1 Then
 			Me.Millimètre.Checked = True
 		End If
@@ -196,6 +196,11 @@ Public Class FeuilleOptions
 		End If
 		If OptionUnité = 1000 Then
 			Me.Mètre.Checked = True
+		End If
+		If OptionUnité <> 1 And OptionUnité <> 10 And OptionUnité <> 100 And OptionUnité <> 1000 Then
+			mmUnité.Text = Caranum(Unité, "0.###")
+			Me.UnitéAutre.Checked = True
+			OptionUnité = Unité
 		End If
 
 		CarréCouleurCourbeBézier.BackColor = CouleurCourbeBézier
