@@ -241,9 +241,9 @@ Public Class FeuilleOptions
 			Test = TextBox1.Text
 			IndexVirgule = InStr(Test, ".")
 			If Test = "&" Then Exit Sub
-			' The first "." becomes "," so that input typed with a dot parses where the comma is
-			' the decimal separator.
-			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & "," & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
+			' The first "." becomes the current culture's decimal separator, so input typed with a
+			' dot parses under either culture.
+			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
 			' Text that is not numeric, partial or empty leaves the previous bound in place. The
 			' entry is multiplied by the unit to give millimetres.
 			If IsNumeric(Test) Then OptionXmini = CDbl(Test) * OptionUnité
@@ -258,7 +258,7 @@ Public Class FeuilleOptions
 			Test = TextBox2.Text
 			IndexVirgule = InStr(Test, ".")
 			If Test = "&" Then Exit Sub
-			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & "," & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
+			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
 			If IsNumeric(Test) Then OptionXmaxi = CDbl(Test) * OptionUnité
 		End If
 
@@ -271,7 +271,7 @@ Public Class FeuilleOptions
 			Test = TextBox3.Text
 			IndexVirgule = InStr(Test, ".")
 			If Test = "&" Then Exit Sub
-			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & "," & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
+			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
 			If IsNumeric(Test) Then OptionYmini = CDbl(Test) * OptionUnité
 		End If
 
@@ -284,7 +284,7 @@ Public Class FeuilleOptions
 			Test = TextBox4.Text
 			IndexVirgule = InStr(Test, ".")
 			If Test = "&" Then Exit Sub
-			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & "," & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
+			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
 			If IsNumeric(Test) Then OptionYmaxi = CDbl(Test) * OptionUnité
 		End If
 
@@ -297,7 +297,7 @@ Public Class FeuilleOptions
 			Test = TextBox5.Text
 			IndexVirgule = InStr(Test, ".")
 			If Test = "&" Then Exit Sub
-			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & "," & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
+			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
 			If IsNumeric(Test) Then OptionZmini = CDbl(Test) * OptionUnité
 		End If
 
@@ -310,7 +310,7 @@ Public Class FeuilleOptions
 			Test = TextBox6.Text
 			IndexVirgule = InStr(Test, ".")
 			If Test = "&" Then Exit Sub
-			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & "," & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
+			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
 			If IsNumeric(Test) Then OptionZmaxi = CDbl(Test) * OptionUnité
 		End If
 
@@ -366,7 +366,7 @@ Public Class FeuilleOptions
 	Private Sub UnitéAutre_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles UnitéAutre.CheckedChanged
 		If UnitéAutre.Checked Then
 			mmUnité.Enabled = True
-			OptionUnité = Numcara(mmUnité.Text)
+			If Numcara(mmUnité.Text) <> 0 Then OptionUnité = Numcara(mmUnité.Text)
 			TextBox1.Text = Caranum(OptionXmini / OptionUnité, "0.###")
 			TextBox2.Text = Caranum(OptionXmaxi / OptionUnité, "0.###")
 			TextBox3.Text = Caranum(OptionYmini / OptionUnité, "0.###")
@@ -381,7 +381,7 @@ Public Class FeuilleOptions
 	Private Sub mmUnité_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mmUnité.TextChanged
 		' Only user typing recomputes the factor. The stored bounds stay in millimetres and are
 		' redisplayed, so changing the unit never moves the work space.
-		If mmUnité.Modified Then
+		If mmUnité.Modified AndAlso Numcara(mmUnité.Text) <> 0 Then
 			OptionUnité = Numcara(mmUnité.Text)
 			TextBox1.Text = Caranum(OptionXmini / OptionUnité, "0.###")
 			TextBox2.Text = Caranum(OptionXmaxi / OptionUnité, "0.###")

@@ -79,6 +79,9 @@ Public Class FeuilleProjet
         ValZmaxi.Text = Caranum((OptionZmaxi / OptionUnité), "0.###")
 
         'format de page par defaut (paysage)
+        ChoixFormat.Enabled = False
+        ChoixEchelle.Enabled = False
+        FormatHorizontal.Enabled = False
         PrintDocument1.DefaultPageSettings.Landscape = True
         ' PaperSize is in hundredths of an inch, so × 25.4 / 100 gives mm, and CInt rounds: 827 x
         ' 1169 becomes 210 x 297.
@@ -151,7 +154,7 @@ Public Class FeuilleProjet
         If current >= 5 Then ChoixEchelle.Text = "5"
         If current >= 10 Then ChoixEchelle.Text = "10"
 
-        ' The designer leaves these three disabled, so on the first activation the selections made
+        ' These three are disabled above, so on every activation the selections made
         ' above pass through the handlers' Enabled guards without recomputing the limits.
         ChoixFormat.Enabled = True
         ChoixEchelle.Enabled = True
@@ -216,7 +219,7 @@ Public Class FeuilleProjet
     Private Sub UnitéAutre_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles UnitéAutre.CheckedChanged
         If UnitéAutre.Checked Then
             mmUnité.Enabled = True
-            OptionUnité = Numcara(mmUnité.Text)
+            If Numcara(mmUnité.Text) <> 0 Then OptionUnité = Numcara(mmUnité.Text)
             TitreEspace.Text = "ESPACE DE TRAVAIL"
 
             'mémorisation de la valeur limite
@@ -232,7 +235,7 @@ Public Class FeuilleProjet
     End Sub
     Private Sub mmUnité_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mmUnité.TextChanged
         ' Only edits that leave Modified set are applied.
-        If mmUnité.Modified Then
+        If mmUnité.Modified AndAlso Numcara(mmUnité.Text) <> 0 Then
             OptionUnité = Numcara(mmUnité.Text)
             TitreEspace.Text = "ESPACE DE TRAVAIL"
 
@@ -258,10 +261,11 @@ Public Class FeuilleProjet
             Virgule = InStr(Xmini, ".")
             ' A lone "&" returns before anything is stored or recomputed.
             If Xmini = "&" Then Exit Sub
-            ' Only the first "." becomes ",", e.g. "12.5" becomes "12,5", before IsNumeric and
+            ' Only the first "." becomes the current culture's decimal separator, e.g. "12.5"
+            ' becomes "12,5" under a comma culture, before IsNumeric and
             ' CDbl parse it with the current culture. Non-numeric text, such as an empty box,
             ' keeps the previous value but still reruns orientation and scale.
-            If Virgule > 0 Then Xmini = Strings.Left(Xmini, Virgule - 1) & "," & Strings.Right(Xmini, Xmini.Length - Virgule)
+            If Virgule > 0 Then Xmini = Strings.Left(Xmini, Virgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Strings.Right(Xmini, Xmini.Length - Virgule)
             ' Stored in mm: 2.5 typed with the centimetre unit gives 25.
             If IsNumeric(Xmini) Then OptionXmini = CDbl(Xmini) * OptionUnité
 
@@ -324,7 +328,7 @@ Public Class FeuilleProjet
             Xmaxi = ValXmaxi.Text
             Virgule = InStr(Xmaxi, ".")
             If Xmaxi = "&" Then Exit Sub
-            If Virgule > 0 Then Xmaxi = Strings.Left(Xmaxi, Virgule - 1) & "," & Strings.Right(Xmaxi, Xmaxi.Length - Virgule)
+            If Virgule > 0 Then Xmaxi = Strings.Left(Xmaxi, Virgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Strings.Right(Xmaxi, Xmaxi.Length - Virgule)
             If IsNumeric(Xmaxi) Then OptionXmaxi = CDbl(Xmaxi) * OptionUnité
 
             FormatHorizontal.Enabled = False
@@ -378,7 +382,7 @@ Public Class FeuilleProjet
             Ymini = ValYmini.Text
             Virgule = InStr(Ymini, ".")
             If Ymini = "&" Then Exit Sub
-            If Virgule > 0 Then Ymini = Strings.Left(Ymini, Virgule - 1) & "," & Strings.Right(Ymini, Ymini.Length - Virgule)
+            If Virgule > 0 Then Ymini = Strings.Left(Ymini, Virgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Strings.Right(Ymini, Ymini.Length - Virgule)
             If IsNumeric(Ymini) Then OptionYmini = CDbl(Ymini) * OptionUnité
 
             FormatHorizontal.Enabled = False
@@ -433,7 +437,7 @@ Public Class FeuilleProjet
             Ymaxi = ValYmaxi.Text
             Virgule = InStr(Ymaxi, ".")
             If Ymaxi = "&" Then Exit Sub
-            If Virgule > 0 Then Ymaxi = Strings.Left(Ymaxi, Virgule - 1) & "," & Strings.Right(Ymaxi, Ymaxi.Length - Virgule)
+            If Virgule > 0 Then Ymaxi = Strings.Left(Ymaxi, Virgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Strings.Right(Ymaxi, Ymaxi.Length - Virgule)
             If IsNumeric(Ymaxi) Then OptionYmaxi = CDbl(Ymaxi) * OptionUnité
 
             FormatHorizontal.Enabled = False
@@ -487,7 +491,7 @@ Public Class FeuilleProjet
             Zmini = ValZmini.Text
             Virgule = InStr(Zmini, ".")
             If Zmini = "&" Then Exit Sub
-            If Virgule > 0 Then Zmini = Strings.Left(Zmini, Virgule - 1) & "," & Strings.Right(Zmini, Zmini.Length - Virgule)
+            If Virgule > 0 Then Zmini = Strings.Left(Zmini, Virgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Strings.Right(Zmini, Zmini.Length - Virgule)
             If IsNumeric(Zmini) Then OptionZmini = CDbl(Zmini) * OptionUnité
 
             FormatHorizontal.Enabled = False
@@ -542,7 +546,7 @@ Public Class FeuilleProjet
             Zmaxi = ValZmaxi.Text
             Virgule = InStr(Zmaxi, ".")
             If Zmaxi = "&" Then Exit Sub
-            If Virgule > 0 Then Zmaxi = Strings.Left(Zmaxi, Virgule - 1) & "," & Strings.Right(Zmaxi, Zmaxi.Length - Virgule)
+            If Virgule > 0 Then Zmaxi = Strings.Left(Zmaxi, Virgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Strings.Right(Zmaxi, Zmaxi.Length - Virgule)
             If IsNumeric(Zmaxi) Then OptionZmaxi = CDbl(Zmaxi) * OptionUnité
 
             FormatHorizontal.Enabled = False

@@ -195,9 +195,8 @@ Module ModuleGlobal
             If PositionDegré > 0 Then
                 Chaine = Left(Chaine, PositionDegré - 1)      'Suppression du symbole°
             End If
-            ' The comma form is tried first and the dot form second, so either separator can parse
-            ' under the current culture.
-            Chaine = Chaine.Replace(".", ",")
+            ' Either separator is turned into the current culture's one before parsing.
+            Chaine = Chaine.Replace(".", ",").Replace(",", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator)
             If IsNumeric(Chaine) Then
                 Numcara = CDbl(Chaine)
             Else
