@@ -123,7 +123,7 @@ Partial Public Class FeuilleMère
                     Else
                         ' Keeps only the text before the first dot, so "plan.v2.cao" shows as
                         ' "plan".
-                        LeFichier = VB.Left(LeFichier, InStr(LeFichier, ".") - 1)
+                        If InStr(LeFichier, ".") > 0 Then LeFichier = VB.Left(LeFichier, InStr(LeFichier, ".") - 1)
                         UnMenu.Text = LeFichier
                         UnMenu.Enabled = True
                         UnMenu.Visible = True

@@ -124,9 +124,9 @@ Partial Public Class FeuilleMère
         If Racine = "" Then GoTo 999
         ' Keeps the text before the first dot, so plan.mic becomes plan and a.b.mic becomes a.
         Racine = Microsoft.VisualBasic.Left(Racine, InStr(Racine, ".") - 1)
-        ' Gives the length of the folder part of the path, matched without regard to case. For
-        ' C:\Dessins\plan.mic the root plan starts at 12, so 11 characters give C:\Dessins\.
-        Chaf = InStr(UCase(Fichier), UCase(Racine)) - 1
+        ' Gives the length of the folder part of the path. For C:\Dessins\plan.mic the file
+        ' name plan.mic has 8 characters, so 11 characters give C:\Dessins\.
+        Chaf = Len(Fichier) - Len(System.IO.Path.GetFileName(Fichier))
         If Chaf > 0 Then DernierChemin = Microsoft.VisualBasic.Left(Fichier, Chaf)
         Me.Text = Racine
 999:  End Sub
@@ -151,12 +151,13 @@ Partial Public Class FeuilleMère
         On Error GoTo 0
         ' A file that Dir cannot find is never opened, and no message is shown.
         If Racine = "" Then Exit Sub
-        Racine = Microsoft.VisualBasic.Left(Racine, InStr(Racine, ".") - 1)
-        Chafr = InStr(UCase(Fichier), UCase(Racine)) - 1
+        If InStr(Racine, ".") > 0 Then Racine = Microsoft.VisualBasic.Left(Racine, InStr(Racine, ".") - 1)
+        Chafr = Len(Fichier) - Len(System.IO.Path.GetFileName(Fichier))
         If Chafr > 0 Then DernierChemin = Microsoft.VisualBasic.Left(Fichier, Chafr)
         Me.Text = Racine
 
         FileOpen(Fich, Fichier, OpenMode.Input)
+        On Error GoTo Fermer
 
         Input(Fich, Format)
 
@@ -180,7 +181,7 @@ Partial Public Class FeuilleMère
             Input(Fich, Psy) : CouleurLigneRappel = Color.FromArgb(Psy)
             Input(Fich, Psy) : CouleurPoints = Color.FromArgb(Psy)
             Input(Fich, Psy) : CouleurDroites = Color.FromArgb(Psy)
-            Input(Fich, Psy) : Color.FromArgb(Psy)
+            Input(Fich, Psy) : CouleurPapier = Color.FromArgb(Psy)
             Input(Fich, Psy) : CouleurCourbeBézier = Color.FromArgb(Psy)
             Input(Fich, Psy) : CouleurParDéfaut = Color.FromArgb(Psy)
 
@@ -299,7 +300,12 @@ Partial Public Class FeuilleMère
         End If
 
         FileClose(Fich)
+        Exit Sub
 
+Fermer:
+        Dim Erreur As Exception = Err.GetException()
+        FileClose(Fich)
+        Throw Erreur
     End Sub
 #End Region
 
