@@ -247,9 +247,9 @@ Partial Module ModuleGéométrie
                             End If
                         End If
                     Else
-                        ' Exit For stops testing the remaining segments of this polyline, not only
-                        ' the parallel one.
-                        Exit For 'vu comme parallèles
+                        ' Continue For skips only the parallel segment and goes on with the
+                        ' remaining segments of this polyline.
+                        Continue For 'vu comme parallèles
                     End If
                 Next IU
                 '*******************************************************************************************
