@@ -337,8 +337,8 @@ Confondus:  MsgBox("Il faut 3 points distincts ", MsgBoxStyle.OkOnly + MsgBoxSty
                 ' Points gets only two entries, the start and a quarter turn later, and Valider is
                 ' not called.
                 MontageRapide.Points = New VB.Collection
-                MontageRapide.Points.Add(MontageRapide.PointAlpha(Alpha0))
-                MontageRapide.Points.Add(MontageRapide.PointAlpha(Alpha0 + Pi / 2))
+                MontageRapide.Points.Add(MontageRapide.PointAlpha(MontageRapide.Alpha0))
+                MontageRapide.Points.Add(MontageRapide.PointAlpha(MontageRapide.Alpha0 + Pi / 2))
             End Get
         End Property
         Public Sub limiter(ByVal Limite As Coordonnées, ByVal Où As Coordonnées, Optional ByVal Reste As Boolean = False)
