@@ -323,7 +323,7 @@ Partial Module ModuleGéométrie
         ' far to pick, the same value as the starting minimum below.
         If Math.Abs(PscDV) < 0.0000001 Then Return 1000000
 
-        Dim DistMin As Double = 1000000 : Dim Dist As Double
+        Dim DistMin As Double = 1000000 : Dim Dist As Double = 1000000
         Dim I As Coordonnées = IntDrtPln(Drt, Pln)
         Dim Distance As Double : Dim J As Coordonnées
         ' The hit point is taken into the plane's own frame, where Picto points lie at Z = 0 once
