@@ -58,7 +58,7 @@ Partial Public Class Planche
             Dessin1.Top = 0
             Dessin1.Height = ClientSize.Height
             Dessin1.Left = BarreOutils.Width
-            Dessin1.Width = ClientSize.Width
+            Dessin1.Width = ClientSize.Width - BarreOutils.Width
         End If
 
         ' Every call numbers a new sheet; the number in Tag is copied to each dimension made on
@@ -85,7 +85,7 @@ Partial Public Class Planche
             Dessin1.Top = 0
             Dessin1.Height = ClientSize.Height
             Dessin1.Left = BarreOutils.Width
-            Dessin1.Width = ClientSize.Width
+            Dessin1.Width = ClientSize.Width - BarreOutils.Width
         End If
         Dessin1.AdaptEcran()
         Près = PréciRep / Dessin1.RapportGlobal
