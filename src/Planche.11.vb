@@ -77,6 +77,7 @@ Partial Public Class Planche
 		' The text changes only on OK, but the cleaning below runs after a cancel too.
 		If FCote.ShowDialog = DialogResult.OK Then Cote1.Text = FCote.TextBox1.Text
 		If Cote1.Text Is Nothing Then
+			FCote.Dispose()
 		Else
 			' The text never keeps a double quote; each one becomes two single quotes.
 			Cote1.Text = Cote1.Text.Replace("""", "''")
@@ -217,6 +218,7 @@ Partial Public Class Planche
 		Else
 			Texte1.Chaine = Chaine
 		End If
+		If Texte1.Chaine IsNot Nothing Then Texte1.Chaine = Texte1.Chaine.Replace("""", "''")
 		EntitésSélectionnées = New Collection
 		Voir(Texte1)
 	End Sub
