@@ -63,7 +63,7 @@ Partial Public Class Planche
 
         If FrmFormat.ShowDialog() = DialogResult.OK Then
             ' A zero width or height leaves the sheet unchanged.
-            If FrmFormat.Largeur = 0 Or FrmFormat.hauteur = 0 Then Exit Sub
+            If FrmFormat.Largeur = 0 Or FrmFormat.hauteur = 0 Then FrmFormat.Dispose() : Exit Sub
 
             ' Landscape puts the toolbar on top and portrait puts it on the left. It is docked
             ' first so its size is final before the drawing is placed.
@@ -78,7 +78,7 @@ Partial Public Class Planche
                 Dessin1.Top = 0
                 Dessin1.Height = ClientSize.Height
                 Dessin1.Left = BarreOutils.Width
-                Dessin1.Width = ClientSize.Width
+                Dessin1.Width = ClientSize.Width - BarreOutils.Width
             End If
             Dessin1.Reformater(FrmFormat.Largeur, FrmFormat.hauteur)
         End If
