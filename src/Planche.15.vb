@@ -60,6 +60,7 @@ Partial Public Class Planche
                 Sauf = New Collection
                 EntitésSélectionnées = New Collection
                 Refresh()
+                E1.Dispose()
                 Exit Sub
             End If
             E1.Dispose()
