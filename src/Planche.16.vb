@@ -175,11 +175,13 @@ Partial Public Class Planche
                     Sauf = New Collection
                     EntitésSélectionnées = New Collection
                     Refresh()
+                    ErrMess.Dispose()
                     Exit Sub
                 End If
             Else
                 ' Cancel leaves both elements selected, so the next pick replaces Elément2 and
                 ' asks for the radius again.
+                ErrMess.Dispose()
                 Exit Sub
             End If
             ErrMess.Dispose()
