@@ -28,6 +28,9 @@ Partial Public Class Planche
                 ' goes through Déplace.
                 If Transformation.Typ = "Homothétie" Then ' Modifié 3.6.0.5
                     Entité.Rayon = Entité.Rayon * Transformation.Matrice(0, 0)
+                    ' A negative ratio turns the circle half a turn: the radius is kept positive and
+                    ' both angles gain π, so an arc keeps its place.
+                    If Entité.Rayon < 0 Then Entité.Rayon = -Entité.Rayon : Entité.Alpha0 += PI : Entité.Alpha1 += PI
                     Dim CentreT As Coordonnées = Déplace(Entité.Centre.Coor, Transformation.Matrice, Transformation.Vecteur)
                     Entité.Vecteur = New Vecteur(CentreT.X, CentreT.Y, CentreT.Z)
                     Entité.Valider()
@@ -138,12 +141,15 @@ Partial Public Class Planche
         If Déplacement1.Typ = "Homothétie" Then '   Modifié 3.6.0.5
             Dim ValeurH As Double = Déplacement1.Matrice(0, 0)
             Dim VecteurH As Vecteur = Déplacement1.Vecteur
-            ' Undoing the homothety rescales the stored translation by (1 - 1/k)/(1 - k), where k
-            ' is the ratio. For k = 2 that factor is 0.5/(-1) = -0.5, so V becomes -0.5·V and the
-            ' new ratio is 0.5.
-            VecteurH.X = (1 - (1 / ValeurH)) * VecteurH.X / (1 - ValeurH)
-            VecteurH.Y = (1 - (1 / ValeurH)) * VecteurH.Y / (1 - ValeurH)
-            VecteurH.Z = (1 - (1 / ValeurH)) * VecteurH.Z / (1 - ValeurH)
+            ' Undoing the homothety divides the stored translation by -k, where k is the ratio.
+            ' For k = 2, V becomes -0.5·V and the new ratio is 0.5. A ratio of 0 has no inverse.
+            If ValeurH = 0 Then
+                MsgBox("Pas d'inverse possible", 64, "Déplacement")
+                Return
+            End If
+            VecteurH.X = -VecteurH.X / ValeurH
+            VecteurH.Y = -VecteurH.Y / ValeurH
+            VecteurH.Z = -VecteurH.Z / ValeurH
             Déplacement1 = New Déplacement(1 / ValeurH, New Coordonnées(0, 0, 0))
             Déplacement1.Vecteur = VecteurH
         ElseIf Déplacement1.Typ = "Symétrie" Then '   Modifié 3.6.0.5
@@ -214,6 +220,7 @@ Partial Public Class Planche
                 EntitésSélectionnées = New Microsoft.VisualBasic.Collection
                 Me.Refresh()
                 Droite1 = New Droite(0, 1)
+                Editeur1.Dispose()
                 Exit Sub
             End If
             Déplacement1 = New Déplacement(Support, Angle1)
