@@ -149,10 +149,11 @@ Partial Public Class Planche
             End If
             Droite1 = Démonter(Droite1, Dessin1.Matrice)
             Droite1.Visible = True
-            ' Remove then Add puts the line at the end of Géométrie, so Iédit no longer points to
-            ' it afterwards.
+            ' Remove then Add puts the line at the end of Géométrie, so Iédit is moved to that
+            ' last position afterwards.
             Géométrie.Remove(Iédit)
             Géométrie.Add(Droite1)
+            Iédit = Géométrie.Count
             PetitPoucet()
             Voir(Droite1)
             ' Disposed here on every Shift path, including the length case where the dialog was
