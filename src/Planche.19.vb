@@ -89,7 +89,7 @@ Partial Public Class Planche
                     'définit le module de la tangente amont
                     Norm0 = Sqrt(PtI.X ^ 2 + PtI.Y ^ 2 + PtI.Z ^ 2)
                     Norm1 = Sqrt(PtA.X ^ 2 + PtA.Y ^ 2 + PtA.Z ^ 2)
-                    If IdEdit - 1 > 0 Then
+                    If IdEdit - 1 > 0 And Norm0 <> 0 Then
                         PtA.X = PtI.X * Norm1 / Norm0
                         PtA.Y = PtI.Y * Norm1 / Norm0
                         PtA.Z = PtI.Z * Norm1 / Norm0
@@ -115,7 +115,7 @@ Partial Public Class Planche
                     'définit le module de la tangente amont
                     Norm0 = Sqrt(PtI.X ^ 2 + PtI.Y ^ 2 + PtI.Z ^ 2)
                     Norm1 = Sqrt(PtA.X ^ 2 + PtA.Y ^ 2 + PtA.Z ^ 2)
-                    If IdEdit + 1 <= CourbeLT1.Tangentes0.Count Then
+                    If IdEdit + 1 <= CourbeLT1.Tangentes0.Count And Norm1 <> 0 Then
                         PtI.X = PtA.X * Norm0 / Norm1
                         PtI.Y = PtA.Y * Norm0 / Norm1
                         PtI.Z = PtA.Z * Norm0 / Norm1
@@ -306,7 +306,7 @@ Partial Public Class Planche
         ' The dialog comes back until the length is positive. Cancel leaves the line untouched.
         Do
             nouvd2.Nombre = Droite1.Longueur
-            If nouvd2.ShowDialog = Windows.Forms.DialogResult.OK Then d = nouvd2.Nombre Else d = 1 : Me.Refresh() : Exit Sub '##################################### 28/06/2011
+            If nouvd2.ShowDialog = Windows.Forms.DialogResult.OK Then d = nouvd2.Nombre Else d = 1 : Me.Refresh() : nouvd2.Dispose() : Exit Sub '##################################### 28/06/2011
         Loop While d <= 0
         ' The line is rebased onto its current origin and end, with parameters 0 and 1. Longueur
         ' is read after this, so the scaling below uses those two points.
