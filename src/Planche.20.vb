@@ -40,6 +40,7 @@ Partial Public Class Planche
                         Cercle1.Vecteur = New Vecteur(p.X, p.Y, p.Z)
                     Else
                         ' Cancelling a dialog leaves the circle and the selection unchanged.
+                        Editeur2.Dispose() : Editeur2 = Nothing
                         GoTo Sortie
                     End If
                     Cercle1.Valider(36)
@@ -96,9 +97,9 @@ Partial Public Class Planche
         Else
             Mode = "Editer Cercle Down"
         End If
+Sortie:
         Editeur.Dispose()
         EditeurA.Dispose()
-Sortie:
     End Sub
 
 #End Region
