@@ -76,7 +76,7 @@ Partial Public Class Planche
         ' element, so the walk begins where the outline closes.
         Dim Déb As New Point3D(d.X, d.Y, d.Z)
         Dim Dist As Double = DistPP(d, x)
-        If DistPP(d, x) < Dist Then Dist = DistPP(d, x)
+        If DistPP(d, y) < Dist Then Dist = DistPP(d, y)
         If DistPP(c, x) < Dist Then
             Dist = DistPP(c, x)
             Déb = New Point3D(c.X, c.Y, c.Z)
@@ -153,7 +153,7 @@ Fin:
 
     Private Sub Hachurer()
         Dim g As Graphics = Dessin1.PictureBox1.CreateGraphics
-        If Contour.Count = 0 Then Exit Sub
+        If Contour.Count = 0 Then g.Dispose() : Exit Sub
         Dim f As New OptionsHachures
         ' Exact comparison matches only because the same literals are written back below; any
         ' other stored angle leaves no button preset.
@@ -231,8 +231,11 @@ Fin:
             Dim H2 As Single = CSng(((Hach.u1 * (Hach.Pt1.X - Hach.Pt0.X)) + Hach.Pt0.X) * Dessin1.RapportGlobal + Dessin1.H0 + Dessin1.dH)
             Dim V1 As Single = CSng(Dessin1.V0 - (((Hach.u0 * (Hach.Pt1.Y - Hach.Pt0.Y)) + Hach.Pt0.Y) * Dessin1.RapportGlobal + Dessin1.dV))
             Dim V2 As Single = CSng(Dessin1.V0 - (((Hach.u1 * (Hach.Pt1.Y - Hach.Pt0.Y)) + Hach.Pt0.Y) * Dessin1.RapportGlobal + Dessin1.dV))
-            g.DrawLine(New Pen(CouleurEffacé), H1, V1, H2, V2)
+            Using Stylo As New Pen(CouleurEffacé)
+                g.DrawLine(Stylo, H1, V1, H2, V2)
+            End Using
         Next u
+        g.Dispose()
         ' No area is reported in Allu mode.
         If Not Allu Then MsgBox("Surface hachurée ~ " & Int(Surf), MsgBoxStyle.OkOnly, Mode)
         System.Windows.Forms.Cursor.Current = Cursors.Default
@@ -251,11 +254,15 @@ Fin:
                         Brosse.AddLine(p1, p2)
                         ' The path is refilled after every added segment, and only Droite elements
                         ' join it.
-                        g.FillPath(New SolidBrush(CouleurParDéfaut), Brosse)
+                        Using Pinceau As New SolidBrush(CouleurParDéfaut)
+                            g.FillPath(Pinceau, Brosse)
+                        End Using
                     End With
             End Select
         Next
         MsgBox("Pause")
+        Brosse.Dispose()
+        g.Dispose()
     End Sub
 
     Private Sub MnuSortieImprimante_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MnuSortieImprimante.Click
