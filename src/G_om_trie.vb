@@ -340,7 +340,7 @@ Partial Module ModuleGéométrie
                     ' and Cancel is returned.
                     EntitésSélectionnées = New Collection
                     Feuille.Refresh()
-                    Exit Function
+                    .Dispose() : Exit Function
                 End If
             End If
             .Dispose()
@@ -394,7 +394,7 @@ Partial Module ModuleGéométrie
                         ' value it came in with.
                         EntitésSélectionnées.Remove(EntitésSélectionnées.Count)
                         Feuille.Refresh()
-                        Exit Function
+                        .Dispose() : Exit Function
                     End If
                 End If
             Else
@@ -426,7 +426,7 @@ Partial Module ModuleGéométrie
                     Else
                         EntitésSélectionnées.Remove(EntitésSélectionnées.Count)
                         Feuille.Refresh()
-                        Exit Function
+                        .Dispose() : Exit Function
                     End If
                 End If
             End If

@@ -200,6 +200,9 @@ Partial Public Class Planche
         End If
 '============================================================ISOLATION DE LA PARTIE ANALYTIQUE
 NumériquementIci:
+        ' Sauf is reset here too, because the Point, Extrémité, Origine and Centre branches add to
+        ' it without clearing it, and a cancelled entry below leaves at once.
+        Sauf = New Collection
         ' Shift is cleared at once, so one Shift press allows only one numeric entry.
         If Shift Then
             Shift = False
@@ -225,6 +228,7 @@ NumériquementIci:
                         Pt = New Point3D(Poidt)
                         EditeurX.Dispose()
                     Else
+                        EditeurX.Dispose()
                         Exit Function
                     End If
                 ElseIf Mode = "Droite horizontale" Then
@@ -242,6 +246,7 @@ NumériquementIci:
                         Pt = New Point3D(Poidt)
                         EditeurX.Dispose()
                     Else
+                        EditeurX.Dispose()
                         Exit Function
                     End If
                 Else
@@ -265,6 +270,7 @@ NumériquementIci:
                         Pt = New Point3D(PoidHV)
                         EditeurHV.Dispose()
                     Else
+                        EditeurHV.Dispose()
                         Exit Function
                     End If
                 End If
@@ -275,9 +281,6 @@ NumériquementIci:
         X = Pt.X : Y = Pt.Y : Z = Pt.Z
         Pt = Monter(Pt, Dessin1.Matrice, New Vecteur)
         H = Pt.X : V = Pt.Y
-        ' Sauf is reset here too, because the Point, Extrémité, Origine and Centre branches add to
-        ' it without clearing it.
-        Sauf = New Collection
         Defpoint = True
     End Function
 #End Region
