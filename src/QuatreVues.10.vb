@@ -41,6 +41,7 @@ Partial Public Class QuatreVues
 					' Cancelling drops the selection and creates no surface.
 					EntitésSélectionnées = New Collection
 					Refresh()
+					Edit.Dispose()
 					Exit Sub
 				End If
 				Edit.Dispose()
@@ -259,6 +260,7 @@ Partial Public Class QuatreVues
                         Refresh()
                         Point1 = New Point3D
                         Plan1 = New Plan
+                        Edit.Dispose()
                         Exit Sub
                     End If
                 Loop Until Rés
@@ -298,6 +300,7 @@ Partial Public Class QuatreVues
                             Refresh()
                             Point1 = New Point3D
                             Plan1 = New Plan
+                            Edit.Dispose()
                             Exit Sub
                         End If
                     Loop Until Rés
