@@ -201,6 +201,7 @@ Partial Public Class QuatreVues
             ' cas particulier: cercle frappé par une homothétie
             ' (le cercle est le seul objet 3D qui ne soit pas homothécable)
             Entité.Rayon *= Transformation.Matrice(0, 0)
+            If Entité.Rayon < 0 Then Entité.Rayon = -Entité.Rayon : Entité.Alpha0 += PI : Entité.Alpha1 += PI
             Dim C As Coordonnées
             C = Déplace(Entité.Centre.Coor, Transformation.Matrice, Transformation.Vecteur)
             Entité.Vecteur = New Vecteur(C.X, C.Y, C.Z)
@@ -301,6 +302,7 @@ Partial Public Class QuatreVues
                 EntitésSélectionnées = New Collection
                 Refresh()
                 Droite1 = New Droite(0, 1)
+                Mes.Dispose()
                 Exit Sub
             End If
             ' Kept as the default angle offered by the next rotation.
