@@ -183,12 +183,16 @@ Partial Public Class QuatreVues
             ' The ratio k is read from the matrix diagonal.
             Dim Homo As Double = Déplacement1.Matrice(0, 0)
             Dim U As Vecteur = Déplacement1.Vecteur
-            ' Multiplying by (1 − 1/k)/(1 − k) turns a translation of (1 − k)·C into (1 − 1/k)·C,
-            ' which is ratio 1/k about the same centre C. For example, k = 2 gives a factor of
-            ' 0.5/−1 = −0.5.
-            U.X = (1 - 1 / Homo) * U.X / (1 - Homo)
-            U.Y = (1 - 1 / Homo) * U.Y / (1 - Homo)
-            U.Z = (1 - 1 / Homo) * U.Z / (1 - Homo)
+            ' Dividing by −k turns a translation of (1 − k)·C into (1 − 1/k)·C, which is ratio 1/k
+            ' about the same centre C. For example, k = 2 gives a factor of −0.5. A ratio of 0
+            ' has no inverse.
+            If Homo = 0 Then
+                MsgBox("Pas d'inverse possible", 64, "Déplacement")
+                Exit Sub
+            End If
+            U.X = -U.X / Homo
+            U.Y = -U.Y / Homo
+            U.Z = -U.Z / Homo
             Déplacement1 = New Déplacement(1 / Homo, New Coordonnées(0, 0, 0))
             Déplacement1.Vecteur = U
         ElseIf Déplacement1.Typ = "Symétrie" Then
@@ -294,6 +298,7 @@ Partial Public Class QuatreVues
             Else
                 L = 1
                 Me.Refresh()
+                VE.Dispose()
                 Exit Sub
             End If
         Loop Until L > 0
