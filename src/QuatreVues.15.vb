@@ -572,7 +572,7 @@ Partial Public Class QuatreVues
                     DialogueSauvegarde.Filter = "Fichier image (Bitmap) (*.bmp)|*.bmp"
                     Dim Response As Windows.Forms.DialogResult = DialogueSauvegarde.ShowDialog()
                     If Response = DialogResult.OK Then
-                        MonImageBitmap.Save(DialogueSauvegarde.FileName)
+                        MonImageBitmap.Save(DialogueSauvegarde.FileName, System.Drawing.Imaging.ImageFormat.Bmp)
                     End If
                     ' The bitmap is disposed whether or not it was saved, so it is released even
                     ' when the dialog is cancelled.
