@@ -139,7 +139,7 @@ Partial Public Class QuatreVues
                     ' The neighbouring tangent takes C0's direction but keeps its own length i2,
                     ' so the curve stays smooth through the point. For the first point C1 is never
                     ' read or stored.
-                    If IdEdit - 1 > 0 Then
+                    If IdEdit - 1 > 0 And i1 <> 0 Then
                         C1.X = C0.X * i2 / i1
                         C1.Y = C0.Y * i2 / i1
                         C1.Z = C0.Z * i2 / i1
@@ -171,7 +171,7 @@ Partial Public Class QuatreVues
                     i1 = Math.Sqrt(C0.X ^ 2 + C0.Y ^ 2 + C0.Z ^ 2)
                     i2 = Math.Sqrt(C1.X ^ 2 + C1.Y ^ 2 + C1.Z ^ 2)
                     ' The last segment has no following tangent to align.
-                    If IdEdit + 1 <= CourbeLT1.Tangentes0.Count Then
+                    If IdEdit + 1 <= CourbeLT1.Tangentes0.Count And i2 <> 0 Then
                         C0.X = C1.X * i1 / i2
                         C0.Y = C1.Y * i1 / i2
                         C0.Z = C1.Z * i1 / i2
