@@ -590,10 +590,16 @@ Partial Public Class QuatreVues
 			
 			If Entités = "Droite" Then
 				' On Cancel the jump skips every assignment of the result, so the function returns
-				' False and the Valid flags stay True.
-				If EditerPositionNumériqueSurDroite(Géométrie(Rep), Point1.Coor, Me) = DialogResult.Cancel Then GoTo NonPointe
+				' False, and the Valid flags are cleared first.
+				If EditerPositionNumériqueSurDroite(Géométrie(Rep), Point1.Coor, Me) = DialogResult.Cancel Then
+					ValidX = False : ValidY = False : ValidZ = False
+					GoTo NonPointe
+				End If
 			ElseIf Entités = "Cercle" Then
-				If EditerPositionNumériqueSurCercle(Géométrie(Rep), Point1.Coor, Me) = DialogResult.Cancel Then GoTo NonPointe
+				If EditerPositionNumériqueSurCercle(Géométrie(Rep), Point1.Coor, Me) = DialogResult.Cancel Then
+					ValidX = False : ValidY = False : ValidZ = False
+					GoTo NonPointe
+				End If
 			Else
 				tmpEP = New EditeurPoint
 				tmpEP.Aide("Point : coordonnées numériques (3D)")
