@@ -254,6 +254,7 @@ Partial Public Class QuatreVues
         ' Shift is consumed by one click: it is cleared before the dialogs open, so the next click
         ' on an element places the point directly at Où, with no distance, angle or parameter
         ' asked.
+        Try
         If Shift Then
             Shift = False
             ' The clicked point is shown before the dialog opens, so the user sees where the
@@ -369,9 +370,11 @@ Partial Public Class QuatreVues
                     End If
             End Select
         End If
+        Finally
         EV.Dispose()
         EA.Dispose()
         EL.Dispose()
+        End Try
         Géométrie.Add(Point1)
         PetitPoucet()
         Me.Refresh()
