@@ -202,7 +202,7 @@ Partial Public Class QuatreVues
                     Valeur2.Aide("Modifier le centre (cercle 3D)")
                     ' Cancel leaves the sub at once, so nothing below runs and the circle is
                     ' unchanged.
-                    If Valeur2.ShowDialog() = DialogResult.OK Then Cercle1.Vecteur = New ModuleGéométrie.Vecteur(Valeur2.ValX, Valeur2.valY, Valeur2.valZ) Else Exit Sub
+                    If Valeur2.ShowDialog() = DialogResult.OK Then Cercle1.Vecteur = New ModuleGéométrie.Vecteur(Valeur2.ValX, Valeur2.valY, Valeur2.valZ) Else Valeur.Dispose() : Valeur1.Dispose() : Valeur2.Dispose() : Exit Sub
                     Cercle1.Valider(36) ' = pli cercle 3D
                     EntitésSélectionnées = New Collection()
                     Voir(Cercle1)
@@ -210,7 +210,7 @@ Partial Public Class QuatreVues
                 Case 1
                     Valeur.Text = "RAYON"
                     Valeur.Nombre = Cercle1.Rayon
-                    If Valeur.ShowDialog = DialogResult.OK Then Ech = Valeur.Nombre Else Exit Sub
+                    If Valeur.ShowDialog = DialogResult.OK Then Ech = Valeur.Nombre Else Valeur.Dispose() : Valeur1.Dispose() : Exit Sub
                     ' Only a strictly positive radius is applied. Zero or a negative value is
                     ' dropped silently and the circle stays as it was.
                     If Ech > 0 Then
@@ -223,14 +223,14 @@ Partial Public Class QuatreVues
                 Case 2
                     Valeur1.Text = "ORIGINE"
                     Valeur1.Nombre = Cercle1.Alpha0
-                    If Valeur1.ShowDialog() = DialogResult.OK Then Cercle1.Alpha0 = Valeur1.Nombre Else Exit Sub
+                    If Valeur1.ShowDialog() = DialogResult.OK Then Cercle1.Alpha0 = Valeur1.Nombre Else Valeur.Dispose() : Valeur1.Dispose() : Exit Sub
                     Cercle1.Valider(36) ' = pli cercle 3D
                     EntitésSélectionnées = New Collection()
                     Voir(Cercle1)
                 Case 3
                     Valeur1.Text = "EXTREMITE"
                     Valeur1.Nombre = Cercle1.Alpha1
-                    If Valeur1.ShowDialog() = DialogResult.OK Then Cercle1.Alpha1 = Valeur1.Nombre Else Exit Sub
+                    If Valeur1.ShowDialog() = DialogResult.OK Then Cercle1.Alpha1 = Valeur1.Nombre Else Valeur.Dispose() : Valeur1.Dispose() : Exit Sub
                     Cercle1.Valider(36) ' = pli cercle 3D
                     EntitésSélectionnées = New Collection()
                     Voir(Cercle1)

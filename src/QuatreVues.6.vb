@@ -129,7 +129,7 @@ Partial Public Class QuatreVues
                 Do
                     Saisie.Nombre = Cercle1.Rayon
                     If Saisie.ShowDialog = DialogResult.OK Then : R = Saisie.Nombre
-                    Else : R = 1 : EntitésSélectionnées = New Collection : Cercle1 = New Cercle() : Refresh() : Exit Sub
+                    Else : R = 1 : EntitésSélectionnées = New Collection : Cercle1 = New Cercle() : Refresh() : Saisie.Dispose() : Exit Sub
                     End If
                 Loop Until R > 0 And R <> Cercle1.Rayon
                 Saisie.Dispose()
@@ -201,7 +201,7 @@ Partial Public Class QuatreVues
                     If u < 0 Then u = 0
                     If u > 1 Then u = 1
                     CourbeLT1 = Surface1.IsoU(u) : Géométrie.Add(CourbeLT1) : PetitPoucet() : Refresh()
-                Else : EntitésSélectionnées = New Collection : Refresh() : Exit Sub
+                Else : EntitésSélectionnées = New Collection : Refresh() : Saisie.Dispose() : Exit Sub
                 End If
 
             Case "Surface Bézier"
@@ -211,7 +211,7 @@ Partial Public Class QuatreVues
                     If u < 0 Then u = 0
                     If u > 1 Then u = 1
                     Bézier1 = SurfaceBézier1.IsoU(u) : Géométrie.Add(Bézier1) : PetitPoucet() : Refresh()
-                Else : EntitésSélectionnées = New Collection : Refresh() : Exit Sub
+                Else : EntitésSélectionnées = New Collection : Refresh() : Saisie.Dispose() : Exit Sub
                 End If
         End Select : Saisie.Dispose()
     End Sub
@@ -228,7 +228,7 @@ Partial Public Class QuatreVues
                     If v < 0 Then v = 0
                     If v > 1 Then v = 1
                     CourbeLT1 = Surface1.IsoV(v) : Géométrie.Add(CourbeLT1) : PetitPoucet() : Refresh()
-                Else : EntitésSélectionnées = New Collection : Refresh() : Exit Sub
+                Else : EntitésSélectionnées = New Collection : Refresh() : Saisie.Dispose() : Exit Sub
                 End If
             Case "Surface Bézier"
                 SurfaceBézier1 = Géométrie.Item(Rep) : Voir(SurfaceBézier1) : Saisie.Text = "0 <= v <= 1" : Saisie.Nombre = 0.5
@@ -250,7 +250,7 @@ Partial Public Class QuatreVues
                         CourbeLT1 = Objet
                         If CourbeLT1.Visible Then Géométrie.Add(CourbeLT1)
                     End If : PetitPoucet() : Refresh()
-                Else : EntitésSélectionnées = New Collection : Refresh() : Exit Sub
+                Else : EntitésSélectionnées = New Collection : Refresh() : Saisie.Dispose() : Exit Sub
                 End If
         End Select : Saisie.Dispose()
     End Sub

@@ -45,7 +45,7 @@ Partial Public Class QuatreVues
             ' On cancel the selection is cleared and no surface is built.
             EntitésSélectionnées = New Collection
             Me.Refresh()
-            Exit Sub
+            Dis.Dispose() : Exit Sub
         End If
         '------------
         Select Case Filtre
