@@ -71,7 +71,7 @@ Partial Public Class QuatreVues
 				Chp = CL.ShowDialog()
 				If Chp = Windows.Forms.DialogResult.OK Then
 					r = CL.Nombre
-				Else : r = 1 : GoTo Abandon
+				Else : r = 1 : CL.Dispose() : GoTo Abandon
 				End If
 			Loop Until r <> 0
 
@@ -88,7 +88,7 @@ Partial Public Class QuatreVues
                     hx = CN.Nombre
                 Else
                     hx = 1
-                    GoTo Abandon
+                    CN.Dispose() : CL.Dispose() : GoTo Abandon
                 End If
             Loop Until hx > 0
 
