@@ -243,6 +243,7 @@ Partial Public Class QuatreVues
                         " La perpendiculaire est indéterminée", MsgBoxStyle.Information + MsgBoxStyle.OKOnly, "ATTENTION")
                 Point1 = Nothing
                 Droite1 = New Droite
+                Sauf = New Collection
                 EntitésSélectionnées = New Collection
                 Me.Refresh()
                 ' The pointing flags are cleared so the next pick starts from scratch after the
