@@ -76,6 +76,9 @@ Public Class ScreenShoter
         Dim mybrush As New SolidBrush(txtcolor)
         gc.DrawString(tag, vfont, mybrush, x, y)
         gc.Flush()
+        mybrush.Dispose()
+        vfont.Dispose()
+        gc.Dispose()
         Return curshot
     End Function
 
