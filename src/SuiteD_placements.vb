@@ -34,7 +34,7 @@ Public Class SuiteDéplacements
         ' The guard skips events raised with no row selected; row n of ListBox2 is item n + 1 of
         ' Suite.
         If n >= 0 Then Suite.Remove(n + 1)
-        ListBox2.Items.Remove(ListBox2.SelectedItem)
+        If n >= 0 Then ListBox2.Items.RemoveAt(n)
     End Sub
 
     Private Sub Button1_Click( _
