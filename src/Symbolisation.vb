@@ -31,6 +31,8 @@ Public Class Symbolisation
             ' current symbol stays in place.
             If Value.GetType.ToString = "Vallevo.ModuleGéométrie+Symbole" Then
                 Me.Smb = New ModuleGéométrie.Symbole(Value)
+                Me.Titre.Text = Smb.Nom
+                Me.PictureBox1.Invalidate()
             End If
         End Set
     End Property
@@ -45,7 +47,6 @@ Public Class Symbolisation
         Me.PictureBox1.Left = CInt(Me.Width / 2)
         Me.PictureBox1.Width = CInt(Me.Width / 2)
         Me.PictureBox1.Height = Me.Height - 2
-        ' The title is only set here, so a new Symbol shows its name only after the next resize.
         Me.Titre.Text = Smb.Nom
     End Sub
 
@@ -95,8 +96,6 @@ Public Class Symbolisation
     'Procédure de Dessin de Courbe LT en 2D
     Private Sub dessineCourbeLT2D(ByVal CLT As ModuleGéométrie.CourbeLT, ByVal graphique As Graphics)
 
-        Dim Stylo As New Pen(CLT.Couleur)
-
         Dim S As ModuleGéométrie.Coordonnées
 
         ' A curve needs at least two points, both tangent lists non-empty, and the visible flag
@@ -110,6 +109,7 @@ Public Class Symbolisation
         If CLT.Points.Count < 2 Then Exit Sub
         If CLT.Visible = False Then Exit Sub
 
+        Dim Stylo As New Pen(CLT.Couleur)
         Stylo.Width = CLT.Largeur / 3
 
         If CLT.Style Is Nothing Then
@@ -180,7 +180,7 @@ Public Class Symbolisation
                         'Pour la suite, il faut que la distance est calculée grâce à l'extrémité
                         Pb = New PointF(Me.H0 + (Droite.Pt0.X) * RapportGlobal, Me.V0 - (Droite.Pt0.Y) * RapportGlobal)
                         Pa = New PointF(Me.H0 + (Droite.Pt1.X) * RapportGlobal, Me.V0 - (Droite.Pt1.Y) * RapportGlobal)
-                        Pc = New ModuleGéométrie.Point3D(Droite.Pt1)
+                        Pc = New ModuleGéométrie.Point3D(Droite.Pt0)
                     End If
                     Chemin.AddLine(Pa, Pb)
                 Case "Vallevo.ModuleGéométrie+Cercle"
@@ -199,7 +199,7 @@ Public Class Symbolisation
                             Chemin.AddLine(Pa, Pb)
                         Next Xa
                         'Trou de la couche de ligne de chemin graphique sinon
-                        Pc = New ModuleGéométrie.Point3D(Arc.Points.Item(Arc.Points.Count))
+                        Pc = New ModuleGéométrie.Point3D(Arc.Points.Item(1))
                     End If
                 Case "Vallevo.ModuleGéométrie+Bézier"
                     Dim Bz As ModuleGéométrie.Bézier = CType(Objet, ModuleGéométrie.Bézier)
@@ -217,7 +217,7 @@ Public Class Symbolisation
                             Chemin.AddLine(Pa, Pb)
                         Next Xa
                         'Trou de la couche de ligne de chemin graphique sinon
-                        Pc = New ModuleGéométrie.Point3D(Bz.Lieu.Item(Bz.Lieu.Count))
+                        Pc = New ModuleGéométrie.Point3D(Bz.Lieu.Item(1))
                     End If
                 Case "Vallevo.ModuleGéométrie+CourbeLT"
                     Dim Ct As ModuleGéométrie.CourbeLT = CType(Objet, ModuleGéométrie.CourbeLT)
@@ -235,7 +235,7 @@ Public Class Symbolisation
                             Chemin.AddLine(Pa, Pb)
                         Next Xa
                         'Trou de la couche de ligne de chemin graphique sinon
-                        Pc = New ModuleGéométrie.Point3D(Ct.Points.Item(Ct.Points.Count))
+                        Pc = New ModuleGéométrie.Point3D(Ct.Points.Item(1))
                     End If
             End Select
         Next Objet
@@ -285,9 +285,12 @@ Public Class Symbolisation
             Dim Stylo As New Pen(Color.Red)
             Stylo.Width = 2
             Graphique.DrawPath(Stylo, Chemin)
+            Stylo.Dispose()
         Else
             Graphique.FillPath(Pinceau, Chemin)
         End If
+        Pinceau.Dispose()
+        Chemin.Dispose()
 
     End Sub
     'Procédure de dessin
@@ -299,19 +302,21 @@ Public Class Symbolisation
         ' downward.
         Me.V0 = 1 + Symbole.Ymax * RapportGlobal
         Dim Objet As Object, Chaîne As String
+        Dim Stylo As New Pen(Color.Black)
         For Each Objet In Symbole.Géométrie
             Chaîne = Objet.GetType.ToString
             Select Case Chaîne
                 Case "Vallevo.ModuleGéométrie+Droite"
-                    Me.DessineSegment2D(CType(Objet, ModuleGéométrie.Droite), Graphique, New Pen(Color.Black))
+                    Me.DessineSegment2D(CType(Objet, ModuleGéométrie.Droite), Graphique, Stylo)
                 Case "Vallevo.ModuleGéométrie+Cercle"
-                    Me.DessineArc2D(CType(Objet, ModuleGéométrie.Cercle), Graphique, New Pen(Color.Black))
+                    Me.DessineArc2D(CType(Objet, ModuleGéométrie.Cercle), Graphique, Stylo)
                 Case "Vallevo.ModuleGéométrie+CourbeLT"
                     Me.dessineCourbeLT2D(CType(Objet, ModuleGéométrie.CourbeLT), Graphique)
                 Case "Vallevo.ModuleGéométrie+Zone"
                     Me.DessineZone2D(CType(Objet, ModuleGéométrie.Zone), Graphique)
             End Select
         Next Objet
+        Stylo.Dispose()
     End Sub
 
     Private Sub PictureBox1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
