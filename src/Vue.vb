@@ -42,6 +42,7 @@ Public Class Vue
         Dim NbCaractères, NbLignes As Single
         Dim CrayPapier As New Pen(CouleurRéférentiels)
         Dim BrushPapier As New SolidBrush(CouleurPapier)
+        Dim BrushTexte As New SolidBrush(CouleurRéférentiels)
         Dim TailleLettre As SizeF 'Taille de la lettre X, Y, Z
         ' With Resume Next, an error raised inside any drawing routine called below abandons the
         ' rest of that routine, and painting carries on with the next statement. An element that
@@ -71,14 +72,14 @@ Public Class Vue
         If Not (X0 = X1 And Y0 = Y1) Then
             ' The paper-coloured box hides the end of the axis line under the letter.
             e.Graphics.FillRectangle(BrushPapier, X1 - TailleLettre.Width / 2, Y1 - TailleLettre.Height / 2, TailleLettre.Width, TailleLettre.Height)
-            e.Graphics.DrawString("x", PoliceXYZ, New SolidBrush(CouleurRéférentiels), X1 - TailleLettre.Width / 2, Y1 - TailleLettre.Height / 2)
+            e.Graphics.DrawString("x", PoliceXYZ, BrushTexte, X1 - TailleLettre.Width / 2, Y1 - TailleLettre.Height / 2)
         End If
         X1 = H0 + AxY.X
         Y1 = Me.Height - (V0 + AxY.Y)
         e.Graphics.DrawLine(CrayPapier, X0, Y0, X1, Y1)
         If Not (X0 = X1 And Y0 = Y1) Then
             e.Graphics.FillRectangle(BrushPapier, X1 - TailleLettre.Width / 2, Y1 - TailleLettre.Height / 2, TailleLettre.Width, TailleLettre.Height)
-            e.Graphics.DrawString("y", PoliceXYZ, New SolidBrush(CouleurRéférentiels), X1 - TailleLettre.Width / 2, Y1 - TailleLettre.Height / 2)
+            e.Graphics.DrawString("y", PoliceXYZ, BrushTexte, X1 - TailleLettre.Width / 2, Y1 - TailleLettre.Height / 2)
         End If
 
         X1 = H0 + AxZ.X
@@ -86,7 +87,7 @@ Public Class Vue
         e.Graphics.DrawLine(CrayPapier, X0, Y0, X1, Y1)
         If Not (X0 = X1 And Y0 = Y1) Then
             e.Graphics.FillRectangle(BrushPapier, X1 - TailleLettre.Width / 2, Y1 - TailleLettre.Height / 2, TailleLettre.Width, TailleLettre.Height)
-            e.Graphics.DrawString("z", PoliceXYZ, New SolidBrush(CouleurRéférentiels), X1 - TailleLettre.Width / 2, Y1 - TailleLettre.Height / 2)
+            e.Graphics.DrawString("z", PoliceXYZ, BrushTexte, X1 - TailleLettre.Width / 2, Y1 - TailleLettre.Height / 2)
         End If
         'Dessin de tous les éléments du dessin géométrique.
         For Each Elem In Géométrie
@@ -146,6 +147,9 @@ Public Class Vue
                     DessinePlan(Elem, e.Graphics, True)
             End Select
         Next
+        BrushTexte.Dispose()
+        BrushPapier.Dispose()
+        CrayPapier.Dispose()
     End Sub
 
     ''' <summary>
@@ -376,7 +380,7 @@ Public Class Vue
         Dim CrayonCourbe As New Pen(CouleurCourbeLT)
         ' Drawing needs at least one locus point and one tangent of each kind; otherwise nothing
         ' is drawn.
-        If CLT.Lieu.Count = 0 Or CLT.Tangentes0.Count = 0 Or CLT.Tangentes1.Count = 0 Then Exit Sub 'Corrige un bug dans le cas du Delete item            
+        If CLT.Lieu.Count = 0 Or CLT.Tangentes0.Count = 0 Or CLT.Tangentes1.Count = 0 Then CrayonCourbe.Dispose() : Exit Sub 'Corrige un bug dans le cas du Delete item            
         If Sélection Then
             CrayonCourbe.Color = Color.Red
         Else
@@ -716,7 +720,7 @@ Public Class Vue
             End If
         End If
         ' DrawLines needs two points, so circles with fewer are skipped.
-        If Crc.Points.Count < 2 Then Exit Sub
+        If Crc.Points.Count < 2 Then Crayon.Dispose() : Exit Sub
         Dim Pos() As System.Drawing.PointF
         ReDim Pos(Crc.Points.Count - 1) 'Taille
         Dim Pa As Coordonnées
