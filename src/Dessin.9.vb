@@ -94,17 +94,20 @@ Partial Public Class Dessin
             Stylo = New Pen(Couleur)
             Stylo.Width = 0.2 * Zoom * EchEcran
             Graphique.DrawRectangle(Stylo, x0, y0, TailleTexte.Width, TailleTexte.Height)
+            Stylo.Dispose()
         End If
+        Dim Brosse As New SolidBrush(Couleur)
         If Vertical Then
             ' libgdiplus draws no DirectionVertical: the text is drawn flat, turned a quarter turn in its box.
             Dim Etat As GraphicsState = Graphique.Save()
             Graphique.TranslateTransform(x0 + TailleTexte.Width, y0)
             Graphique.RotateTransform(90)
-            Graphique.DrawString(Texte, PoliceEchelle, New SolidBrush(Couleur), 0, 0)
+            Graphique.DrawString(Texte, PoliceEchelle, Brosse, 0, 0)
             Graphique.Restore(Etat)
         Else
-            Graphique.DrawString(Texte, PoliceEchelle, New SolidBrush(Couleur), x0, y0, Format)
+            Graphique.DrawString(Texte, PoliceEchelle, Brosse, x0, y0, Format)
         End If
+        Pincéau.Dispose() : PoliceEchelle.Dispose() : Brosse.Dispose()
     End Sub
 
     Private Sub DessineFlèche(ByVal Support As Object, ByVal Graphique As Graphics, ByVal Couleur As Color, ByVal Tdf As Byte, Optional ByVal Nombre As Byte = 2)
@@ -179,6 +182,7 @@ Partial Public Class Dessin
             Flèche.Pt1.Y = Flèche.Pt0.Y + VecR.X - VecR.Y / 4
             DessineSegment(Flèche, Graphique, Stylo)
         End If
+        Stylo.Dispose()
     End Sub
 
     Private Sub DessineRéférence(ByVal Support As Droite, ByVal Graphique As Graphics, ByVal Couleur As Color, ByVal Tdf As Byte)
