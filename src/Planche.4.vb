@@ -1,8 +1,0 @@
-Partial Public Class Planche
-    Inherits System.Windows.Forms.Form
-
-#Region " Code généré par le Concepteur Windows Form "
-
-#End Region
-
-End Class
