@@ -378,18 +378,18 @@ Partial Public Class QuatreVues
         If Genre = "Courbe JaltaRio" Then
             CourbeLT1 = CType(Géométrie.Item(Rep), CourbeLT)
             Dim n As Integer = 0
-            Dim Température As New Droite(0, 1)
+            Dim Segment As New Droite(0, 1)
             Dim Rés As Double
             ' Points is walked from index 1 until a segment's Upoint for Où falls within 0 to 1,
             ' and that segment gives the tangent. If none does, the last segment is used. At least
             ' two points are needed.
             Do
                 n = n + 1
-                Température.Pt0 = CType(CourbeLT1.Points(n), Coordonnées)
-                Température.Pt1 = CType(CourbeLT1.Points(n + 1), Coordonnées)
-                Rés = Température.Upoint(Où)
+                Segment.Pt0 = CType(CourbeLT1.Points(n), Coordonnées)
+                Segment.Pt1 = CType(CourbeLT1.Points(n + 1), Coordonnées)
+                Rés = Segment.Upoint(Où)
             Loop Until n = CourbeLT1.Points.Count - 1 Or (Rés >= 0 And Rés <= 1)
-            Dim Tangente As Vecteur = New Vecteur(Température.Pt0, Température.Pt1)
+            Dim Tangente As Vecteur = New Vecteur(Segment.Pt0, Segment.Pt1)
             Direction = Tangente
             Plan1 = New Plan(Où, Direction)
             Plan1.Visible = True
@@ -402,17 +402,17 @@ Partial Public Class QuatreVues
         If Genre = "Courbe de Bézier" Then
             Bézier1 = CType(Géométrie.Item(Rep), Bézier)
             Dim n As Integer = 0
-            Dim Température As New Droite(0, 1)
+            Dim Segment As New Droite(0, 1)
             Dim Rés As Double
             ' Same segment search as for the MiCô curve, over Bézier1's points, falling back to
             ' the last segment.
             Do
                 n = n + 1
-                Température.Pt0 = Bézier1(n)
-                Température.Pt1 = Bézier1(n + 1)
-                Rés = Température.Upoint(Où)
+                Segment.Pt0 = Bézier1(n)
+                Segment.Pt1 = Bézier1(n + 1)
+                Rés = Segment.Upoint(Où)
             Loop Until n = Bézier1.NbPoints - 1 Or (Rés >= 0 And Rés <= 1)
-            Dim Tangente As Vecteur = New Vecteur(Température.Pt0, Température.Pt1)
+            Dim Tangente As Vecteur = New Vecteur(Segment.Pt0, Segment.Pt1)
             Direction = Tangente
             Plan1 = New Plan(Où, Direction)
             Plan1.Visible = True
