@@ -203,9 +203,9 @@ Partial Public Class Planche
             Cercle1.Visible = True
             Dim deltaAlpha As Double
             PtProche = Elément1.ProjPoint(PointIntersection)
-            Alphafin = Cercle1.AlphaPoint(CType(PtProche, Coordonnées))
+            Alphafin = Cercle1.AlphaPoint(PtProche)
             PtProche2 = Elément2.ProjPoint(PointIntersection)
-            AlphaDEBUT = Cercle1.AlphaPoint(CType(PtProche2, Coordonnées))
+            AlphaDEBUT = Cercle1.AlphaPoint(PtProche2)
             ' Sort the two angles so that Alpha0 <= Alpha1 before the wrap test.
             If AlphaDEBUT > Alphafin Then
                 deltaAlpha = AlphaDEBUT
