@@ -78,7 +78,7 @@ Public Class EditeurAngle
     ''' <summary>
     ''' Selecting everything on activation lets the first keystroke replace the old angle.
     ''' </summary>
-    Private Sub EditeurValeur_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub EditeurAngle_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Cellule.Focus()
         Cellule.SelectAll()
     End Sub

@@ -91,7 +91,7 @@ Public Class EditeurLongueur
     ''' <summary>
     ''' Selecting all lets the first keystroke replace the whole value.
     ''' </summary>
-    Private Sub EditeurValeur_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub EditeurLongueur_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         Cellule.Focus()
         Cellule.SelectAll()
     End Sub

@@ -96,7 +96,7 @@ Public Class EditeurValeur
         HelpProvider1.SetHelpKeyword(Me, Cléf)
     End Sub
 
-    Private Sub EditeurLongueur_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub EditeurValeur_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         HelpProvider1.HelpNamespace = ChmPath & "\Vallevo.chm"
         HelpProvider1.SetHelpNavigator(Me, HelpNavigator.KeywordIndex)
     End Sub

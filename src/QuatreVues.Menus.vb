@@ -262,7 +262,7 @@ Partial Public Class QuatreVues
 		VueStopée()
 	End Sub
 	' Détermine si la touche shift à été appuyée en quittant
-	Private Sub Planche_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+	Private Sub QuatreVues_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
 		' Shift is read on key release and consumed by the next pointing in PointageOK.
 		Shift = e.Shift
 	End Sub
