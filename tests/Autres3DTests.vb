@@ -210,14 +210,21 @@ Public Class Autres3DTests
                    Menu(q, "Déplacement", "Inverse")
                    Cliquer(q.VueD, C(30, 20, 0))
                    Assert.Equal(20, PointN(3).X, 6)
+                   Dim lignes As Object() = Nothing, noms As Object() = Nothing
                    Ui.OnNextModal(Sub(d)
-                                      Dim l = Ui.Find(Of ListBox)(d, "ListBox1")
+                                      Dim l = Ui.Find(Of ListBox)(d, "ListBox1"), l2 = Ui.Find(Of ListBox)(d, "ListBox2")
                                       l.SelectedIndex = 0
                                       l.SelectedIndex = 1
                                       l.SelectedIndex = 0
+                                      ' The inverse picked again, then this later copy removed.
+                                      l.SelectedIndex = 1
+                                      l2.SelectedIndex = 3
+                                      lignes = l2.Items.Cast(Of Object)().ToArray()
+                                      noms = {l.Items(0), l.Items(1), l.Items(0)}
                                       Ui.ClickButton(d, "VALIDER")
                                   End Sub)
                    Menu(q, "Déplacement", "Suite de déplacements")
+                   Assert.Equal(noms, lignes)
                    Cliquer(q.VueD, C(20, 20, 0))
                    Assert.Equal(30, PointN(3).X, 6)
                    Ui.OnNextModal(Sub(d)
@@ -243,6 +250,13 @@ Public Class Autres3DTests
                    Menu(q, "Déplacement", "Homothétie")
                    Répondre("2")
                    Cliquer(q.VueD, C(0, 0, 0))
+                   Cliquer(q.VueD, PointN(2).Coor)
+                   Assert.Equal(20, Math.Abs(PointN(2).Y), 6)
+                   ' The inverse of a homothety of ratio 1 leaves the point where it is.
+                   Menu(q, "Déplacement", "Homothétie")
+                   Répondre("1")
+                   Cliquer(q.VueD, C(0, 0, 0))
+                   Menu(q, "Déplacement", "Inverse")
                    Cliquer(q.VueD, PointN(2).Coor)
                    Assert.Equal(20, Math.Abs(PointN(2).Y), 6)
                End Sub, Segment(C(0, 0, 0), C(0, 0, 50)), Pt(10, 0, 0))

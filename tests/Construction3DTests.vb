@@ -88,6 +88,13 @@ Public Class Construction3DTests
                    Touche(q, Keys.ShiftKey Or Keys.Shift)
                    Clic(q.VueD, 22, 20, 0)
                    AssertPoint(20, 20, 30, Dernier().Coor)
+                   ' Both dialogs cancelled: the next click in one view does not complete a point.
+                   Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Inverser"))
+                   Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Annuler"))
+                   Touche(q, Keys.ShiftKey Or Keys.Shift)
+                   Clic(q.VueD, 40, 20, 0)
+                   Clic(q.VueD, -60, -60, 0)
+                   Assert.Equal(4, Géométrie.Count)
                End Sub)
     End Sub
 
@@ -187,6 +194,16 @@ Public Class Construction3DTests
                    Clic(q.VueD, 40, 20, 0) : Clic(q.VueD, 30, 60, 0)
                    d = Dernier()
                    AssertPoint(30, 60, 40, d.Pt0) : AssertPoint(30, 20, 30, d.Pt1) : Assert.Equal(1, d.u1, 6)
+                   ' Refused for a point on the line, then the same line picked again.
+                   Géométrie.Add(Pt(40, 20, 30))
+                   AttendreMessage()
+                   Clic(q.VueD, 20, 20, 0) : Clic(q.VueD, 40, 20, 0)
+                   Assert.Contains("indéterminée", Message)
+                   Dim n = Géométrie.Count
+                   Clic(q.VueD, 20, 20, 0) : Clic(q.VueD, 30, 60, 0)
+                   Assert.Equal(n + 1, Géométrie.Count)
+                   d = Dernier()
+                   AssertPoint(30, 60, 40, d.Pt0) : AssertPoint(30, 20, 30, d.Pt1)
                    Dim pl As New Plan(New Coordonnées(-50, -50, 10), New Vecteur(0, 0, 1))
                    Géométrie.Add(pl) : Géométrie.Add(CercleXY(-40, 40, 10, 20))
                    ClicPlan(q.VueD, pl) : Clic(q.VueD, 30, 60, 0)

@@ -372,6 +372,13 @@ Public Class Constructions2DTests
                        Choisir(p.MnuZoneDessous)
                        Assert.Equal(255, DirectCast(Géométrie(1), Zone).Transparence)
                        Assert.Equal(n, Géométrie.Count)
+                       ' Four lines, the first and the last sharing an end: the outline goes through them as picked.
+                       Segment(p, 70, 40, 120, -50) : Segment(p, 70, 40, 80, -40) : Segment(p, 80, -40, 80, 20) : Segment(p, 80, 20, 120, -50)
+                       Outil(p, "ZONE")
+                       Clic(p, 95, -5) : Clic(p, 72.5, 20) : Clic(p, 80, -10) : Clic(p, 100, -20)
+                       Touche(p, Keys.Enter)
+                       z = Dernier()
+                       Assert.Equal({120.0, -50, 70, 40, 80, -40, 80, 20, 120, -50}, z.Contour.Cast(Of Point3D)().SelectMany(Function(q) {q.X, q.Y}))
                    End Sub)
     End Sub
 

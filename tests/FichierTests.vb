@@ -153,6 +153,21 @@ Public Class FichierTests
         Assert.True(File.Exists(chemin))
     End Sub
 
+    ' Nouveau on a project never named: Yes to saving it, then its save dialog cancelled, keeps the project.
+    <Fact>
+    Public Sub NouveauPuisEnregistrementAnnuleGardeLeProjet()
+        Ui.StartMain(Sub(f)
+                         Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
+                         Géométrie = New Collection From {New Point3D(1, 2, 3)}
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Yes"))
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Cancel"))
+                         Ui.ClickMenu(f, "Fichier", "Nouveau")
+                         Assert.Equal(1, Géométrie.Count)
+                         Assert.Single(f.MdiChildren)
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
+                     End Sub)
+    End Sub
+
     <Fact>
     Public Sub RecentsLePlusRecentEnTeteLesAbsentsCachesEtLaListeEffacee()
         Dim a = Path.Combine(Dossier, "a.cao"), b = Path.Combine(Dossier, "b.cao"), c = Path.Combine(Dossier, "c.cao")

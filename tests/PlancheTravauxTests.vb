@@ -163,6 +163,13 @@ Public Class PlancheTravauxTests
                    End Sub)
     End Sub
 
+    ' A workspace without height is fitted by its width: 1000 mm on the paper's width gives 1 / 5.
+    <Fact>
+    Public Sub UnEspaceSansHauteurEstCadréSurSaLargeur()
+        SurNouvellePlanche(Sub() Espace = New StructureEspace(0, 1000, 0, 0, 0, 0),
+                           Sub(f, p) Assert.Equal(0.2, p.Dessin1.EchDessin))
+    End Sub
+
     <Fact>
     Public Sub RotationEtMiroirDeLaVueRefusésQuandLaPlancheAUnTexte()
         SurPlanche(Sub(p)
