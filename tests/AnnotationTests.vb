@@ -1,4 +1,4 @@
-''' <summary>The sheet's annotations (issue 9): dimensions, texts, line style, symbol button.</summary>
+''' <summary>The sheet's annotations: dimensions, texts, line style, symbol button.</summary>
 Public Class AnnotationTests
     ' A new sheet (Fenêtres > Nouveau dessin 2D) on an empty project, run with test, then closed.
     Private Shared Sub SurPlanche(test As Action(Of Planche))

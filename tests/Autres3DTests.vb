@@ -2,7 +2,7 @@ Imports Vallevo.ModuleGlobal
 Imports Vallevo.ModuleGéométrie
 
 ''' <summary>
-''' The 3D window's other jobs (jobs.md J19-J28): edit, hide/recall/delete, transformations,
+''' The 3D window's other jobs: edit, hide/recall/delete, transformations,
 ''' copy/paste, views, undo, command mode, a sheet from a view or a plane, closing.
 ''' </summary>
 Public Class Autres3DTests
@@ -92,7 +92,7 @@ Public Class Autres3DTests
         Return CType(Géométrie(i), Point3D)
     End Function
 
-    ' J19: Editer, a click on a line, its Longueur menu item (EditeurLongueur), Enter commits.
+    ' Editer, a click on a line, its Longueur menu item (EditeurLongueur), Enter commits.
     <Fact>
     Public Sub EditerUneDroiteChangeSaLongueur()
         Dans3D(Sub(f, q)
@@ -173,7 +173,7 @@ Public Class Autres3DTests
                End Sub, Pt(50, 50, 0), bz)
     End Sub
 
-    ' J20: one element per click, all points with the filter and Enter; Supprimer takes hidden ones only.
+    ' One element per click, all points with the filter and Enter; Supprimer takes hidden ones only.
     <Fact>
     Public Sub EffacerRappelerSupprimer()
         Dans3D(Sub(f, q)
@@ -196,7 +196,7 @@ Public Class Autres3DTests
                End Sub, Pt(10, 10, 0), Pt(30, 30, 0), Segment(C(0, 50, 0), C(50, 50, 0)))
     End Sub
 
-    ' J21: a translation by two picks, its inverse, a suite (SuiteDéplacements), Activer
+    ' A translation by two picks, its inverse, a suite (SuiteDéplacements), Activer
     ' (ListeDéplacements) applied to all with Enter.
     <Fact>
     Public Sub TranslationInverseSuiteEtActiver()
@@ -289,7 +289,7 @@ Public Class Autres3DTests
                End Sub, Pt(0, 0, 0), Pt(40, 0, 0), Pt(0, 40, 0), Pt(-40, 0, 0), Pt(80, 0, 0))
     End Sub
 
-    ' J26 with the circle's own homothety: Escape restores the radius; Enter applies the move to
+    ' With the circle's own homothety: Escape restores the radius; Enter applies the move to
     ' all circles, with a copy.
     <Fact>
     Public Sub HomothétieDUnCercleAnnuléeParEchapPuisAppliquéeATousAvecCopie()
@@ -310,7 +310,7 @@ Public Class Autres3DTests
                End Sub, Pt(0, 0, 0), Cercle20())
     End Sub
 
-    ' J22: copied from one project, pasted into the next one made by Fichier ▸ Nouveau.
+    ' Copied from one project, pasted into the next one made by Fichier ▸ Nouveau.
     <Fact>
     Public Sub CopierPuisCollerDansUnNouveauProjet()
         Dans3D(Sub(f, q)
@@ -329,7 +329,7 @@ Public Class Autres3DTests
                End Sub, Pt(10, 10, 0), Pt(30, 30, 0))
     End Sub
 
-    ' J23: Automatique on an empty drawing, keys, wheel, middle-button pan, Initialiser, tooltips.
+    ' Automatique on an empty drawing, keys, wheel, middle-button pan, Initialiser, tooltips.
     <Fact>
     Public Sub VuesEspaceAutomatiqueClavierMoletteEtPanoramique()
         Dans3D(Sub(f, q)
@@ -405,7 +405,7 @@ Public Class Autres3DTests
                End Sub)
     End Sub
 
-    ' J27: Shift+F2, the password, then "nV" and "isoU" on a Bézier patch.
+    ' Shift+F2, the password, then "nV" and "isoU" on a Bézier patch.
     <Fact>
     Public Sub ModeCommandeChangeLesIsosDUnCarreau()
         Dim r As New Collection From {
@@ -431,7 +431,7 @@ Public Class Autres3DTests
                End Sub, sb)
     End Sub
 
-    ' J25 then J28: a sheet from the front view; closing the 3D window deletes what no sheet uses.
+    ' A sheet from the front view; closing the 3D window deletes what no sheet uses.
     <Fact>
     Public Sub DessinDepuisUneVuePuisFermetureSupprimeLesInutiles()
         Dans3D(Sub(f, q)

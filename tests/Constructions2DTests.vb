@@ -1,4 +1,4 @@
-''' <summary>The 2D sheet's construction jobs (J29 to J34): points, lines, hatching, circles, curves, zones.</summary>
+''' <summary>The 2D sheet's construction jobs: points, lines, hatching, circles, curves, zones.</summary>
 Public Class Constructions2DTests
     ' ---- driving the sheet as a user would ----
 

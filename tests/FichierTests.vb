@@ -136,7 +136,7 @@ Public Class FichierTests
         Assert.Equal(avant, après)
     End Sub
 
-    ' J12: with a window open, Quitter asks to save the project: Cancel stays, Yes saves and quits.
+    ' With a window open, Quitter asks to save the project: Cancel stays, Yes saves and quits.
     <Fact>
     Public Sub QuitterAnnuleResteOuvertOuiEnregistreLeProjet()
         Dim chemin = Path.Combine(Dossier, "quitter.cao")

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The 2D sheet's other jobs (J39-J45, J48-J51, J55), run from a sheet as a user would: menus
+''' The 2D sheet's other jobs, run from a sheet as a user would: menus
 ''' opened then clicked, clicks and drags on the Dessin control, keys on the sheet, dialogs
 ''' answered through Ui.OnNextModal.
 ''' </summary>
@@ -68,8 +68,6 @@ Public Class PlancheTravauxTests
                     String.Format("expected ({0}, {1}), got ({2:0.###}, {3:0.###})", h, v, w.X, w.Y))
     End Sub
 
-    ' ---- J39 ----
-
     <Fact>
     Public Sub EffacerRappelerSupprimerParClicOuTouteUneCatégorieParEntrée()
         SurPlanche(Sub(p)
@@ -94,8 +92,6 @@ Public Class PlancheTravauxTests
                        Assert.IsType(Of Texte)(Géométrie(1))
                    End Sub)
     End Sub
-
-    ' ---- J40 ----
 
     <Fact>
     Public Sub AffichageBasculeEtQuadrillageAvecSonPas()
@@ -125,8 +121,6 @@ Public Class PlancheTravauxTests
                        Menu(p, "Affichage", "Voir infos-bulles")
                    End Sub)
     End Sub
-
-    ' ---- J41, J55 ----
 
     <Fact>
     Public Sub FormatEchelleTitreEtMarge()
@@ -189,8 +183,6 @@ Public Class PlancheTravauxTests
                    End Sub)
     End Sub
 
-    ' ---- J42 ----
-
     <Fact>
     Public Sub Importer3DProjetteDansLePlanDeLaPlanche()
         SurPlanche(Sub(p)
@@ -216,8 +208,6 @@ Public Class PlancheTravauxTests
                        Assert.All(l.Lieu.Cast(Of Coordonnées), Sub(a) Assert.Equal(z, Vu(p, a).Z, 9))
                    End Sub)
     End Sub
-
-    ' ---- J43 ----
 
     <Fact>
     Public Sub TranslationRotationSymétrieHomothétieInverseEtCopie()
@@ -262,8 +252,6 @@ Public Class PlancheTravauxTests
                    End Sub)
     End Sub
 
-    ' ---- J44 ----
-
     <Fact>
     Public Sub EditerDroiteCercleCourbesEtTexteEntréeValide()
         SurPlanche(Sub(p)
@@ -306,8 +294,6 @@ Public Class PlancheTravauxTests
                        Assert.Equal(5, Géométrie.Count)
                    End Sub)
     End Sub
-
-    ' ---- J45 ----
 
     <Fact>
     Public Sub SegmenterLimiterEtEchapAnnule()
@@ -355,8 +341,6 @@ Public Class PlancheTravauxTests
                    End Sub)
     End Sub
 
-    ' ---- J48, J50 ----
-
     <Fact>
     Public Sub CopierPuisCollerDansUneAutrePlancheEtEchapAnnuleLeCollage()
         SurPlanche(Sub(p)
@@ -381,8 +365,6 @@ Public Class PlancheTravauxTests
                        End Try
                    End Sub)
     End Sub
-
-    ' ---- J49 ----
 
     <Fact>
     Public Sub ZoomClavierEtMoletteDéplacementEtLectureHV()
@@ -417,8 +399,6 @@ Public Class PlancheTravauxTests
                        Assert.Equal({10.0, 10.0}, {p.Dessin1.dH, p.Dessin1.dV})
                    End Sub)
     End Sub
-
-    ' ---- J51 ----
 
     <Fact>
     Public Sub FermerUnePlancheNonLaGardeOuiSupprimeSesAnnotations()

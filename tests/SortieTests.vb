@@ -1,6 +1,6 @@
 Imports System.IO
 
-''' <summary>Sheet output (J46 printing, J47 picture of a rectangle) and F12 pictures of the screen (J11).</summary>
+''' <summary>Sheet output (printing, picture of a rectangle) and F12 pictures of the screen.</summary>
 Public Class SortieTests
     Private Shared ReadOnly DossierPdf As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
 
