@@ -183,8 +183,8 @@ Public Class FeuilleOptions
 		TextBox4.Text = Caranum(OptionYmaxi / OptionUnité, "0.###")
 		TextBox5.Text = Caranum(OptionZmini / OptionUnité, "0.###")
 		TextBox6.Text = Caranum(OptionZmaxi / OptionUnité, "0.###")
-		' Only the four exact factors select a radio button. Any other value leaves the designer
-		' default, Millimètre, checked.
+		' The four exact factors select their radio button. Any other value selects UnitéAutre
+		' with the factor shown in mmUnité.
 		If OptionUnité = 1 Then
 			Me.Millimètre.Checked = True
 		End If
@@ -196,6 +196,11 @@ Public Class FeuilleOptions
 		End If
 		If OptionUnité = 1000 Then
 			Me.Mètre.Checked = True
+		End If
+		If OptionUnité <> 1 And OptionUnité <> 10 And OptionUnité <> 100 And OptionUnité <> 1000 Then
+			mmUnité.Text = Caranum(Unité, "0.###")
+			Me.UnitéAutre.Checked = True
+			OptionUnité = Unité
 		End If
 
 		CarréCouleurCourbeBézier.BackColor = CouleurCourbeBézier
@@ -236,9 +241,9 @@ Public Class FeuilleOptions
 			Test = TextBox1.Text
 			IndexVirgule = InStr(Test, ".")
 			If Test = "&" Then Exit Sub
-			' The first "." becomes "," so that input typed with a dot parses where the comma is
-			' the decimal separator.
-			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & "," & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
+			' The first "." becomes the current culture's decimal separator, so input typed with a
+			' dot parses under either culture.
+			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
 			' Text that is not numeric, partial or empty leaves the previous bound in place. The
 			' entry is multiplied by the unit to give millimetres.
 			If IsNumeric(Test) Then OptionXmini = CDbl(Test) * OptionUnité
@@ -253,7 +258,7 @@ Public Class FeuilleOptions
 			Test = TextBox2.Text
 			IndexVirgule = InStr(Test, ".")
 			If Test = "&" Then Exit Sub
-			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & "," & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
+			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
 			If IsNumeric(Test) Then OptionXmaxi = CDbl(Test) * OptionUnité
 		End If
 
@@ -266,7 +271,7 @@ Public Class FeuilleOptions
 			Test = TextBox3.Text
 			IndexVirgule = InStr(Test, ".")
 			If Test = "&" Then Exit Sub
-			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & "," & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
+			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
 			If IsNumeric(Test) Then OptionYmini = CDbl(Test) * OptionUnité
 		End If
 
@@ -279,7 +284,7 @@ Public Class FeuilleOptions
 			Test = TextBox4.Text
 			IndexVirgule = InStr(Test, ".")
 			If Test = "&" Then Exit Sub
-			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & "," & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
+			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
 			If IsNumeric(Test) Then OptionYmaxi = CDbl(Test) * OptionUnité
 		End If
 
@@ -292,7 +297,7 @@ Public Class FeuilleOptions
 			Test = TextBox5.Text
 			IndexVirgule = InStr(Test, ".")
 			If Test = "&" Then Exit Sub
-			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & "," & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
+			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
 			If IsNumeric(Test) Then OptionZmini = CDbl(Test) * OptionUnité
 		End If
 
@@ -305,7 +310,7 @@ Public Class FeuilleOptions
 			Test = TextBox6.Text
 			IndexVirgule = InStr(Test, ".")
 			If Test = "&" Then Exit Sub
-			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & "," & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
+			If IndexVirgule > 0 Then Test = Microsoft.VisualBasic.Left(Test, IndexVirgule - 1) & System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator & Microsoft.VisualBasic.Right(Test, Test.Length - IndexVirgule)
 			If IsNumeric(Test) Then OptionZmaxi = CDbl(Test) * OptionUnité
 		End If
 
@@ -361,7 +366,7 @@ Public Class FeuilleOptions
 	Private Sub UnitéAutre_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles UnitéAutre.CheckedChanged
 		If UnitéAutre.Checked Then
 			mmUnité.Enabled = True
-			OptionUnité = Numcara(mmUnité.Text)
+			If Numcara(mmUnité.Text) <> 0 Then OptionUnité = Numcara(mmUnité.Text)
 			TextBox1.Text = Caranum(OptionXmini / OptionUnité, "0.###")
 			TextBox2.Text = Caranum(OptionXmaxi / OptionUnité, "0.###")
 			TextBox3.Text = Caranum(OptionYmini / OptionUnité, "0.###")
@@ -376,7 +381,7 @@ Public Class FeuilleOptions
 	Private Sub mmUnité_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mmUnité.TextChanged
 		' Only user typing recomputes the factor. The stored bounds stay in millimetres and are
 		' redisplayed, so changing the unit never moves the work space.
-		If mmUnité.Modified Then
+		If mmUnité.Modified AndAlso Numcara(mmUnité.Text) <> 0 Then
 			OptionUnité = Numcara(mmUnité.Text)
 			TextBox1.Text = Caranum(OptionXmini / OptionUnité, "0.###")
 			TextBox2.Text = Caranum(OptionXmaxi / OptionUnité, "0.###")

@@ -2,7 +2,7 @@ Imports Vallevo.ModuleGlobal
 Imports Vallevo.ModuleGéométrie
 
 ''' <summary>
-''' The 3D window's other jobs (jobs.md J19-J28): edit, hide/recall/delete, transformations,
+''' The 3D window's other jobs: edit, hide/recall/delete, transformations,
 ''' copy/paste, views, undo, command mode, a sheet from a view or a plane, closing.
 ''' </summary>
 Public Class Autres3DTests
@@ -92,7 +92,7 @@ Public Class Autres3DTests
         Return CType(Géométrie(i), Point3D)
     End Function
 
-    ' J19: Editer, a click on a line, its Longueur menu item (EditeurLongueur), Enter commits.
+    ' Editer, a click on a line, its Longueur menu item (EditeurLongueur), Enter commits.
     <Fact>
     Public Sub EditerUneDroiteChangeSaLongueur()
         Dans3D(Sub(f, q)
@@ -173,7 +173,7 @@ Public Class Autres3DTests
                End Sub, Pt(50, 50, 0), bz)
     End Sub
 
-    ' J20: one element per click, all points with the filter and Enter; Supprimer takes hidden ones only.
+    ' One element per click, all points with the filter and Enter; Supprimer takes hidden ones only.
     <Fact>
     Public Sub EffacerRappelerSupprimer()
         Dans3D(Sub(f, q)
@@ -196,7 +196,7 @@ Public Class Autres3DTests
                End Sub, Pt(10, 10, 0), Pt(30, 30, 0), Segment(C(0, 50, 0), C(50, 50, 0)))
     End Sub
 
-    ' J21: a translation by two picks, its inverse, a suite (SuiteDéplacements), Activer
+    ' A translation by two picks, its inverse, a suite (SuiteDéplacements), Activer
     ' (ListeDéplacements) applied to all with Enter.
     <Fact>
     Public Sub TranslationInverseSuiteEtActiver()
@@ -210,14 +210,21 @@ Public Class Autres3DTests
                    Menu(q, "Déplacement", "Inverse")
                    Cliquer(q.VueD, C(30, 20, 0))
                    Assert.Equal(20, PointN(3).X, 6)
+                   Dim lignes As Object() = Nothing, noms As Object() = Nothing
                    Ui.OnNextModal(Sub(d)
-                                      Dim l = Ui.Find(Of ListBox)(d, "ListBox1")
+                                      Dim l = Ui.Find(Of ListBox)(d, "ListBox1"), l2 = Ui.Find(Of ListBox)(d, "ListBox2")
                                       l.SelectedIndex = 0
                                       l.SelectedIndex = 1
                                       l.SelectedIndex = 0
+                                      ' The inverse picked again, then this later copy removed.
+                                      l.SelectedIndex = 1
+                                      l2.SelectedIndex = 3
+                                      lignes = l2.Items.Cast(Of Object)().ToArray()
+                                      noms = {l.Items(0), l.Items(1), l.Items(0)}
                                       Ui.ClickButton(d, "VALIDER")
                                   End Sub)
                    Menu(q, "Déplacement", "Suite de déplacements")
+                   Assert.Equal(noms, lignes)
                    Cliquer(q.VueD, C(20, 20, 0))
                    Assert.Equal(30, PointN(3).X, 6)
                    Ui.OnNextModal(Sub(d)
@@ -243,6 +250,13 @@ Public Class Autres3DTests
                    Menu(q, "Déplacement", "Homothétie")
                    Répondre("2")
                    Cliquer(q.VueD, C(0, 0, 0))
+                   Cliquer(q.VueD, PointN(2).Coor)
+                   Assert.Equal(20, Math.Abs(PointN(2).Y), 6)
+                   ' The inverse of a homothety of ratio 1 leaves the point where it is.
+                   Menu(q, "Déplacement", "Homothétie")
+                   Répondre("1")
+                   Cliquer(q.VueD, C(0, 0, 0))
+                   Menu(q, "Déplacement", "Inverse")
                    Cliquer(q.VueD, PointN(2).Coor)
                    Assert.Equal(20, Math.Abs(PointN(2).Y), 6)
                End Sub, Segment(C(0, 0, 0), C(0, 0, 50)), Pt(10, 0, 0))
@@ -275,7 +289,7 @@ Public Class Autres3DTests
                End Sub, Pt(0, 0, 0), Pt(40, 0, 0), Pt(0, 40, 0), Pt(-40, 0, 0), Pt(80, 0, 0))
     End Sub
 
-    ' J26 with the circle's own homothety: Escape restores the radius; Enter applies the move to
+    ' With the circle's own homothety: Escape restores the radius; Enter applies the move to
     ' all circles, with a copy.
     <Fact>
     Public Sub HomothétieDUnCercleAnnuléeParEchapPuisAppliquéeATousAvecCopie()
@@ -296,7 +310,7 @@ Public Class Autres3DTests
                End Sub, Pt(0, 0, 0), Cercle20())
     End Sub
 
-    ' J22: copied from one project, pasted into the next one made by Fichier ▸ Nouveau.
+    ' Copied from one project, pasted into the next one made by Fichier ▸ Nouveau.
     <Fact>
     Public Sub CopierPuisCollerDansUnNouveauProjet()
         Dans3D(Sub(f, q)
@@ -315,7 +329,7 @@ Public Class Autres3DTests
                End Sub, Pt(10, 10, 0), Pt(30, 30, 0))
     End Sub
 
-    ' J23: Automatique on an empty drawing, keys, wheel, middle-button pan, Initialiser, tooltips.
+    ' Automatique on an empty drawing, keys, wheel, middle-button pan, Initialiser, tooltips.
     <Fact>
     Public Sub VuesEspaceAutomatiqueClavierMoletteEtPanoramique()
         Dans3D(Sub(f, q)
@@ -391,7 +405,7 @@ Public Class Autres3DTests
                End Sub)
     End Sub
 
-    ' J27: Shift+F2, the password, then "nV" and "isoU" on a Bézier patch.
+    ' Shift+F2, the password, then "nV" and "isoU" on a Bézier patch.
     <Fact>
     Public Sub ModeCommandeChangeLesIsosDUnCarreau()
         Dim r As New Collection From {
@@ -417,7 +431,7 @@ Public Class Autres3DTests
                End Sub, sb)
     End Sub
 
-    ' J25 then J28: a sheet from the front view; closing the 3D window deletes what no sheet uses.
+    ' A sheet from the front view; closing the 3D window deletes what no sheet uses.
     <Fact>
     Public Sub DessinDepuisUneVuePuisFermetureSupprimeLesInutiles()
         Dans3D(Sub(f, q)

@@ -136,7 +136,7 @@ Public Class FichierTests
         Assert.Equal(avant, après)
     End Sub
 
-    ' J12: with a window open, Quitter asks to save the project: Cancel stays, Yes saves and quits.
+    ' With a window open, Quitter asks to save the project: Cancel stays, Yes saves and quits.
     <Fact>
     Public Sub QuitterAnnuleResteOuvertOuiEnregistreLeProjet()
         Dim chemin = Path.Combine(Dossier, "quitter.cao")
@@ -151,6 +151,21 @@ Public Class FichierTests
                          Assert.False(f.Visible)
                      End Sub)
         Assert.True(File.Exists(chemin))
+    End Sub
+
+    ' Nouveau on a project never named: Yes to saving it, then its save dialog cancelled, keeps the project.
+    <Fact>
+    Public Sub NouveauPuisEnregistrementAnnuleGardeLeProjet()
+        Ui.StartMain(Sub(f)
+                         Ui.ClickMenu(f, "Fenêtres", "Nouveau dessin 2D")
+                         Géométrie = New Collection From {New Point3D(1, 2, 3)}
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Yes"))
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "Cancel"))
+                         Ui.ClickMenu(f, "Fichier", "Nouveau")
+                         Assert.Equal(1, Géométrie.Count)
+                         Assert.Single(f.MdiChildren)
+                         Ui.OnNextModal(Sub(d) Ui.ClickButton(d, "No"))
+                     End Sub)
     End Sub
 
     <Fact>
