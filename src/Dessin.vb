@@ -118,12 +118,11 @@ Partial Public Class Dessin
             ' The grid is built lazily the first time it is needed.
             If Grille.Count = 0 Then Grillager()
             Dim DrtGrille As Droite
-            Dim PenGrille As Pen
+            Dim PenGrille As New Pen(CouleurLigneRappel)
             For Each DrtGrille In Grille
-                PenGrille = New Pen(CouleurLigneRappel)
                 DessineSegment(DrtGrille, e.Graphics, PenGrille)
-                PenGrille.Dispose()
             Next
+            PenGrille.Dispose()
         End If
         XO = H0 + dH
         YI = V0 - dV

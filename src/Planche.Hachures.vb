@@ -152,8 +152,8 @@ Fin:
 #End Region
 
     Private Sub Hachurer()
+        If Contour.Count = 0 Then Exit Sub
         Dim g As Graphics = Dessin1.PictureBox1.CreateGraphics
-        If Contour.Count = 0 Then g.Dispose() : Exit Sub
         Dim f As New OptionsHachures
         ' Exact comparison matches only because the same literals are written back below; any
         ' other stored angle leaves no button preset.
@@ -203,6 +203,7 @@ Fin:
         ' One line is drawn per spacing along the paper diagonal, so the whole sheet is swept at
         ' any angle. A 297 x 210 sheet with spacing 5 gives 363.7 / 5 = 72.75, rounded to a limit
         ' of 73 lines.
+        Dim Stylo As New Pen(CouleurEffacé)
         For u As Integer = 1 To Math.Sqrt((Math.Pow(Dessin1.LargeurPapier, 2) + Math.Pow(Dessin1.HauteurPapier, 2))) / EcartementHachures
             ' With Allu, even-numbered steps use 1.5 times the spacing, giving alternating wide
             ' and narrow gaps.
@@ -231,10 +232,9 @@ Fin:
             Dim H2 As Single = CSng(((Hach.u1 * (Hach.Pt1.X - Hach.Pt0.X)) + Hach.Pt0.X) * Dessin1.RapportGlobal + Dessin1.H0 + Dessin1.dH)
             Dim V1 As Single = CSng(Dessin1.V0 - (((Hach.u0 * (Hach.Pt1.Y - Hach.Pt0.Y)) + Hach.Pt0.Y) * Dessin1.RapportGlobal + Dessin1.dV))
             Dim V2 As Single = CSng(Dessin1.V0 - (((Hach.u1 * (Hach.Pt1.Y - Hach.Pt0.Y)) + Hach.Pt0.Y) * Dessin1.RapportGlobal + Dessin1.dV))
-            Using Stylo As New Pen(CouleurEffacé)
-                g.DrawLine(Stylo, H1, V1, H2, V2)
-            End Using
+            g.DrawLine(Stylo, H1, V1, H2, V2)
         Next u
+        Stylo.Dispose()
         g.Dispose()
         ' No area is reported in Allu mode.
         If Not Allu Then MsgBox("Surface hachurée ~ " & Int(Surf), MsgBoxStyle.OkOnly, Mode)
@@ -245,6 +245,7 @@ Fin:
         Dim g As Graphics = Dessin1.PictureBox1.CreateGraphics
         Dim Brosse As Drawing2D.GraphicsPath
         Brosse = New Drawing2D.GraphicsPath
+        Dim Pinceau As New SolidBrush(CouleurParDéfaut)
         For Each Elt As Object In Contour
             Select Case Elt.GetType().ToString()
                 Case "Vallevo.ModuleGéométrie+Droite"
@@ -254,13 +255,12 @@ Fin:
                         Brosse.AddLine(p1, p2)
                         ' The path is refilled after every added segment, and only Droite elements
                         ' join it.
-                        Using Pinceau As New SolidBrush(CouleurParDéfaut)
-                            g.FillPath(Pinceau, Brosse)
-                        End Using
+                        g.FillPath(Pinceau, Brosse)
                     End With
             End Select
         Next
         MsgBox("Pause")
+        Pinceau.Dispose()
         Brosse.Dispose()
         g.Dispose()
     End Sub
