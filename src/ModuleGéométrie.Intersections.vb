@@ -20,12 +20,13 @@ Partial Module ModuleGéométrie
         If d < 0# Then d = 0#
         ' r is the distance from C1's centre to the foot of that height, along the centre line. In
         ' the example above it is Sqrt(25 - 16) = 3.
-        r = Sqrt(C1.Rayon ^ 2 - d ^ 2)
-        D1.Longueur = r
-        ' D2 is D1 turned a quarter turn in XY and rescaled from length r to length d, so it
+        ' When d is C1's radius, the square is 0 or a rounding below it, and r is 0.
+        r = Sqrt(Max(C1.Rayon ^ 2 - d ^ 2, 0))
+        ' D2 is D1 turned a quarter turn in XY and rescaled from length dpp to length d, so it
         ' points across the centre line.
-        D2.X = -d * D1.Y / r
-        D2.Y = d * D1.X / r
+        D2.X = -d * D1.Y / dpp
+        D2.Y = d * D1.X / dpp
+        D1.Longueur = r
         ' Heron's area has no sign, so the foot may lie on either side of C1's centre. All four
         ' combinations are built, and the test on both radii below keeps the real ones. Every
         ' candidate takes C1's centre Z.

@@ -147,6 +147,17 @@ Public Class Constructions2DTests
                        Dim db As Droite = Dernier()
                        Près(25, 0, db.Pt0, 0.3)
                        Assert.Equal(-1, (db.Pt1.Z - db.Pt0.Z) / (db.Pt1.X - db.Pt0.X), 1)
+                       ' Two circles crossing right above the first one's centre: the click snaps to the crossing.
+                       Dim axe As New Droite(0, 1)
+                       axe.Pt0 = New Coordonnées(-150, 0, 150) : axe.Pt1 = New Coordonnées(-150, 1, 150)
+                       Géométrie.Add(New Cercle(axe, New Point3D(New Coordonnées(-90, 0, 150))))
+                       axe.Pt0 = New Coordonnées(-230, 0, 150) : axe.Pt1 = New Coordonnées(-230, 1, 150)
+                       Géométrie.Add(New Cercle(axe, New Point3D(New Coordonnées(-230, 0, 250))))
+                       p.Refresh()
+                       Outil(p, "DROITE")
+                       Clic(p, -150.3, 209.8)
+                       Clic(p, -150, 300)
+                       Près(-150, 210, Dernier().Pt0, 0.000001)
                    End Sub)
     End Sub
 
