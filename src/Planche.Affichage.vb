@@ -281,7 +281,7 @@ Partial Public Class Planche
                         If Math.Abs(Centre.Z - Dessin1.Profondeur) <= 0.000001 Then
                             Dim Matrice(2, 2) As Double
                             ProdMat(Matrice, Géométrie.Item(i).Matrice, Dessin1.Matrice)
-                            If Math.Abs(Matrice(2, 2)) - 1 <= 0.000001 Then Effacés.Add(i)
+                            If Math.Abs(Math.Abs(Matrice(2, 2)) - 1) <= 0.000001 Then Effacés.Add(i)
                         End If
 
                     Case "Vallevo.ModuleGéométrie+Bézier"

@@ -90,6 +90,14 @@ Public Class PlancheTravauxTests
                        Touche(p, Keys.Enter)
                        Assert.Equal(1, Géométrie.Count)
                        Assert.IsType(Of Texte)(Géométrie(1))
+                       ' A hidden circle centred on the sheet but tilted to it belongs to another plane: nothing to recall.
+                       Dim axe = Ligne(p, 50, 50, 60, 50)
+                       axe.Pt1 = Pt(p, 60, 50, p.Dessin1.Profondeur + 10)
+                       Dim c As New Cercle(axe, New Point3D(axe.Pt0), 10)
+                       c.Visible = False
+                       Ajouter(p, c)
+                       p.MnuAffichage.PerformSelect()
+                       Assert.False(p.MnuAffichageRappeler.Enabled)
                    End Sub)
     End Sub
 
