@@ -97,9 +97,9 @@ Partial Module ModuleGéométrie
                 C = A
                 A = B
             Loop
-            ' The curve always ends at the last control point. The loop stops short of it, so it
-            ' is added here.
-            Lieu.Add(Réseau(Réseau.Count))
+            ' The curve ends at u1, the last control point when u1 = 1. The loop stops short of
+            ' it, so it is added here.
+            Lieu.Add(Me.PointU(u1))
             If Lieu.Count < 2 Then Return False
         End Function
         Public ReadOnly Property Longueur() As Double
@@ -535,7 +535,7 @@ Partial Module ModuleGéométrie
                 ' VN2 is perpendicular to Drt and to the common perpendicular VN1, so the plane
                 ' through Drt.Pt0 with normal VN2 contains Drt. Where this line crosses that plane
                 ' is its point nearest Drt, or the meeting point if the lines cross.
-                Return (ProdScal(V0, VN2) - Pl.D) / ProdScal(VD1, VN2)
+                Return (Pl.D - ProdScal(V0, VN2)) / ProdScal(VD1, VN2)
             End Get
         End Property
 
